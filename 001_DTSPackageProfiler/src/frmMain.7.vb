@@ -1,0 +1,1315 @@
+Imports System
+Imports System.ComponentModel
+Imports System.IO.Path
+Imports System.Resources
+Imports Microsoft.VisualBasic
+Imports Microsoft.Reporting.WinForms
+Imports ZENMEFEN.Controls
+Imports ZENMEFEN.DTSProfiler
+Imports ZENMEFEN.Common
+Imports App.Resources
+
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Any exception from these lookups is caught and discarded. A failure during load leaves the
+    ''' form open with the text box unchanged and shows no message.
+    ''' </summary>
+    Private Sub FormLoaded(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            ' The count check guards the read at index 0. With nothing selected, the text box
+            ' keeps its current text instead of failing on an empty collection. Only the first
+            ' selected item is copied, and any further selections are ignored here.
+            If DesignerAccessors.GetSelectedCountForRun(DesignerAccessors.GetSelectedItemsForRun(DesignerAccessors.GetKmValueForRun(Me))) > 0 Then DesignerAccessors.SetTextBoxValue(DesignerAccessors.GetIjValueForRun(Me), DesignerAccessors.GetItemTextForStop(DesignerAccessors.GetSelectedItemAtForStop(DesignerAccessors.GetSelectedItemsForStop(DesignerAccessors.GetKmValueForStop(Me)), 0)))
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub HandleLinkLabelClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs)
+        Try
+            ' CStr turns the decoded value into a String before it is passed on. If starting the
+            ' process throws, the exception is discarded and the click has no visible result.
+            DesignerAccessors.StartProcessForUrl(CStr(StringTable.DecodeText035()))
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The catch means a missing profiler never surfaces to the user; the cancel request is simply
+    ''' lost.
+    ''' </summary>
+    Private Sub CancelProfiling(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            ' This only raises CancelFlag on the stored profiler. Nothing here waits for a running
+            ' pass to stop, and nothing clears the flag again. If the stored value is Nothing or
+            ' is not a PackageProfiler, the cast or the member access throws, the catch drops it,
+            ' and the click has no effect.
+            CType(DesignerAccessors.GetOProfilerValue(Me), PackageProfiler).CancelFlag = True
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub ShowWarningMessage(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            ' The message box appears only while the radio button returned by GetKwValue is
+            ' checked. Otherwise the handler does nothing. Errors from the lookups or the box are
+            ' discarded.
+            If DesignerAccessors.IsRadioCheckedForExport(DesignerAccessors.GetKwValue(Me)) Then DesignerAccessors.ShowErrorBox(StringTable.DecodeText033(), MsgBoxStyle.Exclamation, StringTable.DecodeText034())
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub RadioButtonCheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        ' This handler has no Try, so a sender that is not a RadioButton makes CType throw
+        ' InvalidCastException out of the handler. Visibility follows the Checked state of
+        ' whichever radio button raised the event, not of one fixed button.
+        If DesignerAccessors.IsRadioCheckedForSave(CType(sender, RadioButton)) Then
+            DesignerAccessors.SetControlVisibleForSave(DesignerAccessors.GetKlValue(Me), True)
+        Else
+            DesignerAccessors.SetControlVisibleForShow(DesignerAccessors.GetKlValueForShow(Me), False)
+        End If
+    End Sub
+
+    Private Sub RefreshReportHeader(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            ' The currency symbol comes first and the decoded text follows it. If either lookup
+            ' throws, the label keeps its previous text.
+            DesignerAccessors.SetLabelText10(DesignerAccessors.GetDValue(Me), DesignerAccessors.ConcatTwoForLabel(DesignerAccessors.GetCurrencySymbol(Me), CStr(StringTable.DecodeText032())))
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Partial Friend Class DesignerAccessors
+
+        ''' <summary>
+        ''' Every helper in this class takes Object and casts with DirectCast. A value of the wrong
+        ''' runtime type throws InvalidCastException at the call. Nothing passes the cast and then
+        ''' fails on the first member access with NullReferenceException. GetRootContainer through
+        ''' GetRootContainer6 all return the same _components field, so they share one container.
+        ''' </summary>
+        Friend Shared Function GetRootContainer(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain)._components
+        End Function
+
+        Friend Shared Function GetRootContainer2(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain)._components
+        End Function
+
+        ''' <summary>
+        ''' This works on any IDisposable, not only controls. An object that does not implement
+        ''' IDisposable throws InvalidCastException.
+        ''' </summary>
+        Friend Shared Sub DisposeObject(ByVal o As Object)
+            DirectCast(o, IDisposable).Dispose()
+        End Sub
+
+        Friend Shared Sub DisposeForm(ByVal o As Object, ByVal disposing As Boolean)
+            ' This calls the form's own Dispose(disposing). True also releases managed resources
+            ' such as the _components container, while False is the finalizer path that leaves
+            ' managed objects alone.
+            DirectCast(o, frmMain).Dispose(disposing)
+        End Sub
+
+        Friend Shared Function GetTypeFromHandle(ByVal handle As RuntimeTypeHandle) As Object
+            ' The Type is returned as Object, so callers cast it back to Type before use.
+            Return Type.GetTypeFromHandle(handle)
+        End Function
+
+        Friend Shared Function GetRootContainer3(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain)._components
+        End Function
+
+        ''' <summary>
+        ''' Each Assign method stores a control in a form field. The cast throws
+        ''' InvalidCastException if the value is a different control type, and a value of Nothing is
+        ''' stored as Nothing.
+        ''' </summary>
+        Friend Shared Sub AssignPrimaryLinkLabel(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).PrimaryLinkLabel = DirectCast(value, LinkLabel)
+        End Sub
+
+        Friend Shared Sub AssignSecondaryLinkLabel(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).SecondaryLinkLabel = DirectCast(value, LinkLabel)
+        End Sub
+
+        Friend Shared Sub AssignTertiaryLinkLabel(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).TertiaryLinkLabel = DirectCast(value, LinkLabel)
+        End Sub
+
+        Friend Shared Sub AssignPrimaryLabel(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).PrimaryLabel = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignSecondaryLabel(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).SecondaryLabel = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Function GetRootContainer4(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain)._components
+        End Function
+
+        Friend Shared Function GetRootContainer5(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain)._components
+        End Function
+
+        Friend Shared Sub AssignOptionCheckBox(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).OptionCheckBox = DirectCast(value, CheckBox)
+        End Sub
+
+        Friend Shared Sub AssignFirstTextBox(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).FirstTextBox = DirectCast(value, TextBox)
+        End Sub
+
+        Friend Shared Sub AssignSecondTextBox(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).SecondTextBox = DirectCast(value, TextBox)
+        End Sub
+
+        Friend Shared Function GetRootContainer6(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain)._components
+        End Function
+
+        Friend Shared Sub AssignMainWizardPanel(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).MainWizardPanel = DirectCast(value, WizardPanel)
+        End Sub
+
+        Friend Shared Sub AssignMainGroupBox(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).MainGroupBox = DirectCast(value, GroupBox)
+        End Sub
+
+        Friend Shared Sub AssignFirstRadioButton(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).FirstRadioButton = DirectCast(value, RadioButton)
+        End Sub
+
+        Friend Shared Sub AssignSecondRadioButton(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).SecondRadioButton = DirectCast(value, RadioButton)
+        End Sub
+
+        Friend Shared Sub AssignThirdRadioButton(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).ThirdRadioButton = DirectCast(value, RadioButton)
+        End Sub
+
+        Friend Shared Sub AssignLabelM(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).ProfileStatusLabel = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelMUpper(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).ReportTitleLabel = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignSupplementaryLinkLabel(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).SupplementaryLinkLabel = DirectCast(value, LinkLabel)
+        End Sub
+
+        Friend Shared Sub AssignPanel(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).MainPanel = DirectCast(value, Panel)
+        End Sub
+
+        Friend Shared Sub AssignFourthRadioButton(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).FourthRadioButton = DirectCast(value, RadioButton)
+        End Sub
+
+        Friend Shared Sub AssignFifthRadioButton(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).FifthRadioButton = DirectCast(value, RadioButton)
+        End Sub
+
+        Friend Shared Sub AssignLabelI(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label1 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelJ(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label2 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelJUpper(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label3 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelK(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label4 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelH(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label5 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelIAlt(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label6 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignFirstButton(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).FirstButton = DirectCast(value, Button)
+        End Sub
+
+        Friend Shared Sub AssignSecondButton(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).SecondButton = DirectCast(value, Button)
+        End Sub
+
+        Friend Shared Sub AssignLabelA(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label7 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignThirdButton(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).ThirdButton = DirectCast(value, Button)
+        End Sub
+
+        Friend Shared Sub AssignLabelAUpper(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label8 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelB(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label9 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelBUpper(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label10 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelC(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label11 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelCUpper(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label12 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelD(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label13 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelDUpper(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label14 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignThirdTextBoxAlt(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).ThirdTextBox = DirectCast(value, TextBox)
+        End Sub
+
+        Friend Shared Sub AssignLabelE(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label15 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelEUpper(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label16 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignFourthButton(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).FourthButton = DirectCast(value, Button)
+        End Sub
+
+        Friend Shared Sub AssignFifthButton(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).FifthButton = DirectCast(value, Button)
+        End Sub
+
+        Friend Shared Sub AssignSixthButton(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).SixthButton = DirectCast(value, Button)
+        End Sub
+
+        Friend Shared Sub AssignSecondGroupBox(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).SecondGroupBox = DirectCast(value, GroupBox)
+        End Sub
+
+        Friend Shared Sub AssignFirstCheckBox(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).FirstCheckBox = DirectCast(value, CheckBox)
+        End Sub
+
+        Friend Shared Sub AssignSecondCheckBox(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).SecondCheckBox = DirectCast(value, CheckBox)
+        End Sub
+
+        Friend Shared Sub AssignThirdCheckBox(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).ThirdCheckBox = DirectCast(value, CheckBox)
+        End Sub
+
+        Friend Shared Sub AssignLabelF(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label17 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignFourthTextBox(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).FourthTextBox = DirectCast(value, TextBox)
+        End Sub
+
+        Friend Shared Sub AssignLabelFUpper(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label18 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignFifthTextBox(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).FifthTextBox = DirectCast(value, TextBox)
+        End Sub
+
+        Friend Shared Sub AssignLabelG(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label19 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignSixthTextBox(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).SixthTextBox = DirectCast(value, TextBox)
+        End Sub
+
+        Friend Shared Sub AssignSeventhButton(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).SeventhButton = DirectCast(value, Button)
+        End Sub
+
+        Friend Shared Sub AssignEighthButton(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).EighthButton = DirectCast(value, Button)
+        End Sub
+
+        Friend Shared Sub AssignLabelGUpper(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label20 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelHLower(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label21 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignSecondWizardPanel(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).SecondWizardPanel = DirectCast(value, WizardPanel)
+        End Sub
+
+        Friend Shared Sub AssignPrimaryReportViewer(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).ProfilerReportViewer = DirectCast(value, ReportViewer)
+        End Sub
+
+        Friend Shared Sub AssignLabelJd(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label22 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignSecondaryReportViewer(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).SecondaryReportViewer = DirectCast(value, ReportViewer)
+        End Sub
+
+        Friend Shared Sub AssignThirdWizardPanel(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).ThirdWizardPanel = DirectCast(value, WizardPanel)
+        End Sub
+
+        Friend Shared Sub AssignLabelIp(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label23 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignFourthLinkLabel(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).FourthLinkLabel = DirectCast(value, LinkLabel)
+        End Sub
+
+        Friend Shared Sub AssignLabelL(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label24 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelKUpper(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label25 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignNinthButton(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).NinthButton = DirectCast(value, Button)
+        End Sub
+
+        Friend Shared Sub AssignFirstColumnHeader(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).FirstColumnHeader = DirectCast(value, ColumnHeader)
+        End Sub
+
+        Friend Shared Sub AssignTenthButton(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).TenthButton = DirectCast(value, Button)
+        End Sub
+
+        Friend Shared Sub AssignSecondPanel(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).SecondPanel = DirectCast(value, Panel)
+        End Sub
+
+        Friend Shared Sub AssignLabelLUpper(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label26 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignFourthCheckBox(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).FourthCheckBox = DirectCast(value, CheckBox)
+        End Sub
+
+        Friend Shared Sub AssignEleventhButton(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).EleventhButton = DirectCast(value, Button)
+        End Sub
+
+        Friend Shared Sub AssignListView(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).MainListView = DirectCast(value, ListView)
+        End Sub
+
+        Friend Shared Sub AssignSecondColumnHeader(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).SecondColumnHeader = DirectCast(value, ColumnHeader)
+        End Sub
+
+        Friend Shared Sub AssignThirdColumnHeader(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).ThirdColumnHeader = DirectCast(value, ColumnHeader)
+        End Sub
+
+        Friend Shared Sub AssignFourthColumnHeader(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).FourthColumnHeader = DirectCast(value, ColumnHeader)
+        End Sub
+
+        Friend Shared Sub AssignFifthColumnHeader(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).FifthColumnHeader = DirectCast(value, ColumnHeader)
+        End Sub
+
+        Friend Shared Sub AssignLabelIb(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label27 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelId(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label28 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelIg(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label29 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelIi(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label30 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignSixthRadioButton(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).SixthRadioButton = DirectCast(value, RadioButton)
+        End Sub
+
+        Friend Shared Sub AssignLabelIm(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).Label31 = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignLabelN(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).CurrencyCaptionLabel = DirectCast(value, Label)
+        End Sub
+
+        Friend Shared Sub AssignSeventhTextBox(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).SeventhTextBox = DirectCast(value, TextBox)
+        End Sub
+
+        Friend Shared Sub AssignEighthTextBox(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).EighthTextBox = DirectCast(value, TextBox)
+        End Sub
+
+        Friend Shared Sub AssignNinthTextBox(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, frmMain).NinthTextBox = DirectCast(value, TextBox)
+        End Sub
+
+        Friend Shared Sub BeginInitObject(ByVal o As Object)
+            ' Each BeginInit needs a matching EndInit on the same object. Until then, an
+            ' ISupportInitialize object may defer applying the property values set on it.
+            DirectCast(o, ISupportInitialize).BeginInit()
+        End Sub
+
+        Friend Shared Sub SuspendControlLayout(ByVal o As Object)
+            ' SuspendLayout calls are counted. Each call needs its own ResumeLayout on the same
+            ' control before layout runs for that control again.
+            DirectCast(o, Control).SuspendLayout()
+        End Sub
+
+        Friend Shared Sub BeginInitObject2(ByVal o As Object)
+            DirectCast(o, ISupportInitialize).BeginInit()
+        End Sub
+
+        Friend Shared Function GetMainWizardPanel(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).MainWizardPanel
+        End Function
+
+        Friend Shared Sub SuspendControlLayout2(ByVal o As Object)
+            DirectCast(o, Control).SuspendLayout()
+        End Sub
+
+        Friend Shared Function GetMainGroupBox(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).MainGroupBox
+        End Function
+
+        Friend Shared Sub SuspendControlLayout3(ByVal o As Object)
+            DirectCast(o, Control).SuspendLayout()
+        End Sub
+
+        Friend Shared Function GetPanel(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).MainPanel
+        End Function
+
+        Friend Shared Sub SuspendControlLayout4(ByVal o As Object)
+            DirectCast(o, Control).SuspendLayout()
+        End Sub
+
+        Friend Shared Sub SuspendControlLayout5(ByVal o As Object)
+            DirectCast(o, Control).SuspendLayout()
+        End Sub
+
+        Friend Shared Function GetSecondGroupBox(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondGroupBox
+        End Function
+
+        Friend Shared Sub SuspendControlLayout6(ByVal o As Object)
+            DirectCast(o, Control).SuspendLayout()
+        End Sub
+
+        Friend Shared Sub BeginInitObject3(ByVal o As Object)
+            DirectCast(o, ISupportInitialize).BeginInit()
+        End Sub
+
+        Friend Shared Function GetSecondWizardPanel(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondWizardPanel
+        End Function
+
+        Friend Shared Sub SuspendControlLayout7(ByVal o As Object)
+            DirectCast(o, Control).SuspendLayout()
+        End Sub
+
+        Friend Shared Function GetThirdWizardPanel(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).ThirdWizardPanel
+        End Function
+
+        Friend Shared Sub SuspendControlLayout8(ByVal o As Object)
+            DirectCast(o, Control).SuspendLayout()
+        End Sub
+
+        Friend Shared Sub SuspendControlLayout9(ByVal o As Object)
+            DirectCast(o, Control).SuspendLayout()
+        End Sub
+
+        Friend Shared Function GetSecondPanel(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondPanel
+        End Function
+
+        Friend Shared Sub SuspendControlLayout10(ByVal o As Object)
+            DirectCast(o, Control).SuspendLayout()
+        End Sub
+
+        Friend Shared Sub SuspendControlLayout11(ByVal o As Object)
+            DirectCast(o, Control).SuspendLayout()
+        End Sub
+
+        Friend Shared Sub SetDataMember(ByVal o As Object, ByVal value As String)
+            ' Setting DataMember makes the BindingSource resolve its list again against its
+            ' current DataSource.
+            DirectCast(o, BindingSource).DataMember = value
+        End Sub
+
+        Friend Shared Sub SetAnchor(ByVal o As Object, ByVal value As AnchorStyles)
+            ' Anchored edges keep their distance from the matching edges of the parent when the
+            ' parent is resized. The distances kept are those in effect when the anchor is set or
+            ' the control is placed.
+            DirectCast(o, Control).Anchor = value
+        End Sub
+
+        Friend Shared Function GetWhiteColor() As Color
+            Return Color.White
+        End Function
+
+        Friend Shared Sub SetBackColor(ByVal o As Object, ByVal value As Color)
+            ' Child controls that have no BackColor of their own show the parent's value.
+            DirectCast(o, Control).BackColor = value
+        End Sub
+
+        Friend Shared Function GetControls(ByVal o As Object) As Object
+            ' The collection returned is live, so controls added to it join the parent
+            ' immediately.
+            Return DirectCast(o, Control).Controls
+        End Function
+
+        Friend Shared Function GetPrimaryLinkLabel(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLinkLabel
+        End Function
+
+        Friend Shared Sub AddControl(ByVal o As Object, ByVal value As Object)
+            ' If the control already has a parent, ControlCollection.Add removes it from that
+            ' parent first. The new control goes to the end of the collection, which puts it
+            ' behind earlier siblings in z-order.
+            DirectCast(o, Control.ControlCollection).Add(DirectCast(value, Control))
+        End Sub
+
+        Friend Shared Function GetControls2(ByVal o As Object) As Object
+            Return DirectCast(o, Control).Controls
+        End Function
+
+        Friend Shared Function GetSecondaryLinkLabel(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLinkLabel
+        End Function
+
+        Friend Shared Sub AddControl2(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, Control.ControlCollection).Add(DirectCast(value, Control))
+        End Sub
+
+        Friend Shared Function GetControls3(ByVal o As Object) As Object
+            Return DirectCast(o, Control).Controls
+        End Function
+
+        Friend Shared Sub AddControl3(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, Control.ControlCollection).Add(DirectCast(value, Control))
+        End Sub
+
+        Friend Shared Function GetControls4(ByVal o As Object) As Object
+            Return DirectCast(o, Control).Controls
+        End Function
+
+        Friend Shared Function GetTertiaryLinkLabel(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).TertiaryLinkLabel
+        End Function
+
+        Friend Shared Sub AddControl4(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, Control.ControlCollection).Add(DirectCast(value, Control))
+        End Sub
+
+        Friend Shared Function GetControls5(ByVal o As Object) As Object
+            Return DirectCast(o, Control).Controls
+        End Function
+
+        Friend Shared Sub AddControl5(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, Control.ControlCollection).Add(DirectCast(value, Control))
+        End Sub
+
+        Friend Shared Function GetControls6(ByVal o As Object) As Object
+            Return DirectCast(o, Control).Controls
+        End Function
+
+        Friend Shared Function GetPrimaryLabel(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLabel
+        End Function
+
+        Friend Shared Sub AddControl6(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, Control.ControlCollection).Add(DirectCast(value, Control))
+        End Sub
+
+        Friend Shared Function GetControls7(ByVal o As Object) As Object
+            Return DirectCast(o, Control).Controls
+        End Function
+
+        Friend Shared Function GetSecondaryLabel(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLabel
+        End Function
+
+        Friend Shared Sub AddControl7(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, Control.ControlCollection).Add(DirectCast(value, Control))
+        End Sub
+
+        Friend Shared Sub SetLocation(ByVal o As Object, ByVal value As Point)
+            ' Location is measured in the parent's client coordinates.
+            DirectCast(o, Control).Location = value
+        End Sub
+
+        Friend Shared Sub SetName(ByVal o As Object, ByVal value As String)
+            ' ControlCollection string lookups, such as Find and the key indexer, match on Name.
+            ' With duplicate names among siblings, the key indexer returns the first match.
+            DirectCast(o, Control).Name = value
+        End Sub
+
+        Friend Shared Sub SetSize(ByVal o As Object, ByVal value As Size)
+            DirectCast(o, Control).Size = value
+        End Sub
+
+        Friend Shared Sub SetTabIndex(ByVal o As Object, ByVal value As Integer)
+            ' TabIndex is compared only among controls that share the same parent.
+            DirectCast(o, Control).TabIndex = value
+        End Sub
+
+        Friend Shared Function GetPrimaryLinkLabel2(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetAnchor2(ByVal o As Object, ByVal value As AnchorStyles)
+            DirectCast(o, Control).Anchor = value
+        End Sub
+
+        Friend Shared Function GetPrimaryLinkLabel3(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLinkLabel
+        End Function
+
+        Friend Shared Function GetResourceObject(ByVal o As Object, ByVal name As String) As Object
+            ' ResourceManager.GetObject returns Nothing when no resource has this name. The
+            ' following SetImage call then stores Nothing, so the label shows no image rather than
+            ' failing.
+            Return DirectCast(o, ResourceManager).GetObject(name)
+        End Function
+
+        Friend Shared Sub SetImage(ByVal o As Object, ByVal value As Object)
+            ' The cast is to Label, so this also accepts LinkLabel, which derives from Label.
+            DirectCast(o, Label).Image = DirectCast(value, Image)
+        End Sub
+
+        Friend Shared Function GetPrimaryLinkLabel4(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetImageAlign(ByVal o As Object, ByVal value As ContentAlignment)
+            ' ImageAlign places the image within the label's bounds independently of TextAlign.
+            ' Both can share the same area.
+            DirectCast(o, Label).ImageAlign = value
+        End Sub
+
+        Friend Shared Function GetPrimaryLinkLabel5(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetLocation2(ByVal o As Object, ByVal value As Point)
+            DirectCast(o, Control).Location = value
+        End Sub
+
+        Friend Shared Function GetPrimaryLinkLabel6(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetName2(ByVal o As Object, ByVal value As String)
+            DirectCast(o, Control).Name = value
+        End Sub
+
+        Friend Shared Function GetPrimaryLinkLabel7(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetSize2(ByVal o As Object, ByVal value As Size)
+            DirectCast(o, Control).Size = value
+        End Sub
+
+        Friend Shared Function GetPrimaryLinkLabel8(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetTabIndex2(ByVal o As Object, ByVal value As Integer)
+            DirectCast(o, Control).TabIndex = value
+        End Sub
+
+        Friend Shared Function GetPrimaryLinkLabel9(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetTabStop(ByVal o As Object, ByVal value As Boolean)
+            ' Label.TabStop only matters for a LinkLabel that can take focus. For a LinkLabel, it
+            ' decides whether Tab moves focus onto its links.
+            DirectCast(o, Label).TabStop = value
+        End Sub
+
+        Friend Shared Function GetPrimaryLinkLabel10(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetText(ByVal o As Object, ByVal value As String)
+            ' This cast needs a LinkLabel, so passing a plain Label throws InvalidCastException
+            ' here. SetLabelText accepts any Label.
+            DirectCast(o, LinkLabel).Text = value
+        End Sub
+
+        Friend Shared Function GetPrimaryLinkLabel11(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetTextAlign(ByVal o As Object, ByVal value As ContentAlignment)
+            ' TextAlign takes effect only when the label is larger than its text. With AutoSize
+            ' set to True, there is no spare space to align within.
+            DirectCast(o, Label).TextAlign = value
+        End Sub
+
+        Friend Shared Function GetSecondaryLinkLabel2(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetAnchor3(ByVal o As Object, ByVal value As AnchorStyles)
+            DirectCast(o, Control).Anchor = value
+        End Sub
+
+        Friend Shared Function GetSecondaryLinkLabel3(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLinkLabel
+        End Function
+
+        Friend Shared Function GetResourceObject2(ByVal o As Object, ByVal name As String) As Object
+            Return DirectCast(o, ResourceManager).GetObject(name)
+        End Function
+
+        Friend Shared Sub SetImage2(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, Label).Image = DirectCast(value, Image)
+        End Sub
+
+        Friend Shared Function GetSecondaryLinkLabel4(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetImageAlign2(ByVal o As Object, ByVal value As ContentAlignment)
+            DirectCast(o, Label).ImageAlign = value
+        End Sub
+
+        Friend Shared Function GetSecondaryLinkLabel5(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetLocation3(ByVal o As Object, ByVal value As Point)
+            DirectCast(o, Control).Location = value
+        End Sub
+
+        Friend Shared Function GetSecondaryLinkLabel6(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetName3(ByVal o As Object, ByVal value As String)
+            DirectCast(o, Control).Name = value
+        End Sub
+
+        Friend Shared Function GetSecondaryLinkLabel7(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetSize3(ByVal o As Object, ByVal value As Size)
+            DirectCast(o, Control).Size = value
+        End Sub
+
+        Friend Shared Function GetSecondaryLinkLabel8(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetTabIndex3(ByVal o As Object, ByVal value As Integer)
+            DirectCast(o, Control).TabIndex = value
+        End Sub
+
+        Friend Shared Function GetSecondaryLinkLabel9(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetTabStop2(ByVal o As Object, ByVal value As Boolean)
+            DirectCast(o, Label).TabStop = value
+        End Sub
+
+        Friend Shared Function GetSecondaryLinkLabel10(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetText2(ByVal o As Object, ByVal value As String)
+            DirectCast(o, LinkLabel).Text = value
+        End Sub
+
+        Friend Shared Function GetSecondaryLinkLabel11(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetTextAlign2(ByVal o As Object, ByVal value As ContentAlignment)
+            DirectCast(o, Label).TextAlign = value
+        End Sub
+
+        Friend Shared Sub SetAnchor4(ByVal o As Object, ByVal value As AnchorStyles)
+            DirectCast(o, Control).Anchor = value
+        End Sub
+
+        Friend Shared Function GetResourceObject3(ByVal o As Object, ByVal name As String) As Object
+            Return DirectCast(o, ResourceManager).GetObject(name)
+        End Function
+
+        Friend Shared Sub SetImage3(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, Label).Image = DirectCast(value, Image)
+        End Sub
+
+        Friend Shared Sub SetImageAlign3(ByVal o As Object, ByVal value As ContentAlignment)
+            DirectCast(o, Label).ImageAlign = value
+        End Sub
+
+        Friend Shared Sub SetLocation4(ByVal o As Object, ByVal value As Point)
+            DirectCast(o, Control).Location = value
+        End Sub
+
+        Friend Shared Sub SetName4(ByVal o As Object, ByVal value As String)
+            DirectCast(o, Control).Name = value
+        End Sub
+
+        Friend Shared Sub SetSize4(ByVal o As Object, ByVal value As Size)
+            DirectCast(o, Control).Size = value
+        End Sub
+
+        Friend Shared Sub SetTabIndex4(ByVal o As Object, ByVal value As Integer)
+            DirectCast(o, Control).TabIndex = value
+        End Sub
+
+        Friend Shared Sub SetTabStop3(ByVal o As Object, ByVal value As Boolean)
+            DirectCast(o, Label).TabStop = value
+        End Sub
+
+        Friend Shared Sub SetText3(ByVal o As Object, ByVal value As String)
+            DirectCast(o, LinkLabel).Text = value
+        End Sub
+
+        Friend Shared Sub SetTextAlign3(ByVal o As Object, ByVal value As ContentAlignment)
+            DirectCast(o, Label).TextAlign = value
+        End Sub
+
+        Friend Shared Function GetTertiaryLinkLabel2(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).TertiaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetAnchor5(ByVal o As Object, ByVal value As AnchorStyles)
+            DirectCast(o, Control).Anchor = value
+        End Sub
+
+        Friend Shared Function GetTertiaryLinkLabel3(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).TertiaryLinkLabel
+        End Function
+
+        Friend Shared Function GetResourceObject4(ByVal o As Object, ByVal name As String) As Object
+            Return DirectCast(o, ResourceManager).GetObject(name)
+        End Function
+
+        Friend Shared Sub SetImage4(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, Label).Image = DirectCast(value, Image)
+        End Sub
+
+        Friend Shared Function GetTertiaryLinkLabel4(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).TertiaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetImageAlign4(ByVal o As Object, ByVal value As ContentAlignment)
+            DirectCast(o, Label).ImageAlign = value
+        End Sub
+
+        Friend Shared Function GetTertiaryLinkLabel5(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).TertiaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetLocation5(ByVal o As Object, ByVal value As Point)
+            DirectCast(o, Control).Location = value
+        End Sub
+
+        Friend Shared Function GetTertiaryLinkLabel6(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).TertiaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetName5(ByVal o As Object, ByVal value As String)
+            DirectCast(o, Control).Name = value
+        End Sub
+
+        Friend Shared Function GetTertiaryLinkLabel7(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).TertiaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetSize5(ByVal o As Object, ByVal value As Size)
+            DirectCast(o, Control).Size = value
+        End Sub
+
+        Friend Shared Function GetTertiaryLinkLabel8(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).TertiaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetTabIndex5(ByVal o As Object, ByVal value As Integer)
+            DirectCast(o, Control).TabIndex = value
+        End Sub
+
+        Friend Shared Function GetTertiaryLinkLabel9(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).TertiaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetTabStop4(ByVal o As Object, ByVal value As Boolean)
+            DirectCast(o, Label).TabStop = value
+        End Sub
+
+        Friend Shared Function GetTertiaryLinkLabel10(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).TertiaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetText4(ByVal o As Object, ByVal value As String)
+            DirectCast(o, LinkLabel).Text = value
+        End Sub
+
+        Friend Shared Function GetTertiaryLinkLabel11(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).TertiaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetTextAlign4(ByVal o As Object, ByVal value As ContentAlignment)
+            DirectCast(o, Label).TextAlign = value
+        End Sub
+
+        Friend Shared Function GetTertiaryLinkLabel12(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).TertiaryLinkLabel
+        End Function
+
+        Friend Shared Sub SetVisible(ByVal o As Object, ByVal value As Boolean)
+            ' A hidden control also hides its children, but it stays in its parent's Controls
+            ' collection.
+            DirectCast(o, Control).Visible = value
+        End Sub
+
+        Friend Shared Sub SetAnchor6(ByVal o As Object, ByVal value As AnchorStyles)
+            DirectCast(o, Control).Anchor = value
+        End Sub
+
+        Friend Shared Function GetResourceObject5(ByVal o As Object, ByVal name As String) As Object
+            Return DirectCast(o, ResourceManager).GetObject(name)
+        End Function
+
+        Friend Shared Sub AssignPictureBoxImage(ByVal o As Object, ByVal value As Object)
+            ' If the resource lookup returned Nothing, the picture box is left without an image.
+            DirectCast(o, PictureBox).Image = DirectCast(value, Image)
+        End Sub
+
+        Friend Shared Sub SetLocation6(ByVal o As Object, ByVal value As Point)
+            DirectCast(o, Control).Location = value
+        End Sub
+
+        Friend Shared Sub SetName6(ByVal o As Object, ByVal value As String)
+            DirectCast(o, Control).Name = value
+        End Sub
+
+        Friend Shared Sub SetSize6(ByVal o As Object, ByVal value As Size)
+            ' A PictureBox crops or stretches its image according to its SizeMode. The Size set
+            ' here does not resize the image itself.
+            DirectCast(o, Control).Size = value
+        End Sub
+
+        Friend Shared Sub SetPictureBoxTabIndex(ByVal o As Object, ByVal value As Integer)
+            ' The cast is to PictureBox, not Control, so any other control type throws here.
+            DirectCast(o, PictureBox).TabIndex = value
+        End Sub
+
+        Friend Shared Sub SetPictureBoxTabStop(ByVal o As Object, ByVal value As Boolean)
+            ' A PictureBox cannot take focus, so this value has no effect on tab navigation.
+            DirectCast(o, PictureBox).TabStop = value
+        End Sub
+
+        Friend Shared Function GetPrimaryLabel2(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLabel
+        End Function
+
+        Friend Shared Sub SetAnchor7(ByVal o As Object, ByVal value As AnchorStyles)
+            DirectCast(o, Control).Anchor = value
+        End Sub
+
+        Friend Shared Function GetPrimaryLabel3(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLabel
+        End Function
+
+        Friend Shared Sub SetLocation7(ByVal o As Object, ByVal value As Point)
+            DirectCast(o, Control).Location = value
+        End Sub
+
+        Friend Shared Function GetPrimaryLabel4(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLabel
+        End Function
+
+        Friend Shared Sub SetName7(ByVal o As Object, ByVal value As String)
+            DirectCast(o, Control).Name = value
+        End Sub
+
+        Friend Shared Function GetPrimaryLabel5(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLabel
+        End Function
+
+        Friend Shared Sub SetSize7(ByVal o As Object, ByVal value As Size)
+            ' If AutoSize is set to True for this label later, this size is replaced.
+            DirectCast(o, Control).Size = value
+        End Sub
+
+        Friend Shared Function GetPrimaryLabel6(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLabel
+        End Function
+
+        Friend Shared Sub SetTabIndex6(ByVal o As Object, ByVal value As Integer)
+            DirectCast(o, Control).TabIndex = value
+        End Sub
+
+        Friend Shared Function GetPrimaryLabel7(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).PrimaryLabel
+        End Function
+
+        Friend Shared Sub SetLabelText(ByVal o As Object, ByVal value As String)
+            ' This accepts any Label, including LinkLabel.
+            DirectCast(o, Label).Text = value
+        End Sub
+
+        Friend Shared Function GetSecondaryLabel2(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLabel
+        End Function
+
+        Friend Shared Sub SetAutoSize(ByVal o As Object, ByVal value As Boolean)
+            ' With AutoSize set to True, the label computes its size from its text and font, so a
+            ' Size assigned before or after is replaced by the computed one.
+            DirectCast(o, Label).AutoSize = value
+        End Sub
+
+        Friend Shared Function GetSecondaryLabel3(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLabel
+        End Function
+
+        Friend Shared Sub SetFont(ByVal o As Object, ByVal value As Object)
+            ' The value must be a Font. Any other type throws InvalidCastException.
+            DirectCast(o, Control).Font = DirectCast(value, Font)
+        End Sub
+
+        Friend Shared Function GetSecondaryLabel4(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLabel
+        End Function
+
+        Friend Shared Sub SetLocation8(ByVal o As Object, ByVal value As Point)
+            DirectCast(o, Control).Location = value
+        End Sub
+
+        Friend Shared Function GetSecondaryLabel5(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLabel
+        End Function
+
+        Friend Shared Sub SetName8(ByVal o As Object, ByVal value As String)
+            DirectCast(o, Control).Name = value
+        End Sub
+
+        Friend Shared Function GetSecondaryLabel6(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLabel
+        End Function
+
+        Friend Shared Sub SetSize8(ByVal o As Object, ByVal value As Size)
+            DirectCast(o, Control).Size = value
+        End Sub
+
+        Friend Shared Function GetSecondaryLabel7(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLabel
+        End Function
+
+        Friend Shared Sub SetTabIndex7(ByVal o As Object, ByVal value As Integer)
+            DirectCast(o, Control).TabIndex = value
+        End Sub
+
+        Friend Shared Function GetSecondaryLabel8(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).SecondaryLabel
+        End Function
+
+        Friend Shared Sub SetLabelText2(ByVal o As Object, ByVal value As String)
+            DirectCast(o, Label).Text = value
+        End Sub
+
+        Friend Shared Function GetResourceObject6(ByVal o As Object, ByVal name As String) As Object
+            Return DirectCast(o, ResourceManager).GetObject(name)
+        End Function
+
+        Friend Shared Sub SetImageStream(ByVal o As Object, ByVal value As Object)
+            ' This replaces the image list's images with those in the ImageListStreamer. It has to
+            ' happen before the SetImageKey calls, because key names are attached by index to the
+            ' images that are loaded at that moment.
+            DirectCast(o, ImageList).ImageStream = DirectCast(value, ImageListStreamer)
+        End Sub
+
+        Friend Shared Function GetTransparentColor() As Color
+            Return Color.Transparent
+        End Function
+
+        Friend Shared Sub SetTransparentColor(ByVal o As Object, ByVal value As Color)
+            ' Color.Transparent keys out no opaque colour, so only the images' own transparency
+            ' applies.
+            DirectCast(o, ImageList).TransparentColor = value
+        End Sub
+
+        Friend Shared Function GetImages(ByVal o As Object) As Object
+            ' The collection returned is live, so key names set through it apply directly to this
+            ' image list.
+            Return DirectCast(o, ImageList).Images
+        End Function
+
+        Friend Shared Sub SetImageKey(ByVal o As Object, ByVal index As Integer, ByVal key As String)
+            ' SetKeyName needs 0 <= index < Images.Count. For example, with 12 images loaded,
+            ' indexes 0 to 11 work and index 12 throws ArgumentOutOfRangeException.
+            DirectCast(o, ImageList.ImageCollection).SetKeyName(index, key)
+        End Sub
+
+        Friend Shared Function GetImages2(ByVal o As Object) As Object
+            Return DirectCast(o, ImageList).Images
+        End Function
+
+        Friend Shared Sub SetImageKey2(ByVal o As Object, ByVal index As Integer, ByVal key As String)
+            ' The same index rule applies: the index must be below Images.Count of the list whose
+            ' stream was assigned.
+            DirectCast(o, ImageList.ImageCollection).SetKeyName(index, key)
+        End Sub
+
+        Friend Shared Function GetImages3(ByVal o As Object) As Object
+            Return DirectCast(o, ImageList).Images
+        End Function
+
+        Friend Shared Sub SetImageKey3(ByVal o As Object, ByVal index As Integer, ByVal key As String)
+            DirectCast(o, ImageList.ImageCollection).SetKeyName(index, key)
+        End Sub
+
+        Friend Shared Function GetImages4(ByVal o As Object) As Object
+            Return DirectCast(o, ImageList).Images
+        End Function
+
+        Friend Shared Sub SetImageKey4(ByVal o As Object, ByVal index As Integer, ByVal key As String)
+            DirectCast(o, ImageList.ImageCollection).SetKeyName(index, key)
+        End Sub
+
+        Friend Shared Function GetImages5(ByVal o As Object) As Object
+            Return DirectCast(o, ImageList).Images
+        End Function
+
+        Friend Shared Sub SetImageKey5(ByVal o As Object, ByVal index As Integer, ByVal key As String)
+            DirectCast(o, ImageList.ImageCollection).SetKeyName(index, key)
+        End Sub
+
+        Friend Shared Function GetImages6(ByVal o As Object) As Object
+            Return DirectCast(o, ImageList).Images
+        End Function
+
+        Friend Shared Sub SetImageKey6(ByVal o As Object, ByVal index As Integer, ByVal key As String)
+            DirectCast(o, ImageList.ImageCollection).SetKeyName(index, key)
+        End Sub
+
+        Friend Shared Function GetImages7(ByVal o As Object) As Object
+            Return DirectCast(o, ImageList).Images
+        End Function
+
+        Friend Shared Sub SetImageKey7(ByVal o As Object, ByVal index As Integer, ByVal key As String)
+            DirectCast(o, ImageList.ImageCollection).SetKeyName(index, key)
+        End Sub
+
+        Friend Shared Function GetImages8(ByVal o As Object) As Object
+            Return DirectCast(o, ImageList).Images
+        End Function
+
+        Friend Shared Sub SetImageKey8(ByVal o As Object, ByVal index As Integer, ByVal key As String)
+            DirectCast(o, ImageList.ImageCollection).SetKeyName(index, key)
+        End Sub
+
+        Friend Shared Function GetImages9(ByVal o As Object) As Object
+            Return DirectCast(o, ImageList).Images
+        End Function
+
+        Friend Shared Sub SetImageKey9(ByVal o As Object, ByVal index As Integer, ByVal key As String)
+            DirectCast(o, ImageList.ImageCollection).SetKeyName(index, key)
+        End Sub
+
+        Friend Shared Function GetImages10(ByVal o As Object) As Object
+            Return DirectCast(o, ImageList).Images
+        End Function
+
+        Friend Shared Sub SetImageKey10(ByVal o As Object, ByVal index As Integer, ByVal key As String)
+            DirectCast(o, ImageList.ImageCollection).SetKeyName(index, key)
+        End Sub
+
+        Friend Shared Function GetImages11(ByVal o As Object) As Object
+            Return DirectCast(o, ImageList).Images
+        End Function
+
+        Friend Shared Sub SetImageKey11(ByVal o As Object, ByVal index As Integer, ByVal key As String)
+            DirectCast(o, ImageList.ImageCollection).SetKeyName(index, key)
+        End Sub
+
+        Friend Shared Function GetImages12(ByVal o As Object) As Object
+            Return DirectCast(o, ImageList).Images
+        End Function
+
+        Friend Shared Sub SetImageKey12(ByVal o As Object, ByVal index As Integer, ByVal key As String)
+            DirectCast(o, ImageList.ImageCollection).SetKeyName(index, key)
+        End Sub
+
+        Friend Shared Function GetImages13(ByVal o As Object) As Object
+            Return DirectCast(o, ImageList).Images
+        End Function
+
+        Friend Shared Sub SetImageKey13(ByVal o As Object, ByVal index As Integer, ByVal key As String)
+            DirectCast(o, ImageList.ImageCollection).SetKeyName(index, key)
+        End Sub
+
+        Friend Shared Function GetImages14(ByVal o As Object) As Object
+            Return DirectCast(o, ImageList).Images
+        End Function
+
+        Friend Shared Sub SetImageKey14(ByVal o As Object, ByVal index As Integer, ByVal key As String)
+            DirectCast(o, ImageList.ImageCollection).SetKeyName(index, key)
+        End Sub
+
+        Friend Shared Function GetImages15(ByVal o As Object) As Object
+            Return DirectCast(o, ImageList).Images
+        End Function
+
+        Friend Shared Sub SetImageKey15(ByVal o As Object, ByVal index As Integer, ByVal key As String)
+            DirectCast(o, ImageList.ImageCollection).SetKeyName(index, key)
+        End Sub
+
+        Friend Shared Function GetImages16(ByVal o As Object) As Object
+            Return DirectCast(o, ImageList).Images
+        End Function
+
+    End Class
+End Class

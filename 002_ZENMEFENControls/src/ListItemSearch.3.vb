@@ -1,0 +1,401 @@
+Imports ZENMEFEN.Common
+
+Partial Public Class ListItemSearch
+    Inherits System.Windows.Forms.UserControl
+
+    ''' <summary>
+    ''' Adds the four job columns only once; their order (date, name, time, type) must match the
+    ''' order in which RefreshListItems appends job sub-items to each row.
+    ''' </summary>
+    Private Sub ResizeJobColumns()
+        If Me.lvwItems.Columns.IndexOf(Me.colNextRunDate) < 0 Then
+            Dim iIndex As Integer = Me.lvwItems.Columns.Add(Me.colNextRunDate)
+            Me.lvwItems.Columns(iIndex).Width = 100
+            iIndex = Me.lvwItems.Columns.Add(Me.colJobName)
+            Me.lvwItems.Columns(iIndex).Width = 350
+            iIndex = Me.lvwItems.Columns.Add(Me.colNextRunTime)
+            Me.lvwItems.Columns(iIndex).Width = 100
+            iIndex = Me.lvwItems.Columns.Add(Me.colJobType)
+            Me.lvwItems.Columns(iIndex).Width = 60
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Removes both migration columns together; the presence of colMigrationDate stands for the
+    ''' pair.
+    ''' </summary>
+    Private Sub PositionJobDetail()
+        If Me.lvwItems.Columns.IndexOf(Me.colMigrationDate) >= 0 Then
+            Me.lvwItems.Columns.Remove(Me.colMigrationDate)
+            Me.lvwItems.Columns.Remove(Me.colMigrationStatus)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Adds the migration columns only once, guarded by colMigrationDate being absent.
+    ''' </summary>
+    Private Sub ResizeMigrationColumns()
+        If Me.lvwItems.Columns.IndexOf(Me.colMigrationDate) < 0 Then
+            Dim iIndex As Integer = Me.lvwItems.Columns.Add(Me.colMigrationDate)
+            Me.lvwItems.Columns(iIndex).Width = 100
+            iIndex = Me.lvwItems.Columns.Add(Me.colMigrationStatus)
+            Me.lvwItems.Columns(iIndex).Width = 60
+        End If
+    End Sub
+
+    Public ReadOnly Property IsJobDetailVisible() As Boolean
+        Get
+            Return Me.chkShowJobs.Checked
+        End Get
+    End Property
+    Public ReadOnly Property IsMigrationDetailVisible() As Boolean
+        Get
+            Return Me.chkShowMigration.Checked
+        End Get
+    End Property
+
+
+    Public Property Control() As System.Windows.Forms.Control
+        Get
+            Return Me._hostControl
+        End Get
+        Set(ByVal oValue As System.Windows.Forms.Control)
+            Me._hostControl = oValue
+            ' Assigning a host also ensures the job columns exist.
+            Me.ResizeJobColumns()
+        End Set
+    End Property
+
+    Public Sub RefreshListItems(Optional ByVal bClearCheckedItemList As Boolean = False, Optional ByVal oDTScheduledPkgList As DataTable = Nothing, Optional ByVal oPkgGUIDList As ArrayList = Nothing, Optional ByVal oMigratedPkgList As DataTable = Nothing, Optional ByVal bLoadCheckedItems As Boolean = False)
+
+        Dim oListViewItem As ListViewItem = Nothing
+        Dim oSubItem As ListViewItem.ListViewSubItem = Nothing
+        Dim oSubItem1 As ListViewItem.ListViewSubItem = Nothing
+        Dim oSubItem2 As ListViewItem.ListViewSubItem = Nothing
+        Dim oSubItem3 As ListViewItem.ListViewSubItem = Nothing
+        Dim oSubItem4 As ListViewItem.ListViewSubItem = Nothing
+        Dim oSubItem5 As ListViewItem.ListViewSubItem = Nothing
+
+        Try
+            If Me.IsJobDetailVisible Then
+                Me.ShowHideJobDetail(Me.chkShowJobs.Checked, False)
+            Else
+                Me.ShowHideJobDetail(False, False)
+            End If
+
+            If Me.IsMigrationDetailVisible Then
+                Me.ShowHideMigrationDetail(Me.chkShowMigration.Checked, False)
+            Else
+                Me.ShowHideMigrationDetail(False, False)
+            End If
+
+            Me.ShowLocationColumn(Me.SupportMultiLocation)
+
+            ' CheckItemsByPackage resets _isLoading in its own Finally, so when bLoadCheckedItems
+            ' is True the flag is already False before this refresh ends.
+            Me._isLoading = True
+            Me._jobTable = oDTScheduledPkgList
+            Me._pendingItems = oPkgGUIDList
+
+            RaiseEvent LoadingStart()
+
+            Me.lvwItems.BeginUpdate()
+            ' FilteredItems is filled only when search text is present, so with an empty filter it
+            ' stays empty after a refresh.
+            Me.FilteredItems.Clear()
+
+            If bClearCheckedItemList = True Then
+                Me.ClearCheckedItems()
+                Me.txtSelectedPkgGUIDList.Text = ""
+                Me.CheckedItems.Clear()
+            End If
+
+            Me.lvwItems.Items.Clear()
+
+            Dim iItemCount As Integer = Me.Items.Count
+            Dim sPkgGUID As String = ""
+            Dim iStartIndex As Integer
+            Dim iEndIndex As Integer
+
+            ' Both range values at 0 mean the whole list. Otherwise the values are 1-based
+            ' positions, so start 3 and end 5 give indexes 2 to 4. Positions are not clamped to
+            ' Items.Count.
+            If Me.nudRangeStart.Value = 0 And Me.nudRangeEnd.Value = 0 Then
+                iStartIndex = 0
+                iEndIndex = iItemCount - 1
+            Else
+                iStartIndex = CInt(IIf(Me.nudRangeStart.Value > 0, Me.nudRangeStart.Value - 1, 0))
+                iEndIndex = CInt(IIf(Me.nudRangeEnd.Value > 0, Me.nudRangeEnd.Value - 1, 0))
+            End If
+
+
+            For i As Integer = iStartIndex To iEndIndex
+                Dim oInfo As ListItem = Me.Items(i)
+                oListViewItem = Nothing
+
+                Try
+                    ' The GUID list is read by the same index as Items, so it must run parallel to
+                    ' Items. A failed read is only logged and the row is still built.
+                    If Me._pendingItems IsNot Nothing AndAlso Me._pendingItems.Count > 0 Then
+                        sPkgGUID = CStr(Me._pendingItems(i))
+                    End If
+                Catch oEx As Exception
+                    Debug.Print(CStr(ResourceLookup.StringTable.ReadEntry301()) & iItemCount & CStr(ResourceLookup.StringTable.ReadEntry302()) & oEx.Message)
+                End Try
+
+                Dim bInFilteredPackages As Boolean = False
+                Dim bInScheduledPackages As Boolean = False
+                ' Case-insensitive substring match on the display name.
+                If Not String.IsNullOrEmpty(Me.SearchFilter) AndAlso oInfo.DisplayName.ToUpper().IndexOf(Me.SearchFilter.ToUpper()) >= 0 Then
+                    Me.FilteredItems.Add(oInfo)
+                    oListViewItem = New ListViewItem
+                    ' SubItems(0) holds the item's own text, so the display name is always
+                    ' SubItems(1). Later matching in this method and in CheckItemsByPackage relies
+                    ' on that.
+                    oSubItem = oListViewItem.SubItems.Add(oInfo.DisplayName)
+                    If Me.SupportMultiLocation Then
+                        oSubItem1 = oListViewItem.SubItems.Add(oInfo.ConnectionInfo.DataSource)
+                    End If
+                    oListViewItem.Tag = oInfo.GUID
+                    bInFilteredPackages = True
+                ElseIf String.IsNullOrEmpty(Me.SearchFilter) Then
+                    oListViewItem = New ListViewItem
+                    oSubItem = oListViewItem.SubItems.Add(oInfo.DisplayName)
+                    If Me.SupportMultiLocation Then
+                        oSubItem1 = oListViewItem.SubItems.Add(oInfo.ConnectionInfo.DataSource)
+                    End If
+                    oListViewItem.Tag = oInfo.GUID
+                    bInFilteredPackages = True
+                End If
+
+
+                ' Four blank job cells are reserved here and filled after the row is added. The
+                ' row exists in the list while its job text is still empty.
+                If Me.chkShowJobs.Checked AndAlso oListViewItem IsNot Nothing Then
+                    bInScheduledPackages = True
+                    oSubItem2 = oListViewItem.SubItems.Add("")
+                    oSubItem3 = oListViewItem.SubItems.Add("")
+                    oSubItem4 = oListViewItem.SubItems.Add("")
+                    oSubItem5 = oListViewItem.SubItems.Add("")
+                End If
+
+                If bInFilteredPackages = True Then
+                    Me.lvwItems.Items.Add(oListViewItem)
+                End If
+
+                If bInScheduledPackages = True Then
+                    Dim sSeparator As String = CStr(ResourceLookup.StringTable.ReadEntry303())
+                    If oDTScheduledPkgList IsNot Nothing Then
+                        ' Starting with a separator wraps every collected name as S name S, so the
+                        ' IndexOf test below matches whole job names only, not substrings.
+                        Dim sJobNames As String = sSeparator
+                        Dim sNextRunTimes As String = ""
+                        Dim sNextRunDates As String = ""
+                        Dim sNextRunTypes As String = ""
+                        For Each oDataRow As DataRow In oDTScheduledPkgList.Rows
+                            Try
+                                Dim sItemText As String = oListViewItem.SubItems(1).Text.ToUpper()
+                                Dim sRowPackageName As String = oDataRow.Item(CStr(ResourceLookup.StringTable.ReadEntry304())).ToString().ToUpper()
+                                ' The same characters are removed from both GUIDs so that
+                                ' differently formatted GUIDs compare equal.
+                                Dim sItemGUID As String = sPkgGUID.ToUpper().Replace(CStr(ResourceLookup.StringTable.ReadEntry68()), "").Replace(CStr(ResourceLookup.StringTable.ReadEntry305()), "").Replace(CStr(ResourceLookup.StringTable.ReadEntry306()), "")
+                                Dim sRowPackageGUID As String = oDataRow.Item(CStr(ResourceLookup.StringTable.ReadEntry307())).ToString().ToUpper().Replace(CStr(ResourceLookup.StringTable.ReadEntry68()), "").Replace(CStr(ResourceLookup.StringTable.ReadEntry305()), "").Replace(CStr(ResourceLookup.StringTable.ReadEntry306()), "")
+
+                                ' A job row matches by display name or by GUID, ignoring case and
+                                ' surrounding spaces. The GUID test applies only when the row's
+                                ' normalised GUID is not empty.
+                                If oListViewItem IsNot Nothing AndAlso (sItemText.ToUpper().Trim() = sRowPackageName.ToUpper().Trim() Or (sRowPackageGUID <> "" AndAlso sItemGUID.ToUpper().Trim() = sRowPackageGUID.ToUpper().Trim())) Then
+                                    ' A repeated job name skips the whole row, which keeps the
+                                    ' four lists aligned entry for entry.
+                                    If sJobNames.IndexOf(sSeparator & Convert.ToString(oDataRow.Item(CStr(ResourceLookup.StringTable.ReadEntry308()))) & sSeparator) < 0 Then
+                                        sNextRunDates = sNextRunDates & Me.FormatDisplayDate(Convert.ToString(oDataRow.Item(CStr(ResourceLookup.StringTable.ReadEntry309()))), "") & sSeparator
+                                        sJobNames = sJobNames & Convert.ToString(oDataRow.Item(CStr(ResourceLookup.StringTable.ReadEntry308()))) & sSeparator
+                                        sNextRunTimes = sNextRunTimes & Convert.ToString(oDataRow.Item(CStr(ResourceLookup.StringTable.ReadEntry310()))) & sSeparator
+                                        sNextRunTypes = sNextRunTypes & Convert.ToString(oDataRow.Item(CStr(ResourceLookup.StringTable.ReadEntry311()))) & sSeparator
+                                    End If
+                                End If
+                            Catch oEx As Exception
+                                Debug.Print(CStr(ResourceLookup.StringTable.ReadEntry312()) & iItemCount & CStr(ResourceLookup.StringTable.ReadEntry302()) & oEx.Message)
+                            End Try
+                        Next
+                        ' Dates, times and types have only a trailing separator, so TrimEnd is
+                        ' enough. Job names also have the leading one, hence Trim. Each remaining
+                        ' separator is then padded on both sides.
+                        oSubItem2.Text = sNextRunDates.TrimEnd(sSeparator.ToCharArray()).Replace(sSeparator, CStr(ResourceLookup.StringTable.ReadEntry66()) & sSeparator & CStr(ResourceLookup.StringTable.ReadEntry66()))
+                        oSubItem3.Text = sJobNames.Trim(sSeparator.ToCharArray()).Replace(sSeparator, CStr(ResourceLookup.StringTable.ReadEntry66()) & sSeparator & CStr(ResourceLookup.StringTable.ReadEntry66()))
+                        oSubItem4.Text = sNextRunTimes.TrimEnd(sSeparator.ToCharArray()).Replace(sSeparator, CStr(ResourceLookup.StringTable.ReadEntry66()) & sSeparator & CStr(ResourceLookup.StringTable.ReadEntry66()))
+                        oSubItem5.Text = sNextRunTypes.TrimEnd(sSeparator.ToCharArray()).Replace(sSeparator, CStr(ResourceLookup.StringTable.ReadEntry66()) & sSeparator & CStr(ResourceLookup.StringTable.ReadEntry66()))
+                    End If
+                End If
+
+                ' Progress is reported by index, not by rows added: at 0, 50, 100 and so on.
+                If i Mod 50 = 0 Then
+                    RaiseEvent Information(CStr(ResourceLookup.StringTable.ReadEntry313()) & i & CStr(ResourceLookup.StringTable.ReadEntry314()) & iItemCount & CStr(ResourceLookup.StringTable.ReadEntry315()))
+                End If
+            Next
+
+
+            If bLoadCheckedItems Then
+                Me.CheckItemsByPackage()
+            End If
+            Me.UpdateItemCount()
+
+        Catch ex As Exception
+            Debug.WriteLine(ex.Message)
+        Finally
+            Me.lvwItems.EndUpdate()
+            Me._isLoading = False
+
+            RaiseEvent LoadingFinish()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' sDateValue must be at least 8 characters. Characters 0-3 are the year, 4-5 the month and 6-7
+    ''' the day. The result holds only month, day and year in that order.
+    ''' </summary>
+    Private Function FormatDisplayDate(ByVal sDateValue As String, ByVal sTimeValue As String) As String
+
+        If Not String.IsNullOrEmpty(sDateValue) AndAlso sDateValue <> CStr(ResourceLookup.StringTable.ReadEntry274()) Then
+            Dim sYear As String = sDateValue.Substring(0, 4)
+            Dim sMonth As String = sDateValue.Substring(4, 2)
+            Dim sDay As String = sDateValue.Substring(6, 2)
+
+            Dim sTime As String
+            Dim sHour As String
+            Dim sMinute As String
+            Dim sSecond As String
+            If sTimeValue = "" Or sTimeValue = CStr(ResourceLookup.StringTable.ReadEntry274()) Then
+                sTime = CStr(ResourceLookup.StringTable.ReadEntry299())
+            Else
+                sHour = sTimeValue.Substring(0, 2)
+                sMinute = sTimeValue.Substring(2, 2)
+                sSecond = sTimeValue.Substring(4, 2)
+            End If
+
+            Return sMonth & CStr(ResourceLookup.StringTable.ReadEntry300()) & sDay & CStr(ResourceLookup.StringTable.ReadEntry300()) & sYear
+        Else
+            Return ""
+        End If
+    End Function
+    Public ReadOnly Property Items() As ListItemCollection
+        Get
+            Return Me._items
+        End Get
+    End Property
+
+    Public ReadOnly Property SelectedPackages() As ArrayList
+        Get
+            Dim oListItemCollection As New ArrayList
+            For Each oSelectedItem As ListItem In Me._checkedItems
+                oListItemCollection.Add(oSelectedItem.GUID)
+            Next
+            Return oListItemCollection
+        End Get
+    End Property
+    Public ReadOnly Property CheckedItems() As ListItemCollection
+        Get
+            Return Me._checkedItems
+        End Get
+    End Property
+
+    Public ReadOnly Property FilteredItems() As ListItemCollection
+        Get
+            Return Me._filteredItems
+        End Get
+    End Property
+    Public Property SearchFilter() As String
+        Get
+            Return Me.txtSearch.Text
+        End Get
+        Set(ByVal Value As String)
+            Me.txtSearch.Text = Value
+        End Set
+    End Property
+
+    Public Sub ApplyFilter()
+        ' This refresh does not reapply checks, so they are restored here, and the counts are
+        ' updated again afterwards.
+        Me.RefreshListItems(False, Nothing, Nothing, Nothing, False)
+        Me.CheckItemsByPackage()
+        Me.UpdateItemCount()
+    End Sub
+
+    Public Sub ClearFilter()
+        Me.txtSearch.Text = ""
+        Me.nudRangeStart.Value = 0
+        Me.nudRangeEnd.Value = 0
+        Me.ApplyFilter()
+    End Sub
+
+    Private Sub UpdateItemCount()
+        Dim iCount As Integer
+        ' Shows visible rows against all items, regardless of filter.
+        Me.lblFilterResults.Text = Me.lvwItems.Items.Count & CStr(ResourceLookup.StringTable.ReadEntry298()) & Me._items.Count
+        Me.OnFilterChanged()
+
+        ' Only the search text, not the range, switches to counting checked rows that are visible.
+        ' Otherwise every checked item counts.
+        If Not String.IsNullOrEmpty(Me.txtSearch.Text) Then
+            For Each oItem As ListViewItem In Me.lvwItems.CheckedItems
+                iCount += 1
+            Next
+        Else
+            iCount = Me._checkedItems.Count
+        End If
+        Me.lblCheckedResults.Text = iCount & CStr(ResourceLookup.StringTable.ReadEntry298()) & Me._checkedItems.Count
+    End Sub
+
+    Private Sub HandleSearchKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+        Try
+            If e.KeyCode = Keys.Return Then Me.ApplyFilter()
+        Catch ex As Exception
+            Debug.WriteLine(ex.Message)
+        End Try
+    End Sub
+
+    Public Sub OnFilterChanged()
+        ' The buttons stay disabled only when there is no text and both range values are 0.
+        If String.IsNullOrEmpty(Me.txtSearch.Text) AndAlso Me.nudRangeStart.Value = 0 AndAlso Me.nudRangeEnd.Value = 0 Then
+            Me.btnClearFilter.Enabled = False
+            Me.btnCheckFiltered.Enabled = False
+        Else
+            Me.btnClearFilter.Enabled = True
+            Me.btnCheckFiltered.Enabled = True
+        End If
+    End Sub
+
+    Private Sub HandleFilterLoad(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            Me.OnFilterChanged()
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, ResourceLookup.StringTable.ReadEntry198())
+        End Try
+    End Sub
+
+    Private Sub CheckItemsByPackage()
+        Try
+            Me._isLoading = True
+            Me.lvwItems.BeginUpdate()
+            ' The checked list is rebuilt from scratch on each call.
+            Me.lstCheckedItems.Items.Clear()
+
+            For Each oProj As ListItem In Me._checkedItems
+                For Each oView As ListViewItem In Me.lvwItems.Items
+                    ' Rows are matched by display name ignoring case, so every visible row sharing
+                    ' a checked name is checked and listed.
+                    If oView.SubItems(1).Text.ToUpper() = oProj.DisplayName.ToUpper() Then
+                        oView.Checked = True
+                        oView.BackColor = Me.SelectedItemColor
+                        Me.lstCheckedItems.Items.Add(oView.SubItems(1).Text)
+                    End If
+                Next
+            Next
+        Catch ex As Exception
+            Throw ex
+        Finally
+            Me.lvwItems.EndUpdate()
+            Me._isLoading = False
+        End Try
+    End Sub
+End Class

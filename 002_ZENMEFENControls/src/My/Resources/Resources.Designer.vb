@@ -1,0 +1,81 @@
+Namespace My.Resources
+    <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "4.0.0.0"), _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(), _
+     Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module Resources
+
+        Private resourceMan As Global.System.Resources.ResourceManager
+
+        Private resourceCulture As Global.System.Globalization.CultureInfo
+
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)> _
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("c.Resources", GetType(Resources).Assembly)
+                    resourceMan = temp
+                End If
+                Return resourceMan
+            End Get
+        End Property
+
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)> _
+        Friend Property Culture() As Global.System.Globalization.CultureInfo
+            Get
+                Return resourceCulture
+            End Get
+            Set(ByVal value As Global.System.Globalization.CultureInfo)
+                resourceCulture = value
+            End Set
+        End Property
+
+        Friend ReadOnly Property LvwColumnSorterAlreadyAttached() As String
+            Get
+                Return ResourceManager.GetString("LvwColumnSorterAlreadyAttached", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property WizardCancelButtonText() As String
+            Get
+                Return ResourceManager.GetString("WizardCancelButtonText", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property WizardFinishButtonText() As String
+            Get
+                Return ResourceManager.GetString("WizardFinishButtonText", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property WizardHeaderText() As String
+            Get
+                Return ResourceManager.GetString("WizardHeaderText", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property WizardNextButtonText() As String
+            Get
+                Return ResourceManager.GetString("WizardNextButtonText", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property WizardPanelCollectionNeedsDockedPanel() As String
+            Get
+                Return ResourceManager.GetString("WizardPanelCollectionNeedsDockedPanel", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property WizardPrevButtonText() As String
+            Get
+                Return ResourceManager.GetString("WizardPrevButtonText", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property WizardSubHeaderText() As String
+            Get
+                Return ResourceManager.GetString("WizardSubHeaderText", resourceCulture)
+            End Get
+        End Property
+    End Module
+End Namespace
