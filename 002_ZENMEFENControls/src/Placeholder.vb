@@ -1,0 +1,1 @@
+' The control library ZENMEFEN.Controls; its classes are brought into the build by their issue.
