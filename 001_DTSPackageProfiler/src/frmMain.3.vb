@@ -17,16 +17,6 @@ Imports App.Resources
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region " Controls "
-
-    Friend WithEvents ProfileStatusLabel As System.Windows.Forms.Label
-    Friend WithEvents ReportTitleLabel As System.Windows.Forms.Label
-    Friend WithEvents ProfilerReportViewer As Microsoft.Reporting.WinForms.ReportViewer
-    Friend WithEvents CurrencyCaptionLabel As System.Windows.Forms.Label
-    Friend WithEvents CurrencyComboBox As System.Windows.Forms.ComboBox
-
-#End Region
-
 #Region " Private Members "
 
     Private WithEvents oEngine As IMigrationEngine
@@ -34,13 +24,29 @@ Partial Public Class frmMain
 
     Private WithEvents oUpdater As AppUpdater
 
+    'free edition: nag screen on close, no more than 10 packages per profile
+    Private ReadOnly bIsFreeVersion As Boolean = True
+    Private ReadOnly mblnLimitSelection As Boolean = True
+
+    'key of the encrypted location list in the settings
+    Private ReadOnly sEncryptionKey As String = "DTSPackageProfiler"
+
+    'package GUIDs of the server locations, in the order of the package list
+    Private m_sqlwrapper As New ArrayList
+
+    'update location (appSetting UpdateLocation)
+    Private _serverName As String = System.Configuration.ConfigurationManager.AppSettings("UpdateLocation")
+    Private _databaseName As String = ""
+
+    Private Property AdvancedMode As Boolean
+
 #End Region
 
 #Region " Public Properties "
 
     Public Property CurrancySymbol() As String
         Get
-            Dim sText As String = Me.CurrencyComboBox.Text
+            Dim sText As String = Me.cboAuditFilter.Text
             If sText.IndexOf(CStr(StringTable.DecodeText141())) > 0 Then
                 Dim sSymbol As String = sText.Substring(0, sText.IndexOf(CStr(StringTable.DecodeText141())))
                 Return sSymbol.Trim(New Char() {"("c}).Trim()
@@ -61,14 +67,14 @@ Partial Public Class frmMain
                 sValue = value.Trim()
             End If
 
-            For iIndex As Integer = 0 To Me.CurrencyComboBox.Items.Count - 1
-                If CStr(Me.CurrencyComboBox.Items(iIndex)).StartsWith(sValue) Then
-                    Me.CurrencyComboBox.SelectedIndex = iIndex
+            For iIndex As Integer = 0 To Me.cboAuditFilter.Items.Count - 1
+                If CStr(Me.cboAuditFilter.Items(iIndex)).StartsWith(sValue) Then
+                    Me.cboAuditFilter.SelectedIndex = iIndex
                     Return
                 End If
             Next
 
-            Me.CurrencyComboBox.Text = sValue
+            Me.cboAuditFilter.Text = sValue
             Me.RefreshReportHeader(Nothing, Nothing)
         End Set
     End Property
@@ -82,7 +88,7 @@ Partial Public Class frmMain
     End Sub
 
     Public Sub SaveCurrancy()
-        My.Settings.Currancy = Me.CurrencyComboBox.Text
+        My.Settings.Currancy = Me.cboAuditFilter.Text
     End Sub
 
     Public Sub LoadApplicationSettings()
@@ -111,6 +117,25 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    Public Sub SaveApplicationSettings()
+        Dim oConnection As ConnectionInfo
+        Dim sSeparator As String
+        Dim sEntries As String = ""
+
+        Try
+            sSeparator = CStr(StringTable.DecodeText140())
+            For Each oItem As ListViewItem In Me.lv.Items
+                oConnection = CType(oItem.Tag, ConnectionInfo)
+                sEntries &= String.Join(sSeparator, New String() {CStr(oConnection.IsFileConnection), oConnection.DataSource, oConnection.UserName, oConnection.Password, CStr(oConnection.UseWindowsAuthentication)}) & CStr(StringTable.DecodeText087())
+            Next
+
+            My.Settings.SelectedLocations = Me.EncryptText(sEntries, Me.sEncryptionKey)
+            My.Settings.Save()
+        Catch ex As Exception
+            Me.LogEvent(ex.Message, True, True)
+        End Try
+    End Sub
+
 #End Region
 
 #Region " Private Methods "
@@ -130,7 +155,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub OnFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub OnFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
             Me.SaveCurrancy()
 
@@ -146,7 +171,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub OnKeyDownCancel(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnKeyDownCancel(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Try
             Select Case e.KeyCode
                 Case Keys.Cancel, Keys.Escape
@@ -156,9 +181,9 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.SetStatus(CStr(StringTable.DecodeText144()), False, True)
+            Me.LogEvent(CStr(StringTable.DecodeText144()), False, True)
 
             Try
                 My.Application.ChangeCulture(CStr(StringTable.DecodeText145()))
@@ -176,9 +201,9 @@ Partial Public Class frmMain
             Me._isCancelled = True
             Me._isLoading = True
 
-            Me.SetStatus(CStr(StringTable.DecodeText146()), False, True)
+            Me.LogEvent(CStr(StringTable.DecodeText146()), False, True)
 
-            Me.CheckForUpdates(False)
+            Me.UpdateProgressBar(False)
             If Me.oUpdater.InstallingUpdates Then
                 Return
             End If
@@ -197,16 +222,16 @@ Partial Public Class frmMain
 
             Me.Text = CStr(StringTable.DecodeText143()) & Me.BuildConnectionString(True)
 
-            Me.wizProfile.WizardPanels.Add(Me.pnlWizardStep1)
-            Me.wizProfile.WizardPanels.Add(Me.pnlWizardStep2)
-            Me.wizProfile.WizardPanels.Add(Me.pnlWizardStep3)
-            Me.wizProfile.WizardPanels.Add(Me.pnlWizardStep4)
+            Me.panelWizard.WizardPanels.Add(Me.panelHistory)
+            Me.panelWizard.WizardPanels.Add(Me.panelSelectTask)
+            Me.panelWizard.WizardPanels.Add(Me.panelCreateOrAnalyze)
+            Me.panelWizard.WizardPanels.Add(Me.panelSelectSnapshot)
 
-            Me.SetupWizardPanels()
+            Me.LayoutPanels()
 
             If Not My.Settings.WinAuth Then
-                Me.pnlWizardHeader.BackColor = Color.White
-                Me.pnlWizardFooter.BackColor = Color.White
+                Me.panelTop.BackColor = Color.White
+                Me.panelWizard.BackColor = Color.White
             End If
 
             Me._wizardMode = enumWizardMode.MODE_PROFILE
@@ -216,12 +241,15 @@ Partial Public Class frmMain
             Me.ShowStatusMessage("")
 
             Me.oProfiler = New PackageProfiler()
+            Me.oUpdater = New AppUpdater()
 
             Me.LoadApplicationSettings()
 
-            Me.FillSuggestions(Me.acServerList, My.Settings.AutoCompleteServerList)
+            Me.FillSuggestions(Me._autoCompleteStrings, My.Settings.AutoCompleteServerList)
 
             Me.ApplySettings()
+
+            Me.LoadSettings("")
 
         Catch ex As Exception
             Throw ex
@@ -251,7 +279,7 @@ Partial Public Class frmMain
             Next
             Return sEncryptedText
         Catch ex As Exception
-            Me.SetStatus(ex.Message, True, True)
+            Me.LogEvent(ex.Message, True, True)
             Return ex.Message
         End Try
 
@@ -277,7 +305,7 @@ Partial Public Class frmMain
             sDecryptedText = oUTF8.GetString(byTextOut)
             Return sDecryptedText
         Catch ex As Exception
-            Me.SetStatus(ex.Message, True, True)
+            Me.LogEvent(ex.Message, True, True)
             Return ex.Message
         End Try
     End Function
@@ -325,7 +353,7 @@ Partial Public Class frmMain
             oEncoding = System.Text.Encoding.UTF8
             Return oEncoding.GetString(oMemoryStream.ToArray())
         Catch ex As Exception
-            Me.SetStatus(ex.Message, True, True)
+            Me.LogEvent(ex.Message, True, True)
             Return ex.Message
         End Try
     End Function
@@ -349,7 +377,7 @@ Partial Public Class frmMain
 
             Return Convert.ToBase64String(oMemoryStream.ToArray())
         Catch ex As Exception
-            Me.SetStatus(ex.Message, True, True)
+            Me.LogEvent(ex.Message, True, True)
             Return ex.Message
         End Try
     End Function
@@ -406,9 +434,9 @@ Partial Public Class frmMain
 
     Private Sub ApplySettings()
         Try
-            Me.SetupAutoComplete(Me.acServerList, Me.txtServerName)
+            Me.SetupAutoComplete(Me._autoCompleteStrings, Me.txtProfilerCommand)
         Catch ex As Exception
-            Me.SetStatus(ex.Message, True, True)
+            Me.LogEvent(ex.Message, True, True)
         End Try
     End Sub
 
@@ -420,7 +448,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ShowNotice(ByVal sEntry As String)
-        Dim sList As String = Me.JoinSuggestions(Me.acServerList, My.Settings.AutoCompleteServerList, sEntry, 100)
+        Dim sList As String = Me.JoinSuggestions(Me._autoCompleteStrings, My.Settings.AutoCompleteServerList, sEntry, 100)
         If Not String.IsNullOrEmpty(sList) Then
             My.Settings.AutoCompleteServerList = sList
             My.Settings.Save()

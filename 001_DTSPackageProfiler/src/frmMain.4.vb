@@ -14,20 +14,20 @@ Partial Public Class frmMain
 
 		Try
 
-			iTop = Me.pnlTitle.Top + Me.pnlTitle.Height
-			For Each w As WizardPanel In Me.wizMain.WizardPanels
+			iTop = Me.panelTop.Top + Me.panelTop.Height
+			For Each w As WizardPanel In Me.panelWizard.WizardPanels
 
-				w.Parent = Me.pnlWizardArea
+				w.Parent = Me
 
-				' Title panels start below pnlTitle and end at the button panel. Other panels fill
+				' Title panels start below panelTop and end at the button panel. Other panels fill
 				' from the top down to the button panel.
 				If w.Style = enumWizardPanelType.STYLE_TITLE Then
 					'title panel (wizard step panel)
 					w.Location = New Point(0, iTop)
-					w.Size = New Size(Me.Width, Me.pnlButtons.Top - iTop)
+					w.Size = New Size(Me.Width, Me.panelWizard.Top - iTop)
 				Else
 					w.Location = New Point(0, 0)
-					w.Size = New Size(Me.Width, Me.pnlButtons.Top)
+					w.Size = New Size(Me.Width, Me.panelWizard.Top)
 				End If
 
 				w.Anchor = (System.Windows.Forms.AnchorStyles.Top Or _
@@ -53,10 +53,10 @@ Partial Public Class frmMain
 				' Restoring from FromSqlSelected leaves exactly one of the two options checked.
 				' The inner Try lets the header text still update if this fails.
 				If iWizStep = 0 Then
-					If Not Me.optUseFile.Checked And Not Me.optUseServer.Checked Then
+					If Not Me.rbFileSource.Checked And Not Me.rbOutputFile.Checked Then
 						'might not have been set
-						Me.optUseServer.Checked = My.Settings.FromSqlSelected
-						Me.optUseFile.Checked = Not My.Settings.FromSqlSelected
+						Me.rbOutputFile.Checked = My.Settings.SqlSelected
+						Me.rbFileSource.Checked = Not My.Settings.SqlSelected
 					End If
 				End If
 
@@ -69,14 +69,14 @@ Partial Public Class frmMain
 			If iWizStep = 1 Then
 				' On step 1, Next is available only while at least one package is checked,
 				' matching OnConnectionChecked.
-				Me.wpSelectPackages.HasNextButton = (Me.liSearchResults.CheckedItems.Count > 0)
+				Me.panelSelectTask.HasNextButton = (Me.lstItems.CheckedItems.Count > 0)
 				Me.ResetPageIndex(-1)
 			End If
 
 			' iWizStep indexes WizardPanels directly; an out-of-range step throws and is shown as
 			' a critical message.
-			Me.lblHeader.Text = Me.wizMain.WizardPanels(iWizStep).HeaderText
-			Me.lblSubHeader.Text = Me.wizMain.WizardPanels(iWizStep).SubHeaderText
+			Me.lblStep2.Text = Me.panelWizard.WizardPanels(iWizStep).HeaderText
+			Me.lblStep1.Text = Me.panelWizard.WizardPanels(iWizStep).SubHeaderText
 
 		Catch ex As System.Exception
 
@@ -86,14 +86,14 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub OnBrowseClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub OnBrowseClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseFile.Click
 		'browse for folder
 
 		Try
 			' The dialog is preselected only with a folder that exists.
-			If IO.Directory.Exists(Me.txtOutputFolder.Text) Then Me.dlgFolder.SelectedPath = Me.txtOutputFolder.Text
+			If IO.Directory.Exists(Me.txtAuditCommand.Text) Then Me.folderBrowserDialog.SelectedPath = Me.txtAuditCommand.Text
 
-			If Me.dlgFolder.ShowDialog() = System.Windows.Forms.DialogResult.OK Then Me.txtOutputFolder.Text = Me.dlgFolder.SelectedPath
+			If Me.folderBrowserDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then Me.txtAuditCommand.Text = Me.folderBrowserDialog.SelectedPath
 
 		Catch ex As System.Exception
 
@@ -103,7 +103,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub InitializeWizard()
+	Private Sub InitializeWizard() Handles panelWizard.CancelClick
 
 		Try
 			Me.Close()
@@ -116,7 +116,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub ResetWizard()
+	Private Sub ResetWizard() Handles panelWizard.FinishClick
 
 		Try
 			Me.Close()
@@ -133,7 +133,7 @@ Partial Public Class frmMain
 		'go to first wizard panel
 
 		Try
-			Me.wizMain.SelectedPanelIndex = 0
+			Me.panelWizard.SelectedPanelIndex = 0
 
 		Catch ex As System.Exception
 
@@ -163,36 +163,36 @@ Partial Public Class frmMain
 			' retrieval fails below.
 			My.Settings.Save()
 
-			' Entries in lvCustomConnections take precedence. When there are any, the form fields
+			' Entries in lv take precedence. When there are any, the form fields
 			' and the output folder check are skipped entirely.
-			If Not (Me.lvCustomConnections.Items.Count > 0) Then
+			If Not (Me.lv.Items.Count > 0) Then
 
-				If Not IO.Directory.Exists(Me.txtOutputFolder.Text) Then
-					MsgBox(CStr(StringTable.DecodeText125()) & Me.txtOutputFolder.Text & CStr(StringTable.DecodeText126()), MsgBoxStyle.Critical)
+				If Not IO.Directory.Exists(Me.txtAuditCommand.Text) Then
+					MsgBox(CStr(StringTable.DecodeText125()) & Me.txtAuditCommand.Text & CStr(StringTable.DecodeText126()), MsgBoxStyle.Critical)
 					Return False
 				End If
 
-				If Me.optUseFile.Checked Then
+				If Me.rbFileSource.Checked Then
 					'file connection
-					Me.wizMain.ShowProcessPanel(False, 0, CStr(StringTable.DecodeText127()) & Me.txtFolderPath.Text & CStr(StringTable.DecodeText128()))
+					Me.panelWizard.ShowProcessPanel(False, 0, CStr(StringTable.DecodeText127()) & Me.txtAuditCommand.Text & CStr(StringTable.DecodeText128()))
 
 					custom_connection.IsFileConnection = True
-					custom_connection.DataSource = Me.txtFolderPath.Text
+					custom_connection.DataSource = Me.txtAuditCommand.Text
 
 				Else
 					'server connection
-					If Trim(Me.txtServerName.Text) = "" Then
+					If Trim(Me.txtProfilerCommand.Text) = "" Then
 						MsgBox(StringTable.DecodeText129(), MsgBoxStyle.Critical)
 						Return False
 					End If
 
-					Me.wizMain.ShowProcessPanel(False, 0, CStr(StringTable.DecodeText127()) & Me.txtServerName.Text & CStr(StringTable.DecodeText128()))
+					Me.panelWizard.ShowProcessPanel(False, 0, CStr(StringTable.DecodeText127()) & Me.txtProfilerCommand.Text & CStr(StringTable.DecodeText128()))
 
 					custom_connection.IsFileConnection = False
-					custom_connection.DataSource = Me.txtServerName.Text
-					custom_connection.UserName = Me.txtLoginName.Text
-					custom_connection.Password = Me.txtPassword.Text
-					custom_connection.UseWindowsAuthentication = Me.chkUseWindowsAuthNew.Checked
+					custom_connection.DataSource = Me.txtProfilerCommand.Text
+					custom_connection.UserName = Me.txtLogFile.Text
+					custom_connection.Password = Me.txtOutputCommand.Text
+					custom_connection.UseWindowsAuthentication = Me.cbLogToFile.Checked
 
 				End If
 
@@ -200,7 +200,7 @@ Partial Public Class frmMain
 
 			Else
 				' grab from listview
-				For Each pr As System.Windows.Forms.ListViewItem In Me.lvCustomConnections.Items
+				For Each pr As System.Windows.Forms.ListViewItem In Me.lv.Items
 					custom_connections.Add(CType(pr.Tag, ConnectionInfo))
 				Next pr
 
@@ -226,21 +226,21 @@ Partial Public Class frmMain
 			' If any connection is a file connection, the job detail control is initialized;
 			' otherwise it is only toggled.
 			If bInvokeCombosDownstream Then
-				Me.ucJobDetail.Initialize(False, True)
+				Me.lstItems.ShowHideJobDetail(False, True)
 			Else
-				Me.ucJobDetail.Toggle(False, True)
+				Me.lstItems.ShowHideMigrationDetail(False, True)
 			End If
 
 			For Each custom_connection In custom_connections
 
 				ix += 1
-				Me.wizMain.ShowProcessPanel(False, 0, CStr(StringTable.DecodeText127()) & custom_connection.DataSource & CStr(StringTable.DecodeText128()))
+				Me.panelWizard.ShowProcessPanel(False, 0, CStr(StringTable.DecodeText127()) & custom_connection.DataSource & CStr(StringTable.DecodeText128()))
 
 				If custom_connection.IsFileConnection Then
 
 					' Only the first connection (ix = 1) passes True for this flag; every later
 					' one passes False.
-					Me.liSearchResults.SearchItems.AddFromFile(custom_connection.DataSource, CStr(StringTable.DecodeText130()), False, _
+					Me.lstItems.SearchItems.AddFromFile(custom_connection.DataSource, CStr(StringTable.DecodeText130()), False, _
 						CBool(IIf(ix > 1, False, True)), True, CStr(StringTable.DecodeText131()), True, Nothing, False, custom_connection)
 
 				Else
@@ -249,12 +249,12 @@ Partial Public Class frmMain
 					' custom_connection, and only while pnlJobDetail is visible. With several
 					' server connections, each pass overwrites dtPackages, so only the last load
 					' is kept. Otherwise dtPackages stays Nothing.
-					If Me.pnlJobDetail.Visible Then
-						Dim ci As New ConnectionInfo(Me.txtServerName.Text, Me.txtLoginName.Text, Me.txtPassword.Text, Me.chkUseWindowsAuthNew.Checked, "")
+					If Me.lstItems.IsJobDetailVisible Then
+						Dim ci As New ConnectionInfo(Me.txtProfilerCommand.Text, Me.txtLogFile.Text, Me.txtOutputCommand.Text, Me.cbLogToFile.Checked, "")
 						dtPackages = CType(ci.LoadLastExecutedPackageList(), System.Data.DataTable)
 					End If
 
-					Me.liSearchResults.SearchItems.AddFromServer(CBool(IIf(ix > 1, False, True)), custom_connection, True, Me.m_sqlwrapper)
+					Me.lstItems.SearchItems.AddFromServer(CBool(IIf(ix > 1, False, True)), custom_connection, True, Me.m_sqlwrapper)
 
 				End If
 
@@ -263,16 +263,16 @@ Partial Public Class frmMain
 			' For example, two listview connections give ix = 2 and turn multi-location on; a
 			' single form connection leaves it off.
 			If ix > 1 Then
-				Me.liSearchResults.SupportMultiLocation = True
+				Me.lstItems.SupportMultiLocation = True
 			Else
-				Me.liSearchResults.SupportMultiLocation = False
+				Me.lstItems.SupportMultiLocation = False
 			End If
 
 			' The wrapper is passed only when no connection is a file connection.
 			If bInvokeCombosDownstream Then
-				Me.ucPackages.RefreshListItems(True, dtPackages, Nothing, Nothing, False)
+				Me.lstItems.RefreshListItems(True, dtPackages, Nothing, Nothing, False)
 			Else
-				Me.ucPackages.RefreshListItems(True, dtPackages, Me.m_sqlwrapper, Nothing, False)
+				Me.lstItems.RefreshListItems(True, dtPackages, Me.m_sqlwrapper, Nothing, False)
 			End If
 
 			' Earlier selections are re-checked here, which must happen after every source has
@@ -283,49 +283,49 @@ Partial Public Class frmMain
 
 		Catch ex As System.Exception
 
-			Me.DisplayStatus(CStr(StringTable.DecodeText132()) & custom_connection.DataSource & CStr(StringTable.DecodeText133()) & ex.Message, True, "")
+			Me.ShowErrorMessage(CStr(StringTable.DecodeText132()) & custom_connection.DataSource & CStr(StringTable.DecodeText133()) & ex.Message, True, "")
 			Return False
 
 		Finally
 
 			' This runs on every exit, including the validation returns, so the process panel
 			' never stays up.
-			Me.wizMain.ProcessPanelHidden = True
+			Me.panelWizard.ProcessPanelHidden = True
 
 		End Try
 
 	End Function
 
-	Private Sub ShowDataTable(ByVal dt As System.Data.DataTable)
+	Private Sub ShowDataTable(ByVal dt As System.Data.DataTable) Handles lstItems.RequestMigrationDetail
 		'retrieve datatable into listview
 
 		Try
 
-			Me.ucPackages.RefreshListItems(False, Nothing, Me.m_sqlwrapper, dt, True)
+			Me.lstItems.RefreshListItems(False, Nothing, Me.m_sqlwrapper, dt, True)
 
 		Catch ex As System.Exception
 
-			Me.DisplayStatus(ex.Message, True, "")
+			Me.ShowErrorMessage(ex.Message, True, "")
 
 		End Try
 
 	End Sub
 
-	Private Sub LoadConnectionTable(ByVal dt As System.Data.DataTable)
+	Private Sub LoadConnectionTable(ByVal dt As System.Data.DataTable) Handles lstItems.RequestJobDetail
 		'retrieve last executed packages of the entered connection into listview
 
 		Try
 
-			Dim o As New ConnectionInfo(Me.txtServerName.Text, Me.txtLoginName.Text, Me.txtPassword.Text, Me.chkUseWindowsAuthNew.Checked, "")
+			Dim o As New ConnectionInfo(Me.txtProfilerCommand.Text, Me.txtLogFile.Text, Me.txtOutputCommand.Text, Me.cbLogToFile.Checked, "")
 
 			' Whatever table was passed in is replaced by the freshly loaded list.
 			dt = CType(o.LoadLastExecutedPackageList(), System.Data.DataTable)
 
-			Me.ucPackages.RefreshListItems(False, dt, Me.m_sqlwrapper, Nothing, True)
+			Me.lstItems.RefreshListItems(False, dt, Me.m_sqlwrapper, Nothing, True)
 
 		Catch ex As System.Exception
 
-			Me.DisplayStatus(ex.Message, True, "")
+			Me.ShowErrorMessage(ex.Message, True, "")
 
 		End Try
 
@@ -336,7 +336,7 @@ Partial Public Class frmMain
 
 		Try
 			' The jump to panel 2 happens only in profile mode.
-			If Me._wizardMode = frmMain.enumWizardMode.MODE_PROFILE Then Me.wizMain.SelectedPanelIndex = 2
+			If Me._wizardMode = frmMain.enumWizardMode.MODE_PROFILE Then Me.panelWizard.SelectedPanelIndex = 2
 
 		Catch ex As System.Exception
 
@@ -346,7 +346,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub OnOptionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub OnOptionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbFileSource.CheckedChanged
 
 		Try
 
@@ -360,7 +360,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub OnCancelClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub OnCancelClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbOutputFile.CheckedChanged
 
 		Try
 
@@ -377,16 +377,16 @@ Partial Public Class frmMain
 	Private Sub ApplyLayoutSettings()
 		'enable file or server connection controls
 
-		Me.txtFolderPath.Enabled = Me.optUseFile.Checked
-		Me.btnBrowseFile.Enabled = Me.optUseFile.Checked
-		Me.txtServerName.Enabled = Me.optUseServer.Checked
-		Me.txtLoginName.Enabled = Me.optUseServer.Checked
-		Me.txtPassword.Enabled = Me.optUseServer.Checked
-		Me.chkUseWindowsAuthNew.Enabled = Me.optUseServer.Checked
+		Me.txtAuditCommand.Enabled = Me.rbFileSource.Checked
+		Me.btnBrowseFile.Enabled = Me.rbFileSource.Checked
+		Me.txtProfilerCommand.Enabled = Me.rbOutputFile.Checked
+		Me.txtLogFile.Enabled = Me.rbOutputFile.Checked
+		Me.txtOutputCommand.Enabled = Me.rbOutputFile.Checked
+		Me.cbLogToFile.Enabled = Me.rbOutputFile.Checked
 
 	End Sub
 
-	Private Sub OnAuthenticationChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub OnAuthenticationChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbLogToFile.CheckedChanged
 
 		Try
 
@@ -403,24 +403,24 @@ Partial Public Class frmMain
 	Private Sub UpdatePanelVisibility()
 		'enable login controls unless windows authentication is used
 
-		If Me.optUseServer.Checked Then
+		If Me.rbOutputFile.Checked Then
 			' Nothing changes when the file option is selected.
-			Me.txtPassword.Enabled = Not Me.chkUseWindowsAuthNew.Checked
-			Me.txtLoginName.Enabled = Not Me.chkUseWindowsAuthNew.Checked
+			Me.txtOutputCommand.Enabled = Not Me.cbLogToFile.Checked
+			Me.txtLogFile.Enabled = Not Me.cbLogToFile.Checked
 
-			If Me.chkUseWindowsAuthNew.Checked Then
-				Me.txtLoginName.BackColor = Color.LightGray
-				Me.txtPassword.BackColor = Color.LightGray
+			If Me.cbLogToFile.Checked Then
+				Me.txtLogFile.BackColor = Color.LightGray
+				Me.txtOutputCommand.BackColor = Color.LightGray
 			Else
-				Me.txtLoginName.BackColor = Color.White
-				Me.txtPassword.BackColor = Color.White
+				Me.txtLogFile.BackColor = Color.White
+				Me.txtOutputCommand.BackColor = Color.White
 			End If
 
 		End If
 
 	End Sub
 
-	Private Sub OnFormShown(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub OnFormShown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
 		'go to first wiz panel
 
 		Try
@@ -429,7 +429,7 @@ Partial Public Class frmMain
 			If Me.CheckSqlVersion(enumSqlVersion.SQL_VERSION_2000) Then
 
 				_wizardMode = frmMain.enumWizardMode.MODE_PROFILE
-				Me.wizMain.SelectedPanelIndex = 0
+				Me.panelWizard.SelectedPanelIndex = 0
 				Me.OnEmptyAction()
 
 			End If
@@ -442,7 +442,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub CheckPanelTypes(ByVal sender As WizardPanel, ByVal id As WizardPanel, ByRef Cancel As Boolean, ByRef e As Integer)
+	Private Sub CheckPanelTypes(ByVal sender As WizardPanel, ByVal id As WizardPanel, ByRef Cancel As Boolean, ByRef e As Integer) Handles panelWizard.AfterSwitchPages
 
 		Try
 
@@ -497,7 +497,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub ProcessPanelTransition(ByVal sender As WizardPanel, ByVal id As WizardPanel, ByRef Cancel As Boolean, ByRef e As Integer)
+	Private Sub ProcessPanelTransition(ByVal sender As WizardPanel, ByVal id As WizardPanel, ByRef Cancel As Boolean, ByRef e As Integer) Handles panelWizard.BeforeSwitchPages
 		'before flipping panels, validate and prepare the next panel
 
 		Try
@@ -530,7 +530,7 @@ Partial Public Class frmMain
 					' checked items cancel the move, and Exit Select also skips
 					' UpdateNavigationButtons.
 					If Me.mblnLimitSelection Then
-						If Me.liSearchResults.CheckedItems.Count > 10 Then
+						If Me.lstItems.CheckedItems.Count > 10 Then
 							MsgBox(CStr(StringTable.DecodeText121()) & 10 & CStr(StringTable.DecodeText122()), MsgBoxStyle.Critical)
 							Cancel = True
 							Exit Select
@@ -542,7 +542,7 @@ Partial Public Class frmMain
 					' Profiling starts only if the version check passes; otherwise the move is
 					' cancelled.
 					If Me.CheckSqlVersion(enumSqlVersion.SQL_VERSION_2000) Then
-						Me.BeginProfiling()
+						Me.BuildAndShowReport()
 					Else
 						Cancel = True
 					End If
@@ -574,12 +574,12 @@ Partial Public Class frmMain
 		'store checked packages in settings
 
 		Try
-			If Me.optUseFile.Checked Then
-				' The key written here depends on optUseFile, while the reading side picks its key
+			If Me.rbFileSource.Checked Then
+				' The key written here depends on rbFileSource, while the reading side picks its key
 				' from FromSqlSelected. Both sides must use the same delimiter string.
-				My.Settings.LastPackageSelectionFromFile = Me.liSearchResults.GetDelimitedListFromCheckedItems(CStr(StringTable.DecodeText111()), True)
+				My.Settings.LastPackageSelectionFromFile = Me.lstItems.GetDelimitedListFromCheckedItems(CStr(StringTable.DecodeText111()), True)
 			Else
-				My.Settings.LastPackageSelectionFromSql = Me.liSearchResults.GetDelimitedListFromCheckedItems(CStr(StringTable.DecodeText111()), True)
+				My.Settings.LastPackageSelectionFromSql = Me.lstItems.GetDelimitedListFromCheckedItems(CStr(StringTable.DecodeText111()), True)
 			End If
 
 			' Errors while storing the selection are ignored without any message.
@@ -595,12 +595,12 @@ Partial Public Class frmMain
 		'check packages selected last time
 
 		Try
-			' The stored list is matched against the items currently in liSearchResults, so this
+			' The stored list is matched against the items currently in lstItems, so this
 			' only has an effect after they are loaded.
-			If My.Settings.FromSqlSelected Then
-				Me.liSearchResults.SetListItemCheckedFromDelimitedList(My.Settings.LastPackageSelectionFromSql, True, CStr(StringTable.DecodeText111()))
+			If My.Settings.SqlSelected Then
+				Me.lstItems.SetListItemCheckedFromDelimitedList(My.Settings.LastPackageSelectionFromSql, True, CStr(StringTable.DecodeText111()))
 			Else
-				Me.liSearchResults.SetListItemCheckedFromDelimitedList(My.Settings.LastPackageSelectionFromFile, True, CStr(StringTable.DecodeText111()))
+				Me.lstItems.SetListItemCheckedFromDelimitedList(My.Settings.LastPackageSelectionFromFile, True, CStr(StringTable.DecodeText111()))
 			End If
 
 		Catch ex As System.Exception
@@ -611,29 +611,29 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub ShowStatusMessage(ByVal sTextToDisplay As String)
+	Private Sub ShowStatusMessage(ByVal sTextToDisplay As String) Handles lstItems.Information
 		'display text in wizard process panel
 
-		Me.wizMain.ShowProcessPanel(False, 0, sTextToDisplay)
+		Me.panelWizard.ShowProcessPanel(False, 0, sTextToDisplay)
 
 	End Sub
 
-	Private Sub EnableNavigation()
+	Private Sub EnableNavigation() Handles lstItems.LoadingFinish
 
-		Me.wizMain.ProcessPanelHidden = True
-
-	End Sub
-
-	Private Sub OnIdle()
+		Me.panelWizard.ProcessPanelHidden = True
 
 	End Sub
 
-	Private Sub OnConnectionChecked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs)
+	Private Sub OnIdle() Handles lstItems.LoadingStart
+
+	End Sub
+
+	Private Sub OnConnectionChecked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles lstItems.ItemCheck
 		'enable Next button if any are checked
 
 		Try
 
-			Me.wpSelectPackages.HasNextButton = (Me.liSearchResults.CheckedItems.Count > 0)
+			Me.panelSelectTask.HasNextButton = (Me.lstItems.CheckedItems.Count > 0)
 
 		Catch ex As System.Exception
 
@@ -645,11 +645,11 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub OnSaveClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub OnSaveClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReportOptionsClearAllItems.Click
 		'check all items
 
 		Try
-			Me.liSearchResults.AllItemsChecked = True
+			Me.chklstDetailLevel.SetAllItemsChecked(True)
 
 		Catch ex As System.Exception
 
@@ -659,11 +659,11 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub OnDeleteClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub OnDeleteClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReportOptionsOk.Click
 		'uncheck all items
 
 		Try
-			Me.liSearchResults.AllItemsChecked = False
+			Me.chklstDetailLevel.SetAllItemsChecked(False)
 
 		Catch ex As System.Exception
 
@@ -692,11 +692,14 @@ Partial Public Class frmMain
 		End Get
 	End Property
 
-	Private Sub OnHelpLinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
-
+	Private Sub OnHelpLinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkPackageUpdate.LinkClicked
+		'check for a newer version and say so either way
+		With My.Application.Info.Version
+			Me.oUpdater.CheckForUpdates(.Major, .Minor, .Build, .Revision, Me.BuildConnectionString(), False, True, Me)
+		End With
 	End Sub
 
-	Private Sub OpenHelpLink(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+	Private Sub OpenHelpLink(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkSelectFolderOutput.LinkClicked
 		'open link to vendor web site
 
 		Try
@@ -717,7 +720,7 @@ Partial Public Class frmMain
 		Try
 			' With more than one connection, all connections are forced and the single-connection
 			' combo is disabled.
-			If Me.lvCustomConnections.Items.Count > 1 Then
+			If Me.lv.Items.Count > 1 Then
 				Me.optAllConnections.Checked = True
 				Me.cboConnections.Enabled = False
 			Else

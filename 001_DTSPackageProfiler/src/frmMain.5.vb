@@ -39,11 +39,11 @@ Partial Public Class frmMain
     Dim iIndex As Integer
 
     Try
-      wpnProcess.ShowProcess(True, 0, IMAGE_FILE_ENABLE_REPORT_CONTROL)
-      CurrentAnalysisLabel.Visible = True
+      panelWizard.ShowProcessPanel(True, 0, IMAGE_FILE_ENABLE_REPORT_CONTROL)
+      linkImporySnapshot.Visible = True
 
       ' Prepare source info for filter task
-      For Each drRow In htbPackagesInfo.Rows
+      For Each drRow In _locationTable.Rows
         ' Keys come from column 3 and values from columns 1 and 2. Both value columns must convert
         ' to Double, or the report build fails and the error is rethrown.
         AddSetHashTableValue(htPackageToServer, drRow(3), CDbl(drRow(1)))
@@ -52,12 +52,12 @@ Partial Public Class frmMain
 
       ' Only checked folder entries are passed. The item Value is the key and its Text is the
       ' value.
-      For iIndex = 0 To lstFolders.Items.Count - 1
-        If lstFolders.GetItemChecked(iIndex) Then _
-          AddSetHashTableValue(htCategoriesToPackagesDS, DirectCast(lstFolders.Items(iIndex), ListItem).Value, DirectCast(lstFolders.Items(iIndex), ListItem).Text)
+      For iIndex = 0 To chklstDetailLevel.Items.Count - 1
+        If chklstDetailLevel.GetItemChecked(iIndex) Then _
+          AddSetHashTableValue(htCategoriesToPackagesDS, DirectCast(chklstDetailLevel.Items(iIndex), ListItem).Value, DirectCast(chklstDetailLevel.Items(iIndex), ListItem).Text)
       Next
 
-      For Each ilstItem In lstPackageSearch.CheckedItems
+      For Each ilstItem In lstItems.CheckedItems
         strPackageName = ilstItem.Text
 
         psiPackage = New PackageStorageInfo
@@ -89,21 +89,21 @@ Partial Public Class frmMain
       ' box is unchecked. Otherwise CDbl throws and the outer Catch rethrows. Example: rate 50,
       ' analysis 10, design 4 (included), testing 2 (excluded), maintenance 3 months at 200
       ' (included) gives 500 + 200 + 0 + 600 = 1300.
-      dblHoursCost = CDbl(txtHourlyRate.Text) * CDbl(txtAnalysisHours.Text)
-      dblHoursCost = dblHoursCost + IIf(chbIncludeDesign.Checked, CDbl(txtHourlyRate.Text) * CDbl(txtDesignHours.Text), 0)
-      dblHoursCost = dblHoursCost + IIf(chbIncludeTesting.Checked, CDbl(txtHourlyRate.Text) * CDbl(txtTestingHours.Text), 0)
+      dblHoursCost = CDbl(txtMaxRows.Text) * CDbl(txtInputFolder.Text)
+      dblHoursCost = dblHoursCost + IIf(cbIncludeWarningsList.Checked, CDbl(txtMaxRows.Text) * CDbl(txtMaxConnectionStringLength.Text), 0)
+      dblHoursCost = dblHoursCost + IIf(cbIncludeComponentTypes.Checked, CDbl(txtMaxRows.Text) * CDbl(txtMaxBarLength.Text), 0)
       ' Maintenance is months times its own rate. The hourly rate plays no part in it.
-      dblHoursCost = dblHoursCost + IIf(chbIncludeMaintenance.Checked, CDbl(txtMaintenanceMonths.Text) * CDbl(txtMaintenanceRate.Text), 0)
+      dblHoursCost = dblHoursCost + IIf(cbIncludePackageConfig.Checked, CDbl(txtMaxPropertyLength.Text) * CDbl(txtMaintenanceRate.Text), 0)
 
       ' Example: 5 licenses at 120 each give 600.
       dblLicenseCost = CDbl(txtLicenseCount.Text) * CDbl(txtLicensePrice.Text)
 
       ' Type 0 is basic and 1 is optimized. Any other selection gives 2, which uses the tasks
       ' viewer.
-      If rbBasicReport.Checked Then
+      If rbCreateAndAnalyzeExecution.Checked Then
         v_ReportType = 0
       Else
-        If rbOptimizedReport.Checked Then
+        If rbAnalyzeExecution.Checked Then
           v_ReportType = 1
         Else
           v_ReportType = 2
@@ -111,10 +111,10 @@ Partial Public Class frmMain
       End If
 
       ' The filter runs with AND only when that radio button is checked. Any other state gives OR.
-      dtPackagesStat = objPackageProfiler.ReportOnPackagesProfiling(colSrcPackageStorageInfo, _
+      dtPackagesStat = oProfiler.ReportOnPackagesProfiling(colSrcPackageStorageInfo, _
         htPackageToServer, htPackageToFolder, htCategoriesToPackagesDS, _
-        CDbl(txtPackageCount.Text), dblHoursCost, dblLicenseCost, _
-        IIf(rbPackageRuntimeFilterAND.Checked = True, PackageProfiler.enumFilterOperation.AND_, PackageProfiler.enumFilterOperation.OR_), _
+        CDbl(txtOutputFolder.Text), dblHoursCost, dblLicenseCost, _
+        IIf(rbAuditOutput.Checked = True, PackageProfiler.enumFilterOperation.AND_, PackageProfiler.enumFilterOperation.OR_), _
         v_ReportType)
 
       ' A Nothing result leaves the viewers as they were. Finally still hides the progress panel.
@@ -124,16 +124,16 @@ Partial Public Class frmMain
 
       objReportManager = New ReportManager(dtPackagesStat)
 
-      rpvTasks.LocalReport.EnableHyperlinks = True
-      rpvPackages.LocalReport.EnableHyperlinks = True
-      rpvPackagesInfo.LocalReport.EnableHyperlinks = True
+      reportViewerInstances.LocalReport.EnableHyperlinks = True
+      reportViewerOperationHistory.LocalReport.EnableHyperlinks = True
+      reportViewerExecutionHistory.LocalReport.EnableHyperlinks = True
 
       ' Create rpt data
       dsPackagesInfo = New ReportDataSource
       dsPackages = New ReportDataSource
 
       dsPackagesInfo.Name = CStr(StringTable.DecodeText105())
-      dsPackagesInfo.Value = bsPackagesInfo
+      dsPackagesInfo.Value = _bindingSourceListItemDurationDetail
 
       dsPackages.Name = CStr(StringTable.DecodeText106())
       dsPackages.Value = bsPackages
@@ -142,58 +142,58 @@ Partial Public Class frmMain
       ' added, so repeated runs do not stack sources.
       If v_ReportType = 2 Then
         Call SetReportParameters()
-        rpvTasks.LocalReport.DataSources.Clear()
+        reportViewerInstances.LocalReport.DataSources.Clear()
 
-        rpvTasks.Visible = True
-        rpvPackages.Visible = False
-        rpvPackagesInfo.Visible = False
+        reportViewerInstances.Visible = True
+        reportViewerOperationHistory.Visible = False
+        reportViewerExecutionHistory.Visible = False
 
-        rpvTasks.LocalReport.ReportEmbeddedResource = Nothing
-        rpvTasks.LocalReport.ReportEmbeddedResource = CStr(StringTable.DecodeText107())
-        rpvTasks.LocalReport.DataSources.Add(dsPackagesInfo)
-        rpvTasks.LocalReport.DataSources.Add(dsPackages)
+        reportViewerInstances.LocalReport.ReportEmbeddedResource = Nothing
+        reportViewerInstances.LocalReport.ReportEmbeddedResource = CStr(StringTable.DecodeText107())
+        reportViewerInstances.LocalReport.DataSources.Add(dsPackagesInfo)
+        reportViewerInstances.LocalReport.DataSources.Add(dsPackages)
 
       ElseIf v_ReportType = 1 Then
         Call SetFilterParameter(v_ReportType)
-        rpvPackages.LocalReport.DataSources.Clear()
+        reportViewerOperationHistory.LocalReport.DataSources.Clear()
 
-        rpvTasks.Visible = False
-        rpvPackages.Visible = True
-        rpvPackagesInfo.Visible = False
+        reportViewerInstances.Visible = False
+        reportViewerOperationHistory.Visible = True
+        reportViewerExecutionHistory.Visible = False
 
-        rpvPackages.LocalReport.ReportEmbeddedResource = Nothing
-        rpvPackages.LocalReport.ReportEmbeddedResource = CStr(StringTable.DecodeText108())
-        rpvPackages.LocalReport.DataSources.Add(dsPackagesInfo)
-        rpvPackages.LocalReport.DataSources.Add(dsPackages)
+        reportViewerOperationHistory.LocalReport.ReportEmbeddedResource = Nothing
+        reportViewerOperationHistory.LocalReport.ReportEmbeddedResource = CStr(StringTable.DecodeText108())
+        reportViewerOperationHistory.LocalReport.DataSources.Add(dsPackagesInfo)
+        reportViewerOperationHistory.LocalReport.DataSources.Add(dsPackages)
 
       ElseIf v_ReportType = 0 Then
         Call SetFilterParameter(v_ReportType)
-        rpvPackagesInfo.LocalReport.DataSources.Clear()
+        reportViewerExecutionHistory.LocalReport.DataSources.Clear()
 
-        rpvTasks.Visible = False
-        rpvPackages.Visible = False
-        rpvPackagesInfo.Visible = True
+        reportViewerInstances.Visible = False
+        reportViewerOperationHistory.Visible = False
+        reportViewerExecutionHistory.Visible = True
 
-        rpvPackagesInfo.LocalReport.ReportEmbeddedResource = Nothing
-        rpvPackagesInfo.LocalReport.ReportEmbeddedResource = CStr(StringTable.DecodeText109())
-        rpvPackagesInfo.LocalReport.DataSources.Add(dsPackagesInfo)
-        rpvPackagesInfo.LocalReport.DataSources.Add(dsPackages)
+        reportViewerExecutionHistory.LocalReport.ReportEmbeddedResource = Nothing
+        reportViewerExecutionHistory.LocalReport.ReportEmbeddedResource = CStr(StringTable.DecodeText109())
+        reportViewerExecutionHistory.LocalReport.DataSources.Add(dsPackagesInfo)
+        reportViewerExecutionHistory.LocalReport.DataSources.Add(dsPackages)
 
       End If
 
       ' This assignment comes after the sources are attached. The refresh below then reads the new
       ' profiler objects.
-      bsPackagesInfo.DataSource = objReportManager.GetProfilerObjects()
+      _bindingSourceListItemDurationDetail.DataSource = objReportManager.GetProfilerObjects()
 
       ' Refresh errors are shown to the user and not rethrown, so the outer Finally still runs
       ' normally.
       Try
         If v_ReportType = 2 Then
-          Call rpvTasks.RefreshReport()
+          Call reportViewerInstances.RefreshReport()
         ElseIf v_ReportType = 1 Then
-          Call rpvPackages.RefreshReport()
+          Call reportViewerOperationHistory.RefreshReport()
         ElseIf v_ReportType = 0 Then
-          Call rpvPackagesInfo.RefreshReport()
+          Call reportViewerExecutionHistory.RefreshReport()
         End If
 
       Catch ex As Exception
@@ -203,8 +203,8 @@ Partial Public Class frmMain
     Catch ex As Exception
       Throw ex
     Finally
-      CurrentAnalysisLabel.Visible = False
-      wpnProcess.ProcessHidden = True
+      linkImporySnapshot.Visible = False
+      panelWizard.ProcessPanelHidden = True
     End Try
 
   End Sub
@@ -220,16 +220,16 @@ Partial Public Class frmMain
       repPrms(0) = New ReportParameter
       With repPrms(0)
         .Name = CStr(StringTable.DecodeText102())
-        .Values.Add(CStr(chbIncludeTasks.Checked))
+        .Values.Add(CStr(cbIncludeDTSFilesInSubdirectories.Checked))
       End With
 
       repPrms(1) = New ReportParameter
       With repPrms(1)
         .Name = CStr(StringTable.DecodeText103())
-        .Values.Add(CurrencySymbol)
+        .Values.Add(CurrancySymbol)
       End With
 
-      rpvTasks.LocalReport.SetParameters(repPrms)
+      reportViewerInstances.LocalReport.SetParameters(repPrms)
 
     Catch ex As Exception
     End Try
@@ -270,22 +270,22 @@ Partial Public Class frmMain
       strListItem = ""
       ' Listed packages take precedence. Only when the list is empty is the text of the active
       ' search combo used.
-      If Me.lstPackages.Items.Count > 0 Then
-        For Each lviItem As ListViewItem In Me.lstPackages.Items
+      If Me.lv.Items.Count > 0 Then
+        For Each lviItem As ListViewItem In Me.lv.Items
           strListItem += lviItem.Text + CStr(StringTable.DecodeText087())
         Next
       Else
-        If Me.rbSQLPackageSearch.Checked Then
-          strListItem = Me.cmbSQLPackageSearch.Text
+        If Me.rbOutputFile.Checked Then
+          strListItem = Me.txtProfilerCommand.Text
         Else
-          strListItem = Me.cmbPackageSearch.Text
+          strListItem = Me.txtAuditCommand.Text
         End If
       End If
       repPrms(0).Values.Add(strListItem)
 
       With repPrms(1)
         .Name = CStr(StringTable.DecodeText088())
-        .Values.Add(CurrencySymbol & txtHourlyRate.Text)
+        .Values.Add(CurrancySymbol & txtMaxRows.Text)
       End With
 
       With repPrms(2)
@@ -304,7 +304,7 @@ Partial Public Class frmMain
         strPackageList = ""
         ' Each row becomes column 3, column 1 and column 2, joined by separators and ending with
         ' the list separator.
-        For Each drRow In htbPackagesInfo.Rows
+        For Each drRow In _locationTable.Rows
           strPackageList = CStr(strPackageList & drRow(3) & StringTable.DecodeText092() & drRow(1) & StringTable.DecodeText093() & drRow(2) & StringTable.DecodeText087())
         Next
 
@@ -315,13 +315,13 @@ Partial Public Class frmMain
         .Name = CStr(StringTable.DecodeText094())
 
         strListItem = ""
-        For iIndex = 0 To lstFolders.Items.Count - 1
-          If lstFolders.GetItemChecked(iIndex) Then
+        For iIndex = 0 To chklstDetailLevel.Items.Count - 1
+          If chklstDetailLevel.GetItemChecked(iIndex) Then
             ' The group-by choice only changes the prefix written before each checked folder.
-            If rbGroupByDBServer.Checked Then
-              strListItem = strListItem & CStr(StringTable.DecodeText095()) & DirectCast(lstFolders.Items(iIndex), ListItem).Text & CStr(StringTable.DecodeText087())
+            If rbAuditOutput.Checked Then
+              strListItem = strListItem & CStr(StringTable.DecodeText095()) & DirectCast(chklstDetailLevel.Items(iIndex), ListItem).Text & CStr(StringTable.DecodeText087())
             Else
-              strListItem = strListItem & CStr(StringTable.DecodeText096()) & DirectCast(lstFolders.Items(iIndex), ListItem).Text & CStr(StringTable.DecodeText087())
+              strListItem = strListItem & CStr(StringTable.DecodeText096()) & DirectCast(chklstDetailLevel.Items(iIndex), ListItem).Text & CStr(StringTable.DecodeText087())
             End If
           End If
         Next
@@ -343,24 +343,24 @@ Partial Public Class frmMain
 
       With repPrms(7)
         .Name = CStr(StringTable.DecodeText102())
-        .Values.Add(CStr(chbIncludeTasks.Checked))
+        .Values.Add(CStr(cbIncludeDTSFilesInSubdirectories.Checked))
       End With
 
       repPrms(8) = New ReportParameter
       With repPrms(8)
         .Name = CStr(StringTable.DecodeText103())
-        .Values.Add(CurrencySymbol)
+        .Values.Add(CurrancySymbol)
       End With
 
       If idx = 0 Then
-        rpvPackagesInfo.LocalReport.SetParameters(repPrms)
+        reportViewerExecutionHistory.LocalReport.SetParameters(repPrms)
       Else
-        rpvPackages.LocalReport.SetParameters(repPrms)
+        reportViewerOperationHistory.LocalReport.SetParameters(repPrms)
       End If
 
     Catch ex As Exception
       Try
-        rpvTasks.LocalReport.SetParameters(repPrms)
+        reportViewerInstances.LocalReport.SetParameters(repPrms)
       Catch ex1 As Exception
       End Try
     End Try
@@ -370,7 +370,7 @@ Partial Public Class frmMain
 
 #Region "Events"
 
-  Private Sub BackupEstimateClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub BackupEstimateClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClearAllItems.Click
     Try
       ' The estimate backup file is always looked up in the application startup folder.
       Dim strFileName As String = Path.Combine(Application.StartupPath, FILE_TASK_ESTIMATE_BACKUP.ToString())
@@ -381,32 +381,32 @@ Partial Public Class frmMain
     End Try
   End Sub
 
-  Private Sub ImportFileClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub ImportFileClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintReport.Click
     Try
-      ofdSettings.InitialDirectory = Application.StartupPath
-      ofdSettings.FileName = CStr(StringTable.DecodeText082())
-      If ofdSettings.ShowDialog() = Windows.Forms.DialogResult.OK Then LoadSettings(ofdSettings.FileName)
+      dlgOpenSnapshot.InitialDirectory = Application.StartupPath
+      dlgOpenSnapshot.FileName = CStr(StringTable.DecodeText082())
+      If dlgOpenSnapshot.ShowDialog() = Windows.Forms.DialogResult.OK Then LoadSettings(dlgOpenSnapshot.FileName)
 
     Catch ex As Exception
       MsgBox(ex.Message, MsgBoxStyle.Critical)
     End Try
   End Sub
 
-  Private Sub SaveSettingsClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub SaveSettingsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveReport.Click
     Try
-      sfdSettings.InitialDirectory = Application.StartupPath
-      sfdSettings.FileName = CStr(StringTable.DecodeText082())
-      If sfdSettings.ShowDialog() = Windows.Forms.DialogResult.OK Then
+      SaveFileDialogOutput.InitialDirectory = Application.StartupPath
+      SaveFileDialogOutput.FileName = CStr(StringTable.DecodeText082())
+      If SaveFileDialogOutput.ShowDialog() = Windows.Forms.DialogResult.OK Then
         ' An existing file is overwritten only after the user answers Yes. No leaves it untouched
         ' and shows nothing.
-        If File.Exists(sfdSettings.FileName) Then
+        If File.Exists(SaveFileDialogOutput.FileName) Then
           If MsgBox(StringTable.DecodeText083(), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            SaveSettings(sfdSettings.FileName)
-            MsgBox(CStr(StringTable.DecodeText084()) & sfdSettings.FileName & CStr(StringTable.DecodeText085()), MsgBoxStyle.Information)
+            SaveSettings(SaveFileDialogOutput.FileName)
+            MsgBox(CStr(StringTable.DecodeText084()) & SaveFileDialogOutput.FileName & CStr(StringTable.DecodeText085()), MsgBoxStyle.Information)
           End If
         Else
-          SaveSettings(sfdSettings.FileName)
-          MsgBox(CStr(StringTable.DecodeText084()) & sfdSettings.FileName & CStr(StringTable.DecodeText085()), MsgBoxStyle.Information)
+          SaveSettings(SaveFileDialogOutput.FileName)
+          MsgBox(CStr(StringTable.DecodeText084()) & SaveFileDialogOutput.FileName & CStr(StringTable.DecodeText085()), MsgBoxStyle.Information)
         End If
       End If
 
@@ -415,7 +415,7 @@ Partial Public Class frmMain
     End Try
   End Sub
 
-  Private Sub ResetSettingsClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub ResetSettingsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemovePackageTotal.Click
     Try
       ' The confirmation appears only if LoadSettings returns without throwing.
       LoadSettings("")
@@ -430,65 +430,65 @@ Partial Public Class frmMain
   ''' The order of checks matters. Non-numeric text is caught first, so CDbl below only sees numeric
   ''' text. A value of zero or less is replaced with 0.01 and the event stays cancelled.
   ''' </summary>
-  Private Sub ValidateOnClosing(ByVal sender As Object, ByVal e As CancelEventArgs)
-    If Not (txtAnalysisHours.Text = "" OrElse IsNumeric(txtAnalysisHours.Text)) Then
+  Private Sub ValidateOnClosing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtInputFolder.Validating
+    If Not (txtInputFolder.Text = "" OrElse IsNumeric(txtInputFolder.Text)) Then
       MsgBox(StringTable.DecodeText078(), MsgBoxStyle.Critical)
       e.Cancel = True
-    ElseIf txtAnalysisHours.Text = "" Then
+    ElseIf txtInputFolder.Text = "" Then
       MsgBox(StringTable.DecodeText079(), MsgBoxStyle.Critical)
       e.Cancel = True
-    ElseIf CDbl(txtAnalysisHours.Text) <= 0 Then
+    ElseIf CDbl(txtInputFolder.Text) <= 0 Then
       MsgBox(StringTable.DecodeText080(), MsgBoxStyle.Critical)
       e.Cancel = True
-      txtAnalysisHours.Text = CStr(0.01)
+      txtInputFolder.Text = CStr(0.01)
     End If
   End Sub
 
   ''' <summary>
   ''' Only empty or non-numeric input is refused here, so zero or negative rates pass.
   ''' </summary>
-  Private Sub ValidateOnClosingSecondary(ByVal sender As Object, ByVal e As CancelEventArgs)
-    If Not (txtHourlyRate.Text = "" OrElse IsNumeric(txtHourlyRate.Text)) Then
+  Private Sub ValidateOnClosingSecondary(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtMaxRows.Validating
+    If Not (txtMaxRows.Text = "" OrElse IsNumeric(txtMaxRows.Text)) Then
       MsgBox(StringTable.DecodeText076(), MsgBoxStyle.Critical)
       e.Cancel = True
-    ElseIf txtHourlyRate.Text = "" Then
+    ElseIf txtMaxRows.Text = "" Then
       MsgBox(StringTable.DecodeText077(), MsgBoxStyle.Critical)
       e.Cancel = True
     End If
   End Sub
 
-  Private Sub ValidateOnClosingTertiary(ByVal sender As Object, ByVal e As CancelEventArgs)
-    If Not (txtPackageCount.Text = "" OrElse IsNumeric(txtPackageCount.Text)) Then
+  Private Sub ValidateOnClosingTertiary(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtOutputFolder.Validating
+    If Not (txtOutputFolder.Text = "" OrElse IsNumeric(txtOutputFolder.Text)) Then
       MsgBox(StringTable.DecodeText073(), MsgBoxStyle.Critical)
       e.Cancel = True
-    ElseIf txtPackageCount.Text = "" Then
+    ElseIf txtOutputFolder.Text = "" Then
       MsgBox(StringTable.DecodeText074(), MsgBoxStyle.Critical)
       e.Cancel = True
-    ElseIf CDbl(txtPackageCount.Text) <= 0 Then
+    ElseIf CDbl(txtOutputFolder.Text) <= 0 Then
       MsgBox(StringTable.DecodeText075(), MsgBoxStyle.Critical)
       e.Cancel = True
-      txtPackageCount.Text = CStr(0.01)
+      txtOutputFolder.Text = CStr(0.01)
     End If
   End Sub
 
   ''' <summary>
   ''' As with the hourly rate, there is no lower bound, so 0 is accepted.
   ''' </summary>
-  Private Sub ValidateOnClosingQuaternary(ByVal sender As Object, ByVal e As CancelEventArgs)
-    If Not (txtDesignHours.Text = "" OrElse IsNumeric(txtDesignHours.Text)) Then
+  Private Sub ValidateOnClosingQuaternary(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtMaxConnectionStringLength.Validating
+    If Not (txtMaxConnectionStringLength.Text = "" OrElse IsNumeric(txtMaxConnectionStringLength.Text)) Then
       MsgBox(StringTable.DecodeText071(), MsgBoxStyle.Critical)
       e.Cancel = True
-    ElseIf txtDesignHours.Text = "" Then
+    ElseIf txtMaxConnectionStringLength.Text = "" Then
       MsgBox(StringTable.DecodeText072(), MsgBoxStyle.Critical)
       e.Cancel = True
     End If
   End Sub
 
-  Private Sub ValidateOnClosingFinal(ByVal sender As Object, ByVal e As CancelEventArgs)
-    If Not (txtTestingHours.Text = "" OrElse IsNumeric(txtTestingHours.Text)) Then
+  Private Sub ValidateOnClosingFinal(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtMaxBarLength.Validating
+    If Not (txtMaxBarLength.Text = "" OrElse IsNumeric(txtMaxBarLength.Text)) Then
       MsgBox(StringTable.DecodeText069(), MsgBoxStyle.Critical)
       e.Cancel = True
-    ElseIf txtTestingHours.Text = "" Then
+    ElseIf txtMaxBarLength.Text = "" Then
       MsgBox(StringTable.DecodeText070(), MsgBoxStyle.Critical)
       e.Cancel = True
     End If

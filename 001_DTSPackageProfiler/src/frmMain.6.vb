@@ -5,14 +5,14 @@ Imports ZENMEFEN.Common
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private Sub ValidateNumericInput(ByVal sender As Object, ByVal e As CancelEventArgs)
+    Private Sub ValidateNumericInput(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtMaxPropertyLength.Validating
 
         ' Non-numeric text and empty text get different messages. Both cancel validation, so focus
         ' stays in the box.
-        If Not (txtParam5.Text = "" OrElse IsNumeric(txtParam5.Text)) Then
+        If Not (txtMaxPropertyLength.Text = "" OrElse IsNumeric(txtMaxPropertyLength.Text)) Then
             MsgBox(StringTable.DecodeText067(), MsgBoxStyle.Critical)
             e.Cancel = True
-        ElseIf txtParam5.Text = "" Then
+        ElseIf txtMaxPropertyLength.Text = "" Then
             MsgBox(StringTable.DecodeText068(), MsgBoxStyle.Critical)
             e.Cancel = True
         End If
@@ -37,27 +37,27 @@ Partial Public Class frmMain
             ' while the first table is bound to the grid.
             dtSummary = ReloadTaskData(sPackagePath, True, sError, 0, 0, 0, 0, 0, 0)
 
-            txtParam1.Text = CStr(Math.Round(dParam1, 2))
-            txtParam2.Text = CStr(Math.Round(dParam2, 2))
-            txtParam3.Text = CStr(Math.Round(dParam3, 2))
-            txtParam6.Text = CStr(Math.Round(dParam6, 2))
-            txtParam4.Text = CStr(Math.Round(dParam4, 2))
-            txtParam5.Text = CStr(Math.Round(dParam5, 2))
+            txtMaxRows.Text = CStr(Math.Round(dParam1, 2))
+            txtInputFolder.Text = CStr(Math.Round(dParam2, 2))
+            txtOutputFolder.Text = CStr(Math.Round(dParam3, 2))
+            txtMaxBarLength.Text = CStr(Math.Round(dParam6, 2))
+            txtMaxConnectionStringLength.Text = CStr(Math.Round(dParam4, 2))
+            txtMaxPropertyLength.Text = CStr(Math.Round(dParam5, 2))
 
             ' sError is shared by both calls and shown once, after the factor boxes are filled.
             If sError <> "" Then
                 MsgBox(sError, MsgBoxStyle.Critical)
             End If
 
-            clbPackages.Items.Clear()
+            chklstDetailLevel.Items.Clear()
             ' Every package starts checked.
             For Each drRow As DataRow In dtSummary.Rows
-                clbPackages.Items.Add(New ListItem( _
+                chklstDetailLevel.Items.Add(New ListItem( _
                                       CStr(drRow(StringTable.DecodeText065())), _
                                       drRow(StringTable.DecodeText066())), True)
             Next
 
-            dgvPackages.DataSource = _locationTable
+            lstSelectedItems.DataSource = _locationTable
             Me.Refresh()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
@@ -65,19 +65,35 @@ Partial Public Class frmMain
 
     End Sub
 
+    Private Sub LoadSettings(ByVal sFile As String)
+        'load the estimate file, or the default estimate when sFile is empty
+        _isLoading = True
+        Try
+            LoadPackageData(sFile)
+            ConfigureGridColumns()
+        Finally
+            _isLoading = False
+        End Try
+    End Sub
+
+    Private Sub SaveSettings(ByVal sFile As String)
+        'save the estimate with its factors to sFile
+        RecalculateEstimates(sFile)
+    End Sub
+
     Private Sub RecalculateEstimates(Optional ByVal sPackagePath As String = "")
         ' CDbl throws on empty or non-numeric text in any factor box. Callers catch the exception
         ' and show its message.
         CalculateProfile(_locationTable, sPackagePath, _
-                         CDbl(txtParam1.Text), _
-                         CDbl(txtParam2.Text), _
-                         CDbl(txtParam3.Text), _
-                         CDbl(txtParam4.Text), _
-                         CDbl(txtParam5.Text), _
-                         CDbl(txtParam6.Text))
+                         CDbl(txtMaxRows.Text), _
+                         CDbl(txtInputFolder.Text), _
+                         CDbl(txtOutputFolder.Text), _
+                         CDbl(txtMaxConnectionStringLength.Text), _
+                         CDbl(txtMaxPropertyLength.Text), _
+                         CDbl(txtMaxBarLength.Text))
     End Sub
 
-    Private Sub OnCellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+    Private Sub OnCellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles lstSelectedItems.CellEndEdit
         Try
             RecalculateEstimates()
         Catch ex As Exception
@@ -85,7 +101,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub OnCellValidating(ByVal sender As Object, ByVal e As DataGridViewCellValidatingEventArgs)
+    Private Sub OnCellValidating(ByVal sender As Object, ByVal e As DataGridViewCellValidatingEventArgs) Handles lstSelectedItems.CellValidating
 
         If Not _isLoading Then
             ' The empty branch accepts non-empty numeric text in columns 1 and 2; every other
@@ -107,9 +123,9 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub ApplyFilterText(ByVal sender As Object, ByVal sMessage As String)
+    Private Sub ApplyFilterText(ByVal sender As Object, ByVal sMessage As String) Handles oProfiler.Message
         Try
-            wizMain.ProcessLabel.Text = sMessage
+            panelWizard.ProcessLabel.Text = sMessage
             ' Lets the label repaint while long work runs on the UI thread.
             Application.DoEvents()
         Catch ex As Exception
@@ -117,44 +133,44 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub OnRefreshClicked(ByVal sender As Object)
+    Private Sub OnRefreshClicked(ByVal sender As Object) Handles oProfiler.Completed
         Try
-            wizMain.ProgressBar.Visible = False
+            panelWizard.ProgressBar.Visible = False
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
-    Private Sub OnIndexChanged(ByVal sender As Object, ByVal iValue As Integer)
+    Private Sub OnIndexChanged(ByVal sender As Object, ByVal iValue As Integer) Handles oProfiler.ProgressChanged
         Try
             ' A value outside Minimum to Maximum throws ArgumentOutOfRangeException, which is
             ' shown as a message.
-            wizMain.ProgressBar.Value = iValue
+            panelWizard.ProgressBar.Value = iValue
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
-    Private Sub ApplyOptionValue(ByVal sender As Object, ByVal iMaximum As Integer)
+    Private Sub ApplyOptionValue(ByVal sender As Object, ByVal iMaximum As Integer) Handles oProfiler.ProgressStarted
         Try
-            wizMain.ProgressBar.Visible = True
+            panelWizard.ProgressBar.Visible = True
             ' Value is reset before Maximum changes, so each run starts with an empty bar whatever
             ' the previous run left.
-            wizMain.ProgressBar.Value = 0
-            wizMain.ProgressBar.Maximum = iMaximum
+            panelWizard.ProgressBar.Value = 0
+            panelWizard.ProgressBar.Maximum = iMaximum
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
-    Private Sub OnCellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs)
+    Private Sub OnCellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles lstSelectedItems.CellMouseDown
         Try
             Me.Refresh()
         Catch ex As Exception
         End Try
     End Sub
 
-    Private Sub OnColumnChanged(ByVal sender As Object, ByVal e As DataGridViewColumnEventArgs)
+    Private Sub OnColumnChanged(ByVal sender As Object, ByVal e As DataGridViewColumnEventArgs) Handles lstSelectedItems.ColumnWidthChanged
         Try
             Me.Refresh()
         Catch ex As Exception
@@ -162,28 +178,28 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ConfigureGridColumns()
-        dgvPackages.RowHeadersVisible = False
+        lstSelectedItems.RowHeadersVisible = False
         ' Column indexes follow the layout of the bound table. Reordering its columns breaks the
         ' widths, the headers and the colouring below.
-        dgvPackages.Columns(4).Visible = False
-        dgvPackages.Columns(3).Visible = False
-        dgvPackages.Columns(0).ReadOnly = True
-        dgvPackages.Columns(0).Width = 190
-        dgvPackages.Columns(1).Width = 60
-        dgvPackages.Columns(2).Width = 80
-        dgvPackages.Columns(0).HeaderText = StringTable.DecodeText061()
-        dgvPackages.Columns(1).HeaderText = StringTable.DecodeText062()
-        dgvPackages.Columns(2).HeaderText = StringTable.DecodeText063()
+        lstSelectedItems.Columns(4).Visible = False
+        lstSelectedItems.Columns(3).Visible = False
+        lstSelectedItems.Columns(0).ReadOnly = True
+        lstSelectedItems.Columns(0).Width = 190
+        lstSelectedItems.Columns(1).Width = 60
+        lstSelectedItems.Columns(2).Width = 80
+        lstSelectedItems.Columns(0).HeaderText = StringTable.DecodeText061()
+        lstSelectedItems.Columns(1).HeaderText = StringTable.DecodeText062()
+        lstSelectedItems.Columns(2).HeaderText = StringTable.DecodeText063()
 
         Dim cellName, cellValue As DataGridViewCell
-        For iRow As Integer = 0 To dgvPackages.RowCount - 1
-            cellName = dgvPackages(0, iRow)
-            cellValue = dgvPackages(2, iRow)
+        For iRow As Integer = 0 To lstSelectedItems.RowCount - 1
+            cellName = lstSelectedItems(0, iRow)
+            cellValue = lstSelectedItems(2, iRow)
             ' Column 3 is hidden but holds the migrate option, converted through its text.
             ' Automatic rows lock both cells. SemiAutomatic and Manual rows leave the value cell
             ' editable. A value matching no case leaves the row's colour and ReadOnly flags
             ' unchanged.
-            Select Case CType(CStr(dgvPackages(3, iRow).Value), WrapperGlobalDef.enumMigrateOption)
+            Select Case CType(CStr(lstSelectedItems(3, iRow).Value), WrapperGlobalDef.enumMigrateOption)
                 Case WrapperGlobalDef.enumMigrateOption.Automatic
                     cellName.ReadOnly = True
                     cellName.Style.BackColor = Color.PaleGreen
@@ -206,28 +222,28 @@ Partial Public Class frmMain
         Next
     End Sub
 
-    Private Sub CategorizeItems(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CategorizeItems(ByVal sender As Object, ByVal e As EventArgs) Handles btnRemovePackage.Click
         Dim iIndex As Integer
         Dim sText As String
         Try
             ' Upper-cases the text before searching. An item matching any of the six strings is
             ' checked; all others are unchecked.
-            For iIndex = 0 To clbPackages.Items.Count - 1
-                sText = CType(clbPackages.Items(iIndex), ListItem).Text
+            For iIndex = 0 To chklstDetailLevel.Items.Count - 1
+                sText = CType(chklstDetailLevel.Items(iIndex), ListItem).Text
                 If sText.ToUpper.IndexOf(StringTable.DecodeText055()) >= 0 Then
-                    clbPackages.SetItemChecked(sText, True)
+                    chklstDetailLevel.SetItemChecked(sText, True)
                 ElseIf sText.ToUpper.IndexOf(StringTable.DecodeText056()) >= 0 Then
-                    clbPackages.SetItemChecked(sText, True)
+                    chklstDetailLevel.SetItemChecked(sText, True)
                 ElseIf sText.ToUpper.IndexOf(StringTable.DecodeText057()) >= 0 Then
-                    clbPackages.SetItemChecked(sText, True)
+                    chklstDetailLevel.SetItemChecked(sText, True)
                 ElseIf sText.ToUpper.IndexOf(StringTable.DecodeText058()) >= 0 Then
-                    clbPackages.SetItemChecked(sText, True)
+                    chklstDetailLevel.SetItemChecked(sText, True)
                 ElseIf sText.ToUpper.IndexOf(StringTable.DecodeText059()) >= 0 Then
-                    clbPackages.SetItemChecked(sText, True)
+                    chklstDetailLevel.SetItemChecked(sText, True)
                 ElseIf sText.ToUpper.IndexOf(StringTable.DecodeText060()) >= 0 Then
-                    clbPackages.SetItemChecked(sText, True)
+                    chklstDetailLevel.SetItemChecked(sText, True)
                 Else
-                    clbPackages.SetItemChecked(sText, False)
+                    chklstDetailLevel.SetItemChecked(sText, False)
                 End If
             Next
         Catch ex As Exception
@@ -235,22 +251,22 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub ExportItems(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ExportItems(ByVal sender As Object, ByVal e As EventArgs) Handles btnEnqueuePackage.Click
         Dim colChecked As Collection
         Dim oItem As Object
         Try
             colChecked = New Collection
-            For Each oItem In clbPackages.CheckedItems
+            For Each oItem In chklstDetailLevel.CheckedItems
                 colChecked.Add(oItem.ToString())
             Next
 
             ' The checked items must be captured before this call, because checking everything
             ' erases the current state. Checking all and then unchecking the captured ones inverts
             ' the selection.
-            clbPackages.SetAllItemsChecked(True)
+            chklstDetailLevel.SetAllItemsChecked(True)
 
             For Each oItem In colChecked
-                clbPackages.SetItemChecked(oItem.ToString(), False)
+                chklstDetailLevel.SetItemChecked(oItem.ToString(), False)
             Next
         Catch ex As Exception
             ShowErrorMessage(ex.Message, True, "")
@@ -263,36 +279,36 @@ Partial Public Class frmMain
         Dim iMinor As Integer = My.Application.Info.Version.Minor
         Dim iBuild As Integer = My.Application.Info.Version.Build
         Dim iRevision As Integer = My.Application.Info.Version.Revision
-        _updater.CheckForUpdates(iMajor, iMinor, iBuild, iRevision, BuildConnectionString(), bSilent, False, Nothing)
+        oUpdater.CheckForUpdates(iMajor, iMinor, iBuild, iRevision, BuildConnectionString(), bSilent, False, Nothing)
     End Sub
 
     Private Function BuildConnectionString() As String
         Return _serverName & _databaseName & StringTable.DecodeText054()
     End Function
 
-    Private Sub ReloadServers(ByVal sender As Object)
+    Private Sub ReloadServers(ByVal sender As Object) Handles oUpdater.ExitToInstall
         Try
             Me.Close()
         Catch ex As Exception
         End Try
     End Sub
 
-    Private Sub ShowMessageText(ByVal sender As Object, ByVal sMessage As String)
+    Private Sub ShowMessageText(ByVal sender As Object, ByVal sMessage As String) Handles oProfiler.Error, oUpdater.Error
         LogEvent(sMessage, True, True)
     End Sub
 
-    Private Sub ShowWarningText(ByVal sender As Object, ByVal sMessage As String)
+    Private Sub ShowWarningText(ByVal sender As Object, ByVal sMessage As String) Handles oProfiler.Information
         LogEvent(sMessage, False, True)
     End Sub
 
-    Private Sub OpenHelpLink2(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs)
+    Private Sub OpenHelpLink2(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles linkOpenSnapshot.LinkClicked
         Try
             Process.Start(StringTable.DecodeText053())
         Catch ex As Exception
         End Try
     End Sub
 
-    Private Sub OnAdvancedLinkClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs)
+    Private Sub OnAdvancedLinkClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles linkSelectFolderSource.LinkClicked
         Try
             Me.AdvancedMode = True
         Catch ex As Exception
@@ -350,13 +366,13 @@ Partial Public Class frmMain
         ElseIf oConnection.IsFileConnection Then
             If Not IsValidPath(oConnection.DataSource) Then
                 If bShowMessage Then ShowErrorMessage(StringTable.DecodeText048(), True, "")
-            ElseIf ContainsServerEntry(lvConnections, oConnection.DataSource) Then
+            ElseIf ContainsServerEntry(lv, oConnection.DataSource) Then
                 If bShowMessage Then ShowErrorMessage(StringTable.DecodeText049(), True, "")
             Else
                 oItem = New ListViewItem(oConnection.DataSource, StringTable.DecodeText050())
                 oItem.SubItems.Add("")
                 oItem.Tag = oConnection
-                lvConnections.Items.Add(oItem)
+                lv.Items.Add(oItem)
             End If
         Else
             sError = ""
@@ -370,7 +386,7 @@ Partial Public Class frmMain
                 End If
             End If
 
-            If ContainsServerEntry(lvConnections, oConnection.DataSource) Then
+            If ContainsServerEntry(lv, oConnection.DataSource) Then
                 If bShowMessage Then ShowErrorMessage(StringTable.DecodeText049(), True, "")
             Else
                 oItem = New ListViewItem(oConnection.DataSource, StringTable.DecodeText037())
@@ -382,22 +398,22 @@ Partial Public Class frmMain
                     oItem.SubItems.Add(oConnection.UserName)
                 End If
                 oItem.Tag = oConnection
-                lvConnections.Items.Add(oItem)
+                lv.Items.Add(oItem)
             End If
         End If
     End Function
 
-    Private Sub BuildConnectionInfo(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub BuildConnectionInfo(ByVal sender As Object, ByVal e As EventArgs) Handles btnSelectSnapshot.Click
         Dim frmWaitDialog As frmWait = Nothing
         Try
             frmWaitDialog = frmWait.ShowWait(StringTable.DecodeText046(), Me, False)
-            If rbFileConnection.Checked Then
+            If rbFileSource.Checked Then
                 Dim oConnection As New ConnectionInfo
                 oConnection.IsFileConnection = True
-                oConnection.DataSource = txtFolderPath.Text
+                oConnection.DataSource = txtAuditCommand.Text
                 AddConnection(oConnection, True, True)
             Else
-                Dim oConnection As New ConnectionInfo(txtServerName.Text, txtUserName.Text, txtPassword.Text, chkWindowsAuthentication.Checked, "")
+                Dim oConnection As New ConnectionInfo(txtProfilerCommand.Text, txtLogFile.Text, txtOutputCommand.Text, cbLogToFile.Checked, "")
                 oConnection.IsFileConnection = False
                 AddConnection(oConnection, True, True)
             End If
@@ -432,14 +448,14 @@ Partial Public Class frmMain
         Return False
     End Function
 
-    Private Sub RemoveSelectedItems(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RemoveSelectedItems(ByVal sender As Object, ByVal e As EventArgs) Handles btnLoadSnapshot.Click
         Dim iIndex As Integer
         Try
-            If lvConnections.SelectedItems.Count > 0 Then
+            If lv.SelectedItems.Count > 0 Then
                 ' Walks backwards because each removal shrinks SelectedItems. Forward indexing
                 ' would skip items and run past the end.
-                For iIndex = lvConnections.SelectedItems.Count - 1 To 0 Step -1
-                    lvConnections.Items.Remove(lvConnections.SelectedItems(iIndex))
+                For iIndex = lv.SelectedItems.Count - 1 To 0 Step -1
+                    lv.Items.Remove(lv.SelectedItems(iIndex))
                 Next
             Else
                 MsgBox(StringTable.DecodeText041(), MsgBoxStyle.Critical)
@@ -449,7 +465,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub DiscoverSqlServers(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub DiscoverSqlServers(ByVal sender As Object, ByVal e As EventArgs) Handles btnLoadHistory.Click
         Dim frmWaitDialog As frmWait = Nothing
         Try
             Dim oItem As ListViewItem
@@ -457,8 +473,8 @@ Partial Public Class frmMain
             Dim oConnection As ConnectionInfo
             Dim oServer As SqlServerInfo
 
-            lvDiscoveredServers.Items.Clear()
-            lblDiscoveryHint.Visible = False
+            lvTaskSelect.Items.Clear()
+            lblStepOptionalStep4.Visible = False
             frmWaitDialog = frmWait.ShowWait(StringTable.DecodeText036(), Nothing, True)
             colServers = DatabaseHelper.GetSQLInstanceOnNetwork()
             ' The bar is sized to the number of discovered servers. The list is filled completely
@@ -472,22 +488,22 @@ Partial Public Class frmMain
                 oItem.SubItems.Add(StringTable.DecodeText039())
                 oItem.SubItems.Add(oServer.IsClustered)
                 oItem.Tag = oServer
-                lvDiscoveredServers.Items.Add(oItem)
+                lvTaskSelect.Items.Add(oItem)
                 ShowStatusMessage(oServer.FullInstanceName)
             Next
 
             My.Application.DoEvents()
 
-            If chkWindowsAuthentication.Checked Then
-                oConnection = New ConnectionInfo("", "", "", chkWindowsAuthentication.Checked, "")
+            If cbLogToFile.Checked Then
+                oConnection = New ConnectionInfo("", "", "", cbLogToFile.Checked, "")
             Else
-                oConnection = New ConnectionInfo("", txtUserName.Text, txtPassword.Text, chkWindowsAuthentication.Checked, "")
+                oConnection = New ConnectionInfo("", txtLogFile.Text, txtOutputCommand.Text, cbLogToFile.Checked, "")
             End If
 
-            For Each oItem In lvDiscoveredServers.Items
+            For Each oItem In lvTaskSelect.Items
                 ' Cancel is checked per server, so the count already in progress finishes first.
                 ' Remaining rows keep their placeholder text.
-                If Not frmWaitDialog.CancelRequested AndAlso chkCountPackages.Checked Then
+                If Not frmWaitDialog.CancelRequested AndAlso cbLoadSaveSnapshotList.Checked Then
                     oServer = CType(oItem.Tag, SqlServerInfo)
                     ' A single ConnectionInfo is reused for every server, with only DataSource
                     ' changed. With Windows authentication, the user name and password are left
