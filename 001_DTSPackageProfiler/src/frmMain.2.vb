@@ -85,7 +85,7 @@ Partial Public Class frmMain
         Me.btnReportOptionsOk = New System.Windows.Forms.Button
         Me.btnReportOptionsClearAllItems = New System.Windows.Forms.Button
         Me.lblProfileDetail = New System.Windows.Forms.Label
-        Me.chklstDetailLevel = New System.Windows.Forms.CheckedListBox
+        Me.chklstDetailLevel = New TaskCheckedListBox
         Me.lstSelectedItems = New System.Windows.Forms.DataGridView
         Me.lblCurrentSummaryTotal = New System.Windows.Forms.Label
         Me.panelSelectSnapshot = New ZENMEFEN.Controls.WizardPanel
@@ -249,7 +249,9 @@ Partial Public Class frmMain
         '
         '_imageListWizard
         '
-        Me._imageListWizard.ImageStream = CType(resources.GetObject("_imageListWizard.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        For iImage As Integer = 0 To 32
+            Me._imageListWizard.Images.Add(New System.Drawing.Bitmap(16, 16))
+        Next
         Me._imageListWizard.TransparentColor = System.Drawing.Color.Transparent
         Me._imageListWizard.Images.SetKeyName(0, "")
         Me._imageListWizard.Images.SetKeyName(1, "")
@@ -371,7 +373,7 @@ Partial Public Class frmMain
         Me.panelCreateOrAnalyze.HasPreviousButton = True
         Me.panelCreateOrAnalyze.HeaderText = "Create or Analyze"
         Me.panelCreateOrAnalyze.Location = New System.Drawing.Point(8, 60)
-        Me.panelCreateOrAnalyze.Name = "panelCreateOrAnalyze"
+        Me.panelCreateOrAnalyze.Name = Global.App.Resources.StringTable.DecodeText123()
         Me.panelCreateOrAnalyze.NextButtonText = "Next >"
         Me.panelCreateOrAnalyze.PanelType = ZENMEFEN.Controls.enumWizardPanelType.NotSet
         Me.panelCreateOrAnalyze.ParentControl = Nothing
@@ -951,7 +953,7 @@ Partial Public Class frmMain
         Me.panelSelectSnapshot.HasPreviousButton = True
         Me.panelSelectSnapshot.HeaderText = "Profile Report"
         Me.panelSelectSnapshot.Location = New System.Drawing.Point(8, 455)
-        Me.panelSelectSnapshot.Name = "panelSelectSnapshot"
+        Me.panelSelectSnapshot.Name = Global.App.Resources.StringTable.DecodeText124()
         Me.panelSelectSnapshot.NextButtonText = "Next >"
         Me.panelSelectSnapshot.PanelType = ZENMEFEN.Controls.enumWizardPanelType.NotSet
         Me.panelSelectSnapshot.ParentControl = Nothing
@@ -1033,7 +1035,7 @@ Partial Public Class frmMain
         Me.panelSelectTask.HasPreviousButton = True
         Me.panelSelectTask.HeaderText = "Select Task"
         Me.panelSelectTask.Location = New System.Drawing.Point(721, 453)
-        Me.panelSelectTask.Name = "panelSelectTask"
+        Me.panelSelectTask.Name = Global.App.Resources.StringTable.DecodeText120()
         Me.panelSelectTask.NextButtonText = "Next >"
         Me.panelSelectTask.PanelType = ZENMEFEN.Controls.enumWizardPanelType.NotSet
         Me.panelSelectTask.ParentControl = Nothing
@@ -1097,7 +1099,7 @@ Partial Public Class frmMain
         Me.panelHistory.HeaderText = "Run History"
         Me.panelHistory.Location = New System.Drawing.Point(892, 137)
         Me.panelHistory.Margin = New System.Windows.Forms.Padding(0)
-        Me.panelHistory.Name = "panelHistory"
+        Me.panelHistory.Name = Global.App.Resources.StringTable.DecodeText115()
         Me.panelHistory.NextButtonText = "Next >"
         Me.panelHistory.PanelType = ZENMEFEN.Controls.enumWizardPanelType.NotSet
         Me.panelHistory.ParentControl = Nothing
@@ -1465,6 +1467,40 @@ Partial Public Class frmMain
         Me.rbOutputFile.TabStop = True
         Me.rbOutputFile.Text = "SQL Server"
         Me.rbOutputFile.UseVisualStyleBackColor = True
+        '
+        'controls that the code uses and that had no designer counterpart
+        '
+        Me.tabPropertyGridContainer = New System.Windows.Forms.TabControl
+        Me.tabPropertyGridContainer.Name = "tabPropertyGridContainer"
+        Me.tabPropertyGridContainer.Visible = False
+        Me.Controls.Add(Me.tabPropertyGridContainer)
+        Me.optAllConnections = New System.Windows.Forms.RadioButton
+        Me.optAllConnections.Name = "optAllConnections"
+        Me.optAllConnections.Visible = False
+        Me.panelHistory.Controls.Add(Me.optAllConnections)
+        Me.cboConnections = New System.Windows.Forms.ComboBox
+        Me.cboConnections.Name = "cboConnections"
+        Me.cboConnections.Visible = False
+        Me.panelHistory.Controls.Add(Me.cboConnections)
+        Me.bsPackages = New System.Windows.Forms.BindingSource(Me._components)
+        Me.txtMaintenanceRate = New System.Windows.Forms.TextBox
+        Me.txtLicenseCount = New System.Windows.Forms.TextBox
+        Me.txtLicensePrice = New System.Windows.Forms.TextBox
+        Me.chbTaskNameFilter = New System.Windows.Forms.CheckBox
+        Me.txtTaskNameFilter = New System.Windows.Forms.TextBox
+        Me.chbTaskDescriptionFilter = New System.Windows.Forms.CheckBox
+        Me.txtTaskDescriptionFilter = New System.Windows.Forms.TextBox
+        Me.chbTaskTypeFilter = New System.Windows.Forms.CheckBox
+        Me.txtTaskTypeFilter = New System.Windows.Forms.TextBox
+        Me.cmbServer = New System.Windows.Forms.ComboBox
+        Me.cmbFTPServer = New System.Windows.Forms.ComboBox
+        Me.txtMaintenanceRate.Text = "0"
+        Me.txtLicenseCount.Text = "0"
+        Me.txtLicensePrice.Text = "0"
+        For Each oControl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.txtMaintenanceRate, Me.txtLicenseCount, Me.txtLicensePrice, Me.chbTaskNameFilter, Me.txtTaskNameFilter, Me.chbTaskDescriptionFilter, Me.txtTaskDescriptionFilter, Me.chbTaskTypeFilter, Me.txtTaskTypeFilter, Me.cmbServer, Me.cmbFTPServer}
+            oControl.Visible = False
+            Me.panelCreateOrAnalyze.Controls.Add(oControl)
+        Next
         '
         'frmMain
         '

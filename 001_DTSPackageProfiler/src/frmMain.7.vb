@@ -16,7 +16,7 @@ Partial Public Class frmMain
     ''' Any exception from these lookups is caught and discarded. A failure during load leaves the
     ''' form open with the text box unchanged and shows no message.
     ''' </summary>
-    Private Sub FormLoaded(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub FormLoaded(ByVal sender As Object, ByVal e As EventArgs) Handles lvTaskSelect.SelectedIndexChanged
         Try
             ' The count check guards the read at index 0. With nothing selected, the text box
             ' keeps its current text instead of failing on an empty collection. Only the first
@@ -26,7 +26,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub HandleLinkLabelClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs)
+    Private Sub HandleLinkLabelClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles linkAbout.LinkClicked
         Try
             ' CStr turns the decoded value into a String before it is passed on. If starting the
             ' process throws, the exception is discarded and the click has no visible result.
@@ -39,7 +39,7 @@ Partial Public Class frmMain
     ''' The catch means a missing profiler never surfaces to the user; the cancel request is simply
     ''' lost.
     ''' </summary>
-    Private Sub CancelProfiling(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CancelProfiling(ByVal sender As Object, ByVal e As EventArgs) Handles linkImporySnapshot.LinkClicked
         Try
             ' This only raises CancelFlag on the stored profiler. Nothing here waits for a running
             ' pass to stop, and nothing clears the flag again. If the stored value is Nothing or
@@ -50,7 +50,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub ShowWarningMessage(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowWarningMessage(ByVal sender As Object, ByVal e As EventArgs) Handles rbOutputFile.CheckedChanged
         Try
             ' The message box appears only while the radio button returned by GetKwValue is
             ' checked. Otherwise the handler does nothing. Errors from the lookups or the box are
@@ -60,7 +60,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub RadioButtonCheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RadioButtonCheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbAnalyzeExecution.CheckedChanged
         ' This handler has no Try, so a sender that is not a RadioButton makes CType throw
         ' InvalidCastException out of the handler. Visibility follows the Checked state of
         ' whichever radio button raised the event, not of one fixed button.
@@ -71,7 +71,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub RefreshReportHeader(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RefreshReportHeader(ByVal sender As Object, ByVal e As EventArgs) Handles cboAuditFilter.SelectedIndexChanged
         Try
             ' The currency symbol comes first and the decoded text follows it. If either lookup
             ' throws, the label keeps its previous text.
@@ -126,23 +126,23 @@ Partial Public Class frmMain
         ''' stored as Nothing.
         ''' </summary>
         Friend Shared Sub AssignPrimaryLinkLabel(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).PrimaryLinkLabel = DirectCast(value, LinkLabel)
+            DirectCast(o, frmMain).linkAbout = DirectCast(value, LinkLabel)
         End Sub
 
         Friend Shared Sub AssignSecondaryLinkLabel(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).SecondaryLinkLabel = DirectCast(value, LinkLabel)
+            DirectCast(o, frmMain).linkPackageUpdate = DirectCast(value, LinkLabel)
         End Sub
 
         Friend Shared Sub AssignTertiaryLinkLabel(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).TertiaryLinkLabel = DirectCast(value, LinkLabel)
+            DirectCast(o, frmMain).linkSelectFolderSource = DirectCast(value, LinkLabel)
         End Sub
 
         Friend Shared Sub AssignPrimaryLabel(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).PrimaryLabel = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblStep1 = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignSecondaryLabel(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).SecondaryLabel = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblStep2 = DirectCast(value, Label)
         End Sub
 
         Friend Shared Function GetRootContainer4(ByVal o As Object) As Object
@@ -154,15 +154,15 @@ Partial Public Class frmMain
         End Function
 
         Friend Shared Sub AssignOptionCheckBox(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).OptionCheckBox = DirectCast(value, CheckBox)
+            DirectCast(o, frmMain).cbIncludeDTSFilesInSubdirectories = DirectCast(value, CheckBox)
         End Sub
 
         Friend Shared Sub AssignFirstTextBox(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).FirstTextBox = DirectCast(value, TextBox)
+            DirectCast(o, frmMain).txtInputFolder = DirectCast(value, TextBox)
         End Sub
 
         Friend Shared Sub AssignSecondTextBox(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).SecondTextBox = DirectCast(value, TextBox)
+            DirectCast(o, frmMain).txtOutputFolder = DirectCast(value, TextBox)
         End Sub
 
         Friend Shared Function GetRootContainer6(ByVal o As Object) As Object
@@ -170,319 +170,319 @@ Partial Public Class frmMain
         End Function
 
         Friend Shared Sub AssignMainWizardPanel(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).MainWizardPanel = DirectCast(value, WizardPanel)
+            DirectCast(o, frmMain).panelCreateOrAnalyze = DirectCast(value, WizardPanel)
         End Sub
 
         Friend Shared Sub AssignMainGroupBox(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).MainGroupBox = DirectCast(value, GroupBox)
+            DirectCast(o, frmMain).grpCreateOrAnalyze = DirectCast(value, GroupBox)
         End Sub
 
         Friend Shared Sub AssignFirstRadioButton(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).FirstRadioButton = DirectCast(value, RadioButton)
+            DirectCast(o, frmMain).rbCreateOnly = DirectCast(value, RadioButton)
         End Sub
 
         Friend Shared Sub AssignSecondRadioButton(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).SecondRadioButton = DirectCast(value, RadioButton)
+            DirectCast(o, frmMain).rbAnalyzeExecution = DirectCast(value, RadioButton)
         End Sub
 
         Friend Shared Sub AssignThirdRadioButton(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).ThirdRadioButton = DirectCast(value, RadioButton)
+            DirectCast(o, frmMain).rbCreateAndAnalyzeExecution = DirectCast(value, RadioButton)
         End Sub
 
         Friend Shared Sub AssignLabelM(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).ProfileStatusLabel = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblStep1CreateOrAnalyze = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelMUpper(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).ReportTitleLabel = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblStep2CreateOrAnalyze = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignSupplementaryLinkLabel(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).SupplementaryLinkLabel = DirectCast(value, LinkLabel)
+            DirectCast(o, frmMain).linkImporySnapshot = DirectCast(value, LinkLabel)
         End Sub
 
         Friend Shared Sub AssignPanel(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).MainPanel = DirectCast(value, Panel)
+            DirectCast(o, frmMain).pnlDetail = DirectCast(value, Panel)
         End Sub
 
         Friend Shared Sub AssignFourthRadioButton(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).FourthRadioButton = DirectCast(value, RadioButton)
+            DirectCast(o, frmMain).rbAuditOutput = DirectCast(value, RadioButton)
         End Sub
 
         Friend Shared Sub AssignFifthRadioButton(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).FifthRadioButton = DirectCast(value, RadioButton)
+            DirectCast(o, frmMain).rbSummaryOutput = DirectCast(value, RadioButton)
         End Sub
 
         Friend Shared Sub AssignLabelI(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label1 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblContainerCount = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelJ(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label2 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblPackageCount = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelJUpper(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label3 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblFolderCount = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelK(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label4 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblTotalContainerCount = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelH(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label5 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblTotalPackageCount = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelIAlt(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label6 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblTotalFolderCount = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignFirstButton(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).FirstButton = DirectCast(value, Button)
+            DirectCast(o, frmMain).btnEnqueuePackage = DirectCast(value, Button)
         End Sub
 
         Friend Shared Sub AssignSecondButton(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).SecondButton = DirectCast(value, Button)
+            DirectCast(o, frmMain).btnRemovePackage = DirectCast(value, Button)
         End Sub
 
         Friend Shared Sub AssignLabelA(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label7 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblDTSPackageSource = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignThirdButton(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).ThirdButton = DirectCast(value, Button)
+            DirectCast(o, frmMain).btnClearAllItems = DirectCast(value, Button)
         End Sub
 
         Friend Shared Sub AssignLabelAUpper(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label8 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblLabelFor_lblDTSPackageSource = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelB(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label9 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblLabel_lblConnectionCount = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelBUpper(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label10 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblLabel_lblVariableCount = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelC(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label11 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblLabel_lblTaskCount = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelCUpper(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label12 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblConnectionCount = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelD(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label13 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblVariableCount = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelDUpper(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label14 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblTaskCount = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignThirdTextBoxAlt(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).ThirdTextBox = DirectCast(value, TextBox)
+            DirectCast(o, frmMain).txtMaxRows = DirectCast(value, TextBox)
         End Sub
 
         Friend Shared Sub AssignLabelE(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label15 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblStep1RunReport = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelEUpper(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label16 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblStepOptionalStep4SelectedCount = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignFourthButton(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).FourthButton = DirectCast(value, Button)
+            DirectCast(o, frmMain).btnRemovePackageTotal = DirectCast(value, Button)
         End Sub
 
         Friend Shared Sub AssignFifthButton(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).FifthButton = DirectCast(value, Button)
+            DirectCast(o, frmMain).btnPrintReport = DirectCast(value, Button)
         End Sub
 
         Friend Shared Sub AssignSixthButton(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).SixthButton = DirectCast(value, Button)
+            DirectCast(o, frmMain).btnSaveReport = DirectCast(value, Button)
         End Sub
 
         Friend Shared Sub AssignSecondGroupBox(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).SecondGroupBox = DirectCast(value, GroupBox)
+            DirectCast(o, frmMain).grpOptionsStep3 = DirectCast(value, GroupBox)
         End Sub
 
         Friend Shared Sub AssignFirstCheckBox(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).FirstCheckBox = DirectCast(value, CheckBox)
+            DirectCast(o, frmMain).cbIncludeWarningsList = DirectCast(value, CheckBox)
         End Sub
 
         Friend Shared Sub AssignSecondCheckBox(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).SecondCheckBox = DirectCast(value, CheckBox)
+            DirectCast(o, frmMain).cbIncludeComponentTypes = DirectCast(value, CheckBox)
         End Sub
 
         Friend Shared Sub AssignThirdCheckBox(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).ThirdCheckBox = DirectCast(value, CheckBox)
+            DirectCast(o, frmMain).cbIncludePackageConfig = DirectCast(value, CheckBox)
         End Sub
 
         Friend Shared Sub AssignLabelF(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label17 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblLabel_chklstDetailLevel = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignFourthTextBox(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).FourthTextBox = DirectCast(value, TextBox)
+            DirectCast(o, frmMain).txtMaxConnectionStringLength = DirectCast(value, TextBox)
         End Sub
 
         Friend Shared Sub AssignLabelFUpper(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label18 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblLabel_txtMaxConnectionStringLength = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignFifthTextBox(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).FifthTextBox = DirectCast(value, TextBox)
+            DirectCast(o, frmMain).txtMaxBarLength = DirectCast(value, TextBox)
         End Sub
 
         Friend Shared Sub AssignLabelG(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label19 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblLabel_txtMaxBarLength = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignSixthTextBox(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).SixthTextBox = DirectCast(value, TextBox)
+            DirectCast(o, frmMain).txtMaxPropertyLength = DirectCast(value, TextBox)
         End Sub
 
         Friend Shared Sub AssignSeventhButton(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).SeventhButton = DirectCast(value, Button)
+            DirectCast(o, frmMain).btnReportOptionsOk = DirectCast(value, Button)
         End Sub
 
         Friend Shared Sub AssignEighthButton(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).EighthButton = DirectCast(value, Button)
+            DirectCast(o, frmMain).btnReportOptionsClearAllItems = DirectCast(value, Button)
         End Sub
 
         Friend Shared Sub AssignLabelGUpper(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label20 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblProfileDetail = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelHLower(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label21 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblCurrentSummaryTotal = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignSecondWizardPanel(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).SecondWizardPanel = DirectCast(value, WizardPanel)
+            DirectCast(o, frmMain).panelSelectSnapshot = DirectCast(value, WizardPanel)
         End Sub
 
         Friend Shared Sub AssignPrimaryReportViewer(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).ProfilerReportViewer = DirectCast(value, ReportViewer)
+            DirectCast(o, frmMain).reportViewerInstances = DirectCast(value, ReportViewer)
         End Sub
 
         Friend Shared Sub AssignLabelJd(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label22 = DirectCast(value, Label)
+            DirectCast(o, frmMain).labelFor_reportViewerInstance = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignSecondaryReportViewer(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).SecondaryReportViewer = DirectCast(value, ReportViewer)
+            DirectCast(o, frmMain).reportViewerExecutionHistory = DirectCast(value, ReportViewer)
         End Sub
 
         Friend Shared Sub AssignThirdWizardPanel(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).ThirdWizardPanel = DirectCast(value, WizardPanel)
+            DirectCast(o, frmMain).panelSelectTask = DirectCast(value, WizardPanel)
         End Sub
 
         Friend Shared Sub AssignLabelIp(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label23 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblStepOptionalStep4Duration = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignFourthLinkLabel(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).FourthLinkLabel = DirectCast(value, LinkLabel)
+            DirectCast(o, frmMain).linkOpenSnapshot = DirectCast(value, LinkLabel)
         End Sub
 
         Friend Shared Sub AssignLabelL(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label24 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblStep2SelectSnapshot = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelKUpper(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label25 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblStep1SelectSnapshot = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignNinthButton(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).NinthButton = DirectCast(value, Button)
+            DirectCast(o, frmMain).btnLoadSnapshot = DirectCast(value, Button)
         End Sub
 
         Friend Shared Sub AssignFirstColumnHeader(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).FirstColumnHeader = DirectCast(value, ColumnHeader)
+            DirectCast(o, frmMain).colvPackageFile = DirectCast(value, ColumnHeader)
         End Sub
 
         Friend Shared Sub AssignTenthButton(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).TenthButton = DirectCast(value, Button)
+            DirectCast(o, frmMain).btnSelectSnapshot = DirectCast(value, Button)
         End Sub
 
         Friend Shared Sub AssignSecondPanel(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).SecondPanel = DirectCast(value, Panel)
+            DirectCast(o, frmMain).pnlOptionalStep4 = DirectCast(value, Panel)
         End Sub
 
         Friend Shared Sub AssignLabelLUpper(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label26 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblStepOptionalStep4 = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignFourthCheckBox(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).FourthCheckBox = DirectCast(value, CheckBox)
+            DirectCast(o, frmMain).cbLoadSaveSnapshotList = DirectCast(value, CheckBox)
         End Sub
 
         Friend Shared Sub AssignEleventhButton(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).EleventhButton = DirectCast(value, Button)
+            DirectCast(o, frmMain).btnLoadHistory = DirectCast(value, Button)
         End Sub
 
         Friend Shared Sub AssignListView(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).MainListView = DirectCast(value, ListView)
+            DirectCast(o, frmMain).lvTaskSelect = DirectCast(value, ListView)
         End Sub
 
         Friend Shared Sub AssignSecondColumnHeader(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).SecondColumnHeader = DirectCast(value, ColumnHeader)
+            DirectCast(o, frmMain).colvTaskPackageName = DirectCast(value, ColumnHeader)
         End Sub
 
         Friend Shared Sub AssignThirdColumnHeader(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).ThirdColumnHeader = DirectCast(value, ColumnHeader)
+            DirectCast(o, frmMain).colvTaskName = DirectCast(value, ColumnHeader)
         End Sub
 
         Friend Shared Sub AssignFourthColumnHeader(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).FourthColumnHeader = DirectCast(value, ColumnHeader)
+            DirectCast(o, frmMain).colvTaskType = DirectCast(value, ColumnHeader)
         End Sub
 
         Friend Shared Sub AssignFifthColumnHeader(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).FifthColumnHeader = DirectCast(value, ColumnHeader)
+            DirectCast(o, frmMain).colvTaskDuration = DirectCast(value, ColumnHeader)
         End Sub
 
         Friend Shared Sub AssignLabelIb(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label27 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblStep2SelectTask = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelId(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label28 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblStep1SelectTask = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelIg(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label29 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblStep3 = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelIi(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label30 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblServer = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignSixthRadioButton(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).SixthRadioButton = DirectCast(value, RadioButton)
+            DirectCast(o, frmMain).rbFileSource = DirectCast(value, RadioButton)
         End Sub
 
         Friend Shared Sub AssignLabelIm(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).Label31 = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblConnectionStatus = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignLabelN(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).CurrencyCaptionLabel = DirectCast(value, Label)
+            DirectCast(o, frmMain).lblStep2Effects = DirectCast(value, Label)
         End Sub
 
         Friend Shared Sub AssignSeventhTextBox(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).SeventhTextBox = DirectCast(value, TextBox)
+            DirectCast(o, frmMain).txtAuditCommand = DirectCast(value, TextBox)
         End Sub
 
         Friend Shared Sub AssignEighthTextBox(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).EighthTextBox = DirectCast(value, TextBox)
+            DirectCast(o, frmMain).txtOutputCommand = DirectCast(value, TextBox)
         End Sub
 
         Friend Shared Sub AssignNinthTextBox(ByVal o As Object, ByVal value As Object)
-            DirectCast(o, frmMain).NinthTextBox = DirectCast(value, TextBox)
+            DirectCast(o, frmMain).txtLogFile = DirectCast(value, TextBox)
         End Sub
 
         Friend Shared Sub BeginInitObject(ByVal o As Object)
@@ -502,7 +502,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetMainWizardPanel(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).MainWizardPanel
+            Return DirectCast(o, frmMain).panelCreateOrAnalyze
         End Function
 
         Friend Shared Sub SuspendControlLayout2(ByVal o As Object)
@@ -510,7 +510,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetMainGroupBox(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).MainGroupBox
+            Return DirectCast(o, frmMain).grpCreateOrAnalyze
         End Function
 
         Friend Shared Sub SuspendControlLayout3(ByVal o As Object)
@@ -518,7 +518,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetPanel(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).MainPanel
+            Return DirectCast(o, frmMain).pnlDetail
         End Function
 
         Friend Shared Sub SuspendControlLayout4(ByVal o As Object)
@@ -530,7 +530,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondGroupBox(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondGroupBox
+            Return DirectCast(o, frmMain).grpOptionsStep3
         End Function
 
         Friend Shared Sub SuspendControlLayout6(ByVal o As Object)
@@ -542,7 +542,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondWizardPanel(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondWizardPanel
+            Return DirectCast(o, frmMain).panelSelectSnapshot
         End Function
 
         Friend Shared Sub SuspendControlLayout7(ByVal o As Object)
@@ -550,7 +550,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetThirdWizardPanel(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).ThirdWizardPanel
+            Return DirectCast(o, frmMain).panelSelectTask
         End Function
 
         Friend Shared Sub SuspendControlLayout8(ByVal o As Object)
@@ -562,7 +562,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondPanel(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondPanel
+            Return DirectCast(o, frmMain).pnlOptionalStep4
         End Function
 
         Friend Shared Sub SuspendControlLayout10(ByVal o As Object)
@@ -602,7 +602,7 @@ Partial Public Class frmMain
         End Function
 
         Friend Shared Function GetPrimaryLinkLabel(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLinkLabel
+            Return DirectCast(o, frmMain).linkAbout
         End Function
 
         Friend Shared Sub AddControl(ByVal o As Object, ByVal value As Object)
@@ -617,7 +617,7 @@ Partial Public Class frmMain
         End Function
 
         Friend Shared Function GetSecondaryLinkLabel(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLinkLabel
+            Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
         Friend Shared Sub AddControl2(ByVal o As Object, ByVal value As Object)
@@ -637,7 +637,7 @@ Partial Public Class frmMain
         End Function
 
         Friend Shared Function GetTertiaryLinkLabel(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).TertiaryLinkLabel
+            Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
         Friend Shared Sub AddControl4(ByVal o As Object, ByVal value As Object)
@@ -657,7 +657,7 @@ Partial Public Class frmMain
         End Function
 
         Friend Shared Function GetPrimaryLabel(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLabel
+            Return DirectCast(o, frmMain).lblStep1
         End Function
 
         Friend Shared Sub AddControl6(ByVal o As Object, ByVal value As Object)
@@ -669,7 +669,7 @@ Partial Public Class frmMain
         End Function
 
         Friend Shared Function GetSecondaryLabel(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLabel
+            Return DirectCast(o, frmMain).lblStep2
         End Function
 
         Friend Shared Sub AddControl7(ByVal o As Object, ByVal value As Object)
@@ -697,7 +697,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetPrimaryLinkLabel2(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLinkLabel
+            Return DirectCast(o, frmMain).linkAbout
         End Function
 
         Friend Shared Sub SetAnchor2(ByVal o As Object, ByVal value As AnchorStyles)
@@ -705,7 +705,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetPrimaryLinkLabel3(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLinkLabel
+            Return DirectCast(o, frmMain).linkAbout
         End Function
 
         Friend Shared Function GetResourceObject(ByVal o As Object, ByVal name As String) As Object
@@ -721,7 +721,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetPrimaryLinkLabel4(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLinkLabel
+            Return DirectCast(o, frmMain).linkAbout
         End Function
 
         Friend Shared Sub SetImageAlign(ByVal o As Object, ByVal value As ContentAlignment)
@@ -731,7 +731,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetPrimaryLinkLabel5(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLinkLabel
+            Return DirectCast(o, frmMain).linkAbout
         End Function
 
         Friend Shared Sub SetLocation2(ByVal o As Object, ByVal value As Point)
@@ -739,7 +739,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetPrimaryLinkLabel6(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLinkLabel
+            Return DirectCast(o, frmMain).linkAbout
         End Function
 
         Friend Shared Sub SetName2(ByVal o As Object, ByVal value As String)
@@ -747,7 +747,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetPrimaryLinkLabel7(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLinkLabel
+            Return DirectCast(o, frmMain).linkAbout
         End Function
 
         Friend Shared Sub SetSize2(ByVal o As Object, ByVal value As Size)
@@ -755,7 +755,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetPrimaryLinkLabel8(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLinkLabel
+            Return DirectCast(o, frmMain).linkAbout
         End Function
 
         Friend Shared Sub SetTabIndex2(ByVal o As Object, ByVal value As Integer)
@@ -763,7 +763,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetPrimaryLinkLabel9(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLinkLabel
+            Return DirectCast(o, frmMain).linkAbout
         End Function
 
         Friend Shared Sub SetTabStop(ByVal o As Object, ByVal value As Boolean)
@@ -773,7 +773,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetPrimaryLinkLabel10(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLinkLabel
+            Return DirectCast(o, frmMain).linkAbout
         End Function
 
         Friend Shared Sub SetText(ByVal o As Object, ByVal value As String)
@@ -783,7 +783,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetPrimaryLinkLabel11(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLinkLabel
+            Return DirectCast(o, frmMain).linkAbout
         End Function
 
         Friend Shared Sub SetTextAlign(ByVal o As Object, ByVal value As ContentAlignment)
@@ -793,7 +793,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondaryLinkLabel2(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLinkLabel
+            Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
         Friend Shared Sub SetAnchor3(ByVal o As Object, ByVal value As AnchorStyles)
@@ -801,7 +801,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondaryLinkLabel3(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLinkLabel
+            Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
         Friend Shared Function GetResourceObject2(ByVal o As Object, ByVal name As String) As Object
@@ -813,7 +813,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondaryLinkLabel4(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLinkLabel
+            Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
         Friend Shared Sub SetImageAlign2(ByVal o As Object, ByVal value As ContentAlignment)
@@ -821,7 +821,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondaryLinkLabel5(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLinkLabel
+            Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
         Friend Shared Sub SetLocation3(ByVal o As Object, ByVal value As Point)
@@ -829,7 +829,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondaryLinkLabel6(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLinkLabel
+            Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
         Friend Shared Sub SetName3(ByVal o As Object, ByVal value As String)
@@ -837,7 +837,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondaryLinkLabel7(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLinkLabel
+            Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
         Friend Shared Sub SetSize3(ByVal o As Object, ByVal value As Size)
@@ -845,7 +845,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondaryLinkLabel8(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLinkLabel
+            Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
         Friend Shared Sub SetTabIndex3(ByVal o As Object, ByVal value As Integer)
@@ -853,7 +853,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondaryLinkLabel9(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLinkLabel
+            Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
         Friend Shared Sub SetTabStop2(ByVal o As Object, ByVal value As Boolean)
@@ -861,7 +861,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondaryLinkLabel10(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLinkLabel
+            Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
         Friend Shared Sub SetText2(ByVal o As Object, ByVal value As String)
@@ -869,7 +869,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondaryLinkLabel11(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLinkLabel
+            Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
         Friend Shared Sub SetTextAlign2(ByVal o As Object, ByVal value As ContentAlignment)
@@ -921,7 +921,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetTertiaryLinkLabel2(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).TertiaryLinkLabel
+            Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
         Friend Shared Sub SetAnchor5(ByVal o As Object, ByVal value As AnchorStyles)
@@ -929,7 +929,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetTertiaryLinkLabel3(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).TertiaryLinkLabel
+            Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
         Friend Shared Function GetResourceObject4(ByVal o As Object, ByVal name As String) As Object
@@ -941,7 +941,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetTertiaryLinkLabel4(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).TertiaryLinkLabel
+            Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
         Friend Shared Sub SetImageAlign4(ByVal o As Object, ByVal value As ContentAlignment)
@@ -949,7 +949,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetTertiaryLinkLabel5(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).TertiaryLinkLabel
+            Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
         Friend Shared Sub SetLocation5(ByVal o As Object, ByVal value As Point)
@@ -957,7 +957,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetTertiaryLinkLabel6(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).TertiaryLinkLabel
+            Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
         Friend Shared Sub SetName5(ByVal o As Object, ByVal value As String)
@@ -965,7 +965,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetTertiaryLinkLabel7(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).TertiaryLinkLabel
+            Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
         Friend Shared Sub SetSize5(ByVal o As Object, ByVal value As Size)
@@ -973,7 +973,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetTertiaryLinkLabel8(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).TertiaryLinkLabel
+            Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
         Friend Shared Sub SetTabIndex5(ByVal o As Object, ByVal value As Integer)
@@ -981,7 +981,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetTertiaryLinkLabel9(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).TertiaryLinkLabel
+            Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
         Friend Shared Sub SetTabStop4(ByVal o As Object, ByVal value As Boolean)
@@ -989,7 +989,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetTertiaryLinkLabel10(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).TertiaryLinkLabel
+            Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
         Friend Shared Sub SetText4(ByVal o As Object, ByVal value As String)
@@ -997,7 +997,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetTertiaryLinkLabel11(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).TertiaryLinkLabel
+            Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
         Friend Shared Sub SetTextAlign4(ByVal o As Object, ByVal value As ContentAlignment)
@@ -1005,7 +1005,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetTertiaryLinkLabel12(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).TertiaryLinkLabel
+            Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
         Friend Shared Sub SetVisible(ByVal o As Object, ByVal value As Boolean)
@@ -1052,7 +1052,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetPrimaryLabel2(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLabel
+            Return DirectCast(o, frmMain).lblStep1
         End Function
 
         Friend Shared Sub SetAnchor7(ByVal o As Object, ByVal value As AnchorStyles)
@@ -1060,7 +1060,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetPrimaryLabel3(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLabel
+            Return DirectCast(o, frmMain).lblStep1
         End Function
 
         Friend Shared Sub SetLocation7(ByVal o As Object, ByVal value As Point)
@@ -1068,7 +1068,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetPrimaryLabel4(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLabel
+            Return DirectCast(o, frmMain).lblStep1
         End Function
 
         Friend Shared Sub SetName7(ByVal o As Object, ByVal value As String)
@@ -1076,7 +1076,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetPrimaryLabel5(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLabel
+            Return DirectCast(o, frmMain).lblStep1
         End Function
 
         Friend Shared Sub SetSize7(ByVal o As Object, ByVal value As Size)
@@ -1085,7 +1085,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetPrimaryLabel6(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLabel
+            Return DirectCast(o, frmMain).lblStep1
         End Function
 
         Friend Shared Sub SetTabIndex6(ByVal o As Object, ByVal value As Integer)
@@ -1093,7 +1093,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetPrimaryLabel7(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).PrimaryLabel
+            Return DirectCast(o, frmMain).lblStep1
         End Function
 
         Friend Shared Sub SetLabelText(ByVal o As Object, ByVal value As String)
@@ -1102,7 +1102,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondaryLabel2(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLabel
+            Return DirectCast(o, frmMain).lblStep2
         End Function
 
         Friend Shared Sub SetAutoSize(ByVal o As Object, ByVal value As Boolean)
@@ -1112,7 +1112,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondaryLabel3(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLabel
+            Return DirectCast(o, frmMain).lblStep2
         End Function
 
         Friend Shared Sub SetFont(ByVal o As Object, ByVal value As Object)
@@ -1121,7 +1121,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondaryLabel4(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLabel
+            Return DirectCast(o, frmMain).lblStep2
         End Function
 
         Friend Shared Sub SetLocation8(ByVal o As Object, ByVal value As Point)
@@ -1129,7 +1129,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondaryLabel5(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLabel
+            Return DirectCast(o, frmMain).lblStep2
         End Function
 
         Friend Shared Sub SetName8(ByVal o As Object, ByVal value As String)
@@ -1137,7 +1137,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondaryLabel6(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLabel
+            Return DirectCast(o, frmMain).lblStep2
         End Function
 
         Friend Shared Sub SetSize8(ByVal o As Object, ByVal value As Size)
@@ -1145,7 +1145,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondaryLabel7(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLabel
+            Return DirectCast(o, frmMain).lblStep2
         End Function
 
         Friend Shared Sub SetTabIndex7(ByVal o As Object, ByVal value As Integer)
@@ -1153,7 +1153,7 @@ Partial Public Class frmMain
         End Sub
 
         Friend Shared Function GetSecondaryLabel8(ByVal o As Object) As Object
-            Return DirectCast(o, frmMain).SecondaryLabel
+            Return DirectCast(o, frmMain).lblStep2
         End Function
 
         Friend Shared Sub SetLabelText2(ByVal o As Object, ByVal value As String)
@@ -1310,6 +1310,98 @@ Partial Public Class frmMain
         Friend Shared Function GetImages16(ByVal o As Object) As Object
             Return DirectCast(o, ImageList).Images
         End Function
+
+        Friend Shared Function GetKmValueForRun(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).lvTaskSelect
+        End Function
+
+        Friend Shared Function GetSelectedItemsForRun(ByVal o As Object) As Object
+            Return DirectCast(o, ListView).SelectedItems
+        End Function
+
+        Friend Shared Function GetSelectedCountForRun(ByVal o As Object) As Integer
+            Return DirectCast(o, ListView.SelectedListViewItemCollection).Count
+        End Function
+
+        Friend Shared Function GetKmValueForStop(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).lvTaskSelect
+        End Function
+
+        Friend Shared Function GetSelectedItemsForStop(ByVal o As Object) As Object
+            Return DirectCast(o, ListView).SelectedItems
+        End Function
+
+        Friend Shared Function GetSelectedItemAtForStop(ByVal o As Object, ByVal index As Integer) As Object
+            Return DirectCast(o, ListView.SelectedListViewItemCollection)(index)
+        End Function
+
+        Friend Shared Function GetItemTextForStop(ByVal o As Object) As Object
+            Return DirectCast(o, ListViewItem).Text
+        End Function
+
+        Friend Shared Function GetIjValueForRun(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).txtProfilerCommand
+        End Function
+
+        Friend Shared Sub SetTextBoxValue(ByVal o As Object, ByVal value As Object)
+            DirectCast(o, TextBox).Text = CStr(value)
+        End Sub
+
+        Friend Shared Sub StartProcessForUrl(ByVal url As String)
+            Process.Start(url)
+        End Sub
+
+        Friend Shared Function GetOProfilerValue(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).oProfiler
+        End Function
+
+        Friend Shared Function GetKwValue(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).rbOutputFile
+        End Function
+
+        Friend Shared Function IsRadioCheckedForExport(ByVal o As Object) As Boolean
+            Return DirectCast(o, RadioButton).Checked
+        End Function
+
+        Friend Shared Function ShowErrorBox(ByVal prompt As Object, ByVal style As MsgBoxStyle, ByVal title As Object) As MsgBoxResult
+            Return MsgBox(prompt, style, title)
+        End Function
+
+        Friend Shared Function IsRadioCheckedForSave(ByVal o As Object) As Boolean
+            Return DirectCast(o, RadioButton).Checked
+        End Function
+
+        Friend Shared Function GetKlValue(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).cbIncludeDTSFilesInSubdirectories
+        End Function
+
+        Friend Shared Sub SetControlVisibleForSave(ByVal o As Object, ByVal value As Boolean)
+            DirectCast(o, Control).Visible = value
+        End Sub
+
+        Friend Shared Function GetKlValueForShow(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).cbIncludeDTSFilesInSubdirectories
+        End Function
+
+        Friend Shared Sub SetControlVisibleForShow(ByVal o As Object, ByVal value As Boolean)
+            DirectCast(o, Control).Visible = value
+        End Sub
+
+        Friend Shared Function GetDValue(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).lblVariableCount
+        End Function
+
+        Friend Shared Function ConcatTwoForLabel(ByVal a As Object, ByVal b As String) As String
+            Return String.Concat(a, b)
+        End Function
+
+        Friend Shared Function GetCurrencySymbol(ByVal o As Object) As Object
+            Return DirectCast(o, frmMain).CurrancySymbol
+        End Function
+
+        Friend Shared Sub SetLabelText10(ByVal o As Object, ByVal value As String)
+            DirectCast(o, Label).Text = value
+        End Sub
 
     End Class
 End Class

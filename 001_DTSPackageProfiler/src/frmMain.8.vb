@@ -25,4 +25,24 @@ Partial Public Class frmMain
         TP_SSIS_VALIDATE
     End Enum
 
+    ''' <summary>
+    ''' The task-type checklist on the estimate page. Items are checked by their text, and all at once.
+    ''' </summary>
+    Friend Class TaskCheckedListBox
+        Inherits CheckedListBox
+
+        Public Overloads Sub SetItemChecked(ByVal sText As String, ByVal bValue As Boolean)
+            For iIndex As Integer = 0 To Me.Items.Count - 1
+                If Me.Items(iIndex).ToString() = sText Then Me.SetItemChecked(iIndex, bValue)
+            Next
+        End Sub
+
+        Public Sub SetAllItemsChecked(ByVal bValue As Boolean)
+            For iIndex As Integer = 0 To Me.Items.Count - 1
+                Me.SetItemChecked(iIndex, bValue)
+            Next
+        End Sub
+
+    End Class
+
 End Class

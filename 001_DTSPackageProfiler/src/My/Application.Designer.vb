@@ -1,4 +1,25 @@
 Namespace My
+
+    ''' <summary>
+    ''' The program starts here (MyType WindowsForms): frmMain is the main form, and the settings are
+    ''' saved when it closes.
+    ''' </summary>
     Partial Friend Class MyApplication
+
+        <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
+        Public Sub New()
+            MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+            Me.IsSingleInstance = False
+            Me.EnableVisualStyles = True
+            Me.SaveMySettingsOnExit = True
+            Me.ShutdownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
+        End Sub
+
+        <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.DTSPackageProfiler.frmMain
+        End Sub
+
     End Class
+
 End Namespace
