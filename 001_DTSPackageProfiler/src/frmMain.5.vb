@@ -44,10 +44,10 @@ Partial Public Class frmMain
 
       ' Prepare source info for filter task
       For Each drRow In _locationTable.Rows
-        ' Keys come from column 3 and values from columns 1 and 2. Both value columns must convert
-        ' to Double, or the report build fails and the error is rethrown.
-        AddSetHashTableValue(htPackageToServer, drRow(3), CDbl(drRow(1)))
-        AddSetHashTableValue(htPackageToFolder, drRow(3), CDbl(drRow(2)))
+        ' Keys come from column 4 (the task type) and values from columns 1 and 2. Both value columns
+        ' must convert to Double, or the report build fails and the error is rethrown.
+        AddSetHashTableValue(htPackageToServer, drRow(4), CDbl(drRow(1)))
+        AddSetHashTableValue(htPackageToFolder, drRow(4), CDbl(drRow(2)))
       Next
 
       ' Only checked folder entries are passed. The item Value is the key and its Text is the
@@ -302,10 +302,10 @@ Partial Public Class frmMain
         .Name = CStr(StringTable.DecodeText091())
 
         strPackageList = ""
-        ' Each row becomes column 3, column 1 and column 2, joined by separators and ending with
+        ' Each row becomes column 4, column 1 and column 2, joined by separators and ending with
         ' the list separator.
         For Each drRow In _locationTable.Rows
-          strPackageList = CStr(strPackageList & drRow(3) & StringTable.DecodeText092() & drRow(1) & StringTable.DecodeText093() & drRow(2) & StringTable.DecodeText087())
+          strPackageList = CStr(strPackageList & drRow(4) & StringTable.DecodeText092() & drRow(1) & StringTable.DecodeText093() & drRow(2) & StringTable.DecodeText087())
         Next
 
         .Values.Add(strPackageList)
