@@ -8,49 +8,49 @@ Partial Public Class ListItemSearch
     ''' order in which RefreshListItems appends job sub-items to each row.
     ''' </summary>
     Private Sub ResizeJobColumns()
-        If Me.lvwItems.Columns.IndexOf(Me.colNextRunDate) < 0 Then
-            Dim iIndex As Integer = Me.lvwItems.Columns.Add(Me.colNextRunDate)
-            Me.lvwItems.Columns(iIndex).Width = 100
-            iIndex = Me.lvwItems.Columns.Add(Me.colJobName)
-            Me.lvwItems.Columns(iIndex).Width = 350
-            iIndex = Me.lvwItems.Columns.Add(Me.colNextRunTime)
-            Me.lvwItems.Columns(iIndex).Width = 100
-            iIndex = Me.lvwItems.Columns.Add(Me.colJobType)
-            Me.lvwItems.Columns(iIndex).Width = 60
+        If Me.lvItemsSelected.Columns.IndexOf(Me.lvColLastExecDate) < 0 Then
+            Dim iIndex As Integer = Me.lvItemsSelected.Columns.Add(Me.lvColLastExecDate)
+            Me.lvItemsSelected.Columns(iIndex).Width = 100
+            iIndex = Me.lvItemsSelected.Columns.Add(Me.lvColJobName)
+            Me.lvItemsSelected.Columns(iIndex).Width = 350
+            iIndex = Me.lvItemsSelected.Columns.Add(Me.lvColJobCreateDate)
+            Me.lvItemsSelected.Columns(iIndex).Width = 100
+            iIndex = Me.lvItemsSelected.Columns.Add(Me.lvColStatus)
+            Me.lvItemsSelected.Columns(iIndex).Width = 60
         End If
     End Sub
 
     ''' <summary>
-    ''' Removes both migration columns together; the presence of colMigrationDate stands for the
+    ''' Removes both migration columns together; the presence of lvColLastMigrated stands for the
     ''' pair.
     ''' </summary>
     Private Sub PositionJobDetail()
-        If Me.lvwItems.Columns.IndexOf(Me.colMigrationDate) >= 0 Then
-            Me.lvwItems.Columns.Remove(Me.colMigrationDate)
-            Me.lvwItems.Columns.Remove(Me.colMigrationStatus)
+        If Me.lvItemsSelected.Columns.IndexOf(Me.lvColLastMigrated) >= 0 Then
+            Me.lvItemsSelected.Columns.Remove(Me.lvColLastMigrated)
+            Me.lvItemsSelected.Columns.Remove(Me.lvColLastMigrationStatus)
         End If
     End Sub
 
     ''' <summary>
-    ''' Adds the migration columns only once, guarded by colMigrationDate being absent.
+    ''' Adds the migration columns only once, guarded by lvColLastMigrated being absent.
     ''' </summary>
     Private Sub ResizeMigrationColumns()
-        If Me.lvwItems.Columns.IndexOf(Me.colMigrationDate) < 0 Then
-            Dim iIndex As Integer = Me.lvwItems.Columns.Add(Me.colMigrationDate)
-            Me.lvwItems.Columns(iIndex).Width = 100
-            iIndex = Me.lvwItems.Columns.Add(Me.colMigrationStatus)
-            Me.lvwItems.Columns(iIndex).Width = 60
+        If Me.lvItemsSelected.Columns.IndexOf(Me.lvColLastMigrated) < 0 Then
+            Dim iIndex As Integer = Me.lvItemsSelected.Columns.Add(Me.lvColLastMigrated)
+            Me.lvItemsSelected.Columns(iIndex).Width = 100
+            iIndex = Me.lvItemsSelected.Columns.Add(Me.lvColLastMigrationStatus)
+            Me.lvItemsSelected.Columns(iIndex).Width = 60
         End If
     End Sub
 
     Public ReadOnly Property IsJobDetailVisible() As Boolean
         Get
-            Return Me.chkShowJobs.Checked
+            Return Me.chkJobDetail.Checked
         End Get
     End Property
     Public ReadOnly Property IsMigrationDetailVisible() As Boolean
         Get
-            Return Me.chkShowMigration.Checked
+            Return Me.chkShowLastMigation.Checked
         End Get
     End Property
 
@@ -78,18 +78,18 @@ Partial Public Class ListItemSearch
 
         Try
             If Me.IsJobDetailVisible Then
-                Me.ShowHideJobDetail(Me.chkShowJobs.Checked, False)
+                Me.ShowHideJobDetail(Me.chkJobDetail.Checked, False)
             Else
                 Me.ShowHideJobDetail(False, False)
             End If
 
             If Me.IsMigrationDetailVisible Then
-                Me.ShowHideMigrationDetail(Me.chkShowMigration.Checked, False)
+                Me.ShowHideMigrationDetail(Me.chkShowLastMigation.Checked, False)
             Else
                 Me.ShowHideMigrationDetail(False, False)
             End If
 
-            Me.ShowLocationColumn(Me.SupportMultiLocation)
+            Me.UpdateDetailScroll(Me.SupportMultiLocation)
 
             ' CheckItemsByPackage resets _isLoading in its own Finally, so when bLoadCheckedItems
             ' is True the flag is already False before this refresh ends.
@@ -99,7 +99,7 @@ Partial Public Class ListItemSearch
 
             RaiseEvent LoadingStart()
 
-            Me.lvwItems.BeginUpdate()
+            Me.lvItemsSelected.BeginUpdate()
             ' FilteredItems is filled only when search text is present, so with an empty filter it
             ' stays empty after a refresh.
             Me.FilteredItems.Clear()
@@ -110,9 +110,9 @@ Partial Public Class ListItemSearch
                 Me.CheckedItems.Clear()
             End If
 
-            Me.lvwItems.Items.Clear()
+            Me.lvItemsSelected.Items.Clear()
 
-            Dim iItemCount As Integer = Me.Items.Count
+            Dim iItemCount As Integer = Me.SearchItems.Count
             Dim sPkgGUID As String = ""
             Dim iStartIndex As Integer
             Dim iEndIndex As Integer
@@ -120,17 +120,17 @@ Partial Public Class ListItemSearch
             ' Both range values at 0 mean the whole list. Otherwise the values are 1-based
             ' positions, so start 3 and end 5 give indexes 2 to 4. Positions are not clamped to
             ' Items.Count.
-            If Me.nudRangeStart.Value = 0 And Me.nudRangeEnd.Value = 0 Then
+            If Me.updownFrom.Value = 0 And Me.updownTo.Value = 0 Then
                 iStartIndex = 0
                 iEndIndex = iItemCount - 1
             Else
-                iStartIndex = CInt(IIf(Me.nudRangeStart.Value > 0, Me.nudRangeStart.Value - 1, 0))
-                iEndIndex = CInt(IIf(Me.nudRangeEnd.Value > 0, Me.nudRangeEnd.Value - 1, 0))
+                iStartIndex = CInt(IIf(Me.updownFrom.Value > 0, Me.updownFrom.Value - 1, 0))
+                iEndIndex = CInt(IIf(Me.updownTo.Value > 0, Me.updownTo.Value - 1, 0))
             End If
 
 
             For i As Integer = iStartIndex To iEndIndex
-                Dim oInfo As ListItem = Me.Items(i)
+                Dim oInfo As ListItem = Me.SearchItems(i)
                 oListViewItem = Nothing
 
                 Try
@@ -146,7 +146,7 @@ Partial Public Class ListItemSearch
                 Dim bInFilteredPackages As Boolean = False
                 Dim bInScheduledPackages As Boolean = False
                 ' Case-insensitive substring match on the display name.
-                If Not String.IsNullOrEmpty(Me.SearchFilter) AndAlso oInfo.DisplayName.ToUpper().IndexOf(Me.SearchFilter.ToUpper()) >= 0 Then
+                If Not String.IsNullOrEmpty(Me.SearchColumnValue) AndAlso oInfo.DisplayName.ToUpper().IndexOf(Me.SearchColumnValue.ToUpper()) >= 0 Then
                     Me.FilteredItems.Add(oInfo)
                     oListViewItem = New ListViewItem
                     ' SubItems(0) holds the item's own text, so the display name is always
@@ -156,22 +156,22 @@ Partial Public Class ListItemSearch
                     If Me.SupportMultiLocation Then
                         oSubItem1 = oListViewItem.SubItems.Add(oInfo.ConnectionInfo.DataSource)
                     End If
-                    oListViewItem.Tag = oInfo.GUID
+                    oListViewItem.Tag = oInfo.ConnectionInfo
                     bInFilteredPackages = True
-                ElseIf String.IsNullOrEmpty(Me.SearchFilter) Then
+                ElseIf String.IsNullOrEmpty(Me.SearchColumnValue) Then
                     oListViewItem = New ListViewItem
                     oSubItem = oListViewItem.SubItems.Add(oInfo.DisplayName)
                     If Me.SupportMultiLocation Then
                         oSubItem1 = oListViewItem.SubItems.Add(oInfo.ConnectionInfo.DataSource)
                     End If
-                    oListViewItem.Tag = oInfo.GUID
+                    oListViewItem.Tag = oInfo.ConnectionInfo
                     bInFilteredPackages = True
                 End If
 
 
                 ' Four blank job cells are reserved here and filled after the row is added. The
                 ' row exists in the list while its job text is still empty.
-                If Me.chkShowJobs.Checked AndAlso oListViewItem IsNot Nothing Then
+                If Me.chkJobDetail.Checked AndAlso oListViewItem IsNot Nothing Then
                     bInScheduledPackages = True
                     oSubItem2 = oListViewItem.SubItems.Add("")
                     oSubItem3 = oListViewItem.SubItems.Add("")
@@ -180,7 +180,7 @@ Partial Public Class ListItemSearch
                 End If
 
                 If bInFilteredPackages = True Then
-                    Me.lvwItems.Items.Add(oListViewItem)
+                    Me.lvItemsSelected.Items.Add(oListViewItem)
                 End If
 
                 If bInScheduledPackages = True Then
@@ -243,7 +243,7 @@ Partial Public Class ListItemSearch
         Catch ex As Exception
             Debug.WriteLine(ex.Message)
         Finally
-            Me.lvwItems.EndUpdate()
+            Me.lvItemsSelected.EndUpdate()
             Me._isLoading = False
 
             RaiseEvent LoadingFinish()
@@ -278,7 +278,7 @@ Partial Public Class ListItemSearch
             Return ""
         End If
     End Function
-    Public ReadOnly Property Items() As ListItemCollection
+    Public ReadOnly Property SearchItems() As ListItemCollection
         Get
             Return Me._items
         End Get
@@ -304,12 +304,12 @@ Partial Public Class ListItemSearch
             Return Me._filteredItems
         End Get
     End Property
-    Public Property SearchFilter() As String
+    Public Property SearchColumnValue() As String
         Get
-            Return Me.txtSearch.Text
+            Return Me.txtSearchFilter.Text
         End Get
         Set(ByVal Value As String)
-            Me.txtSearch.Text = Value
+            Me.txtSearchFilter.Text = Value
         End Set
     End Property
 
@@ -322,31 +322,31 @@ Partial Public Class ListItemSearch
     End Sub
 
     Public Sub ClearFilter()
-        Me.txtSearch.Text = ""
-        Me.nudRangeStart.Value = 0
-        Me.nudRangeEnd.Value = 0
+        Me.txtSearchFilter.Text = ""
+        Me.updownFrom.Value = 0
+        Me.updownTo.Value = 0
         Me.ApplyFilter()
     End Sub
 
     Private Sub UpdateItemCount()
         Dim iCount As Integer
         ' Shows visible rows against all items, regardless of filter.
-        Me.lblFilterResults.Text = Me.lvwItems.Items.Count & CStr(ResourceLookup.StringTable.ReadEntry298()) & Me._items.Count
+        Me.lblTotal.Text = Me.lvItemsSelected.Items.Count & CStr(ResourceLookup.StringTable.ReadEntry298()) & Me._items.Count
         Me.OnFilterChanged()
 
         ' Only the search text, not the range, switches to counting checked rows that are visible.
         ' Otherwise every checked item counts.
-        If Not String.IsNullOrEmpty(Me.txtSearch.Text) Then
-            For Each oItem As ListViewItem In Me.lvwItems.CheckedItems
+        If Not String.IsNullOrEmpty(Me.txtSearchFilter.Text) Then
+            For Each oItem As ListViewItem In Me.lvItemsSelected.CheckedItems
                 iCount += 1
             Next
         Else
             iCount = Me._checkedItems.Count
         End If
-        Me.lblCheckedResults.Text = iCount & CStr(ResourceLookup.StringTable.ReadEntry298()) & Me._checkedItems.Count
+        Me.lblSelected.Text = iCount & CStr(ResourceLookup.StringTable.ReadEntry298()) & Me._checkedItems.Count
     End Sub
 
-    Private Sub HandleSearchKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub HandleSearchKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtSearchFilter.KeyDown
         Try
             If e.KeyCode = Keys.Return Then Me.ApplyFilter()
         Catch ex As Exception
@@ -356,16 +356,16 @@ Partial Public Class ListItemSearch
 
     Public Sub OnFilterChanged()
         ' The buttons stay disabled only when there is no text and both range values are 0.
-        If String.IsNullOrEmpty(Me.txtSearch.Text) AndAlso Me.nudRangeStart.Value = 0 AndAlso Me.nudRangeEnd.Value = 0 Then
-            Me.btnClearFilter.Enabled = False
-            Me.btnCheckFiltered.Enabled = False
+        If String.IsNullOrEmpty(Me.txtSearchFilter.Text) AndAlso Me.updownFrom.Value = 0 AndAlso Me.updownTo.Value = 0 Then
+            Me.cmdClearFilter.Enabled = False
+            Me.cmdFilter.Enabled = False
         Else
-            Me.btnClearFilter.Enabled = True
-            Me.btnCheckFiltered.Enabled = True
+            Me.cmdClearFilter.Enabled = True
+            Me.cmdFilter.Enabled = True
         End If
     End Sub
 
-    Private Sub HandleFilterLoad(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HandleFilterLoad(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Try
             Me.OnFilterChanged()
         Catch ex As Exception
@@ -376,25 +376,25 @@ Partial Public Class ListItemSearch
     Private Sub CheckItemsByPackage()
         Try
             Me._isLoading = True
-            Me.lvwItems.BeginUpdate()
+            Me.lvItemsSelected.BeginUpdate()
             ' The checked list is rebuilt from scratch on each call.
-            Me.lstCheckedItems.Items.Clear()
+            Me.lstSelected.Items.Clear()
 
             For Each oProj As ListItem In Me._checkedItems
-                For Each oView As ListViewItem In Me.lvwItems.Items
+                For Each oView As ListViewItem In Me.lvItemsSelected.Items
                     ' Rows are matched by display name ignoring case, so every visible row sharing
                     ' a checked name is checked and listed.
                     If oView.SubItems(1).Text.ToUpper() = oProj.DisplayName.ToUpper() Then
                         oView.Checked = True
-                        oView.BackColor = Me.SelectedItemColor
-                        Me.lstCheckedItems.Items.Add(oView.SubItems(1).Text)
+                        oView.BackColor = Me.SelectedColor
+                        Me.lstSelected.Items.Add(oView.SubItems(1).Text)
                     End If
                 Next
             Next
         Catch ex As Exception
             Throw ex
         Finally
-            Me.lvwItems.EndUpdate()
+            Me.lvItemsSelected.EndUpdate()
             Me._isLoading = False
         End Try
     End Sub

@@ -11,12 +11,12 @@ Partial Public Class ListItemSearch
 
 #Region "Events"
 
-    Private Sub OnItemChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs)
+    Private Sub OnItemChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles lvItemsSelected.ItemChecked
 
         Try
             ' Bulk operations (uncheck all, check all, column sort) set _isLoading so that this
             ' handler skips each per-item event. Those operations rebuild _checkedItems and
-            ' ResultListBox themselves.
+            ' lstSelected themselves.
             If Me._isLoading Then Exit Sub
 
             Dim bCheckAllSelected As Boolean = False
@@ -25,7 +25,7 @@ Partial Public Class ListItemSearch
 
             If e.Item.Checked Then
                 'item check status changed in checked direction
-                e.Item.BackColor = Me.SelectedItemColor
+                e.Item.BackColor = Me.SelectedColor
 
                 'look for an existing entry (can occur after copy/remove of selected items)
                 For iRowIndex = Me._checkedItems.Count - 1 To 0 Step -1
@@ -45,10 +45,10 @@ Partial Public Class ListItemSearch
                                             "", e.Item)
                 oListItemCopy.Tag = e.Item.Tag
                 Me._checkedItems.Add(oListItemCopy)
-                Me.ResultListBox.Items.Add(e.Item.SubItems.Item(1).Text)
+                Me.lstSelected.Items.Add(e.Item.SubItems.Item(1).Text)
             Else
                 'item check status changed in unchecked direction
-                e.Item.BackColor = Me.UnSelectedItemColor
+                e.Item.BackColor = Me.UnSelectedColor
 
                 'remove any checked entries
                 For iRowIndex = Me._checkedItems.Count - 1 To 0 Step -1
@@ -80,26 +80,26 @@ Partial Public Class ListItemSearch
     ''' </summary>
     Private Sub RemoveItemByName(ByVal sFileName As String)
 
-        For iIndex As Integer = Me.ResultListBox.Items.Count - 1 To 0 Step -1
-            If CStr(Me.ResultListBox.Items.Item(iIndex)).ToUpper() = sFileName.ToUpper() Then
-                Me.ResultListBox.Items.RemoveAt(iIndex)
+        For iIndex As Integer = Me.lstSelected.Items.Count - 1 To 0 Step -1
+            If CStr(Me.lstSelected.Items.Item(iIndex)).ToUpper() = sFileName.ToUpper() Then
+                Me.lstSelected.Items.RemoveAt(iIndex)
                 Exit Sub
             End If
         Next
 
     End Sub
 
-    Private Sub UncheckAllItems(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub UncheckAllItems(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdUnselectAll.Click, cmdRemoveAll.Click
 
         Try
             ' Set before unchecking so OnItemChecked ignores every item; both lists are cleared
             ' here in one step instead.
             Me._isLoading = True
             Me._checkedItems.Clear()
-            Me.ResultListBox.Items.Clear()
+            Me.lstSelected.Items.Clear()
             Dim my_lvItem As ListViewItem
-            For Each my_lvItem In Me.ItemListView.Items
-                my_lvItem.BackColor = Me.UnSelectedItemColor
+            For Each my_lvItem In Me.lvItemsSelected.Items
+                my_lvItem.BackColor = Me.UnSelectedColor
                 my_lvItem.Checked = False
             Next
 
@@ -117,25 +117,25 @@ Partial Public Class ListItemSearch
 
     End Sub
 
-    Private Sub RebuildListItems(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RebuildListItems(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSelectAll.Click
 
         Try
             ' Both lists are cleared first, so every row is added exactly once, with no duplicate
             ' check needed.
             Me._isLoading = True
             Me._checkedItems.Clear()
-            Me.ResultListBox.Items.Clear()
+            Me.lstSelected.Items.Clear()
             Dim oListItem As ListItem
             Dim my_lvItem As ListViewItem
-            For Each my_lvItem In Me.ItemListView.Items
-                my_lvItem.BackColor = Me.SelectedItemColor
+            For Each my_lvItem In Me.lvItemsSelected.Items
+                my_lvItem.BackColor = Me.SelectedColor
                 my_lvItem.Checked = True
                 oListItem = New ListItem(my_lvItem.SubItems.Item(1).Tag, _
                                          my_lvItem.SubItems.Item(1).Text, _
                                          "", my_lvItem)
                 oListItem.Tag = my_lvItem.Tag
                 Me._checkedItems.Add(oListItem)
-                Me.ResultListBox.Items.Add(my_lvItem.SubItems.Item(1).Text)
+                Me.lstSelected.Items.Add(my_lvItem.SubItems.Item(1).Text)
             Next
 
             Me.ShowEnablleDisableButtonsForCheckedItems()
@@ -152,7 +152,7 @@ Partial Public Class ListItemSearch
 
     End Sub
 
-    Public Property SelectedItemColor() As Color
+    Public Property SelectedColor() As Color
         Get
             Return Me._highlightColor
         End Get
@@ -161,7 +161,7 @@ Partial Public Class ListItemSearch
         End Set
     End Property
 
-    Public Property UnSelectedItemColor() As Color
+    Public Property UnSelectedColor() As Color
         Get
             Return Me._backColor
         End Get
@@ -170,13 +170,13 @@ Partial Public Class ListItemSearch
         End Set
     End Property
 
-    Private Sub ResetFilters(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ResetFilters(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdClearFilter.Click
 
         Try
-            Me.SearchTextBox.Text = ""
-            Me.PageNumericUpDown.Value = 0
-            Me.ThresholdUpDown.Value = 0
-            Me.LoadListView()
+            Me.txtSearchFilter.Text = ""
+            Me.updownFrom.Value = 0
+            Me.updownTo.Value = 0
+            Me.ApplyFilter()
 
         Catch ex As Exception
             Debug.WriteLine(ex.Message)
@@ -204,18 +204,18 @@ Partial Public Class ListItemSearch
             Dim sFilenames() As String = Split(sDelimitedList, sDelimiter)
             Dim sFilename As String
 
-            Dim iListItemsIndex As Integer = Me.ItemListView.Items.Count - 1
+            Dim iListItemsIndex As Integer = Me.lvItemsSelected.Items.Count - 1
 
             'the listbox content will be rebuilt from the listview
-            Me.ResultListBox.Items.Clear()
+            Me.lstSelected.Items.Clear()
             ' Paired with EndUpdate in Finally, which still runs when the Catch block exits early.
-            Me.ItemListView.BeginUpdate()
+            Me.lvItemsSelected.BeginUpdate()
 
             For Each sFilename In sFilenames
                 If Not String.IsNullOrEmpty(sFilename) Then
                     For iRollingIndex = 0 To iListItemsIndex
-                        If Path.GetFileName(Me.ItemListView.Items.Item(iRollingIndex).SubItems.Item(1).Text) = Path.GetFileName(sFilename) Then
-                            Me.ItemListView.Items.Item(iRollingIndex).Checked = bCheck
+                        If Path.GetFileName(Me.lvItemsSelected.Items.Item(iRollingIndex).SubItems.Item(1).Text) = Path.GetFileName(sFilename) Then
+                            Me.lvItemsSelected.Items.Item(iRollingIndex).Checked = bCheck
                         End If
                     Next
                 End If
@@ -225,7 +225,7 @@ Partial Public Class ListItemSearch
             Debug.WriteLine(ex.Message)
             Exit Sub
         Finally
-            Me.ItemListView.EndUpdate()
+            Me.lvItemsSelected.EndUpdate()
         End Try
 
     End Sub
@@ -264,13 +264,13 @@ Partial Public Class ListItemSearch
         ' Only the header image and the sorter are reset; _selectedIndex keeps its value, so the
         ' next click on that column toggles direction.
         If Me._selectedIndex >= 0 Then
-            DirectCast(Me.ItemListView.Columns.Item(Me._selectedIndex), ColumnHeader).ImageKey = LImportServices.GetMessageById(2)
-            Me.ItemListView.ListViewItemSorter = Nothing
+            DirectCast(Me.lvItemsSelected.Columns.Item(Me._selectedIndex), ColumnHeader).ImageKey = LImportServices.GetMessageById(2)
+            Me.lvItemsSelected.ListViewItemSorter = Nothing
         End If
 
     End Sub
 
-    Private Sub OnColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub OnColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lvItemsSelected.ColumnClick
 
         Dim lv As ListView = DirectCast(sender, ListView)
 
@@ -322,10 +322,10 @@ Partial Public Class ListItemSearch
 
 #Region "ListView Filter Controls"
 
-    Private Sub ApplyFilter2(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ApplyFilter2(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdFilter.Click
 
         Try
-            Me.LoadListView()
+            Me.ApplyFilter()
 
         Catch ex As Exception
             Debug.WriteLine(ex.Message)
@@ -333,16 +333,16 @@ Partial Public Class ListItemSearch
 
     End Sub
 
-    Private Sub UncheckMatchingItems(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub UncheckMatchingItems(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdRemoveItemFromSelection.Click
 
         Dim lvItem As ListViewItem
         Dim sSelectedItem As String
 
         Try
-            If Me.ResultListBox.SelectedItem Is Nothing Then Exit Sub
+            If Me.lstSelected.SelectedItem Is Nothing Then Exit Sub
 
-            sSelectedItem = CStr(Me.ResultListBox.SelectedItem)
-            For Each lvItem In Me.ItemListView.Items
+            sSelectedItem = CStr(Me.lstSelected.SelectedItem)
+            For Each lvItem In Me.lvItemsSelected.Items
                 If lvItem.SubItems.Item(1).Text.ToUpper() = sSelectedItem.ToUpper() Then lvItem.Checked = False
             Next
 
@@ -352,23 +352,23 @@ Partial Public Class ListItemSearch
 
     End Sub
 
-    Private Sub RefreshView(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshView(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSearchFilter.TextChanged
 
         Me.RaiseSearchEvent(Me, Nothing)
 
     End Sub
 
-    Private Sub OnRequestJobDetail(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnRequestJobDetail(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkJobDetail.CheckedChanged
 
         Try
-            Me.ShowHideMigrationDetail(Me.ShowDetailCheckBox.Checked, False)
-            If Me.ShowDetailCheckBox.Checked Then
-                If Me.SearchOptions IsNot Nothing Then
-                    Me.ShowJobDetail(False, Me.SearchOptions, Me.PendingSelection, Nothing, True)
+            Me.ShowHideJobDetail(Me.chkJobDetail.Checked, False)
+            If Me.chkJobDetail.Checked Then
+                If Me._jobTable IsNot Nothing Then
+                    Me.RefreshListItems(False, Me._jobTable, Me._pendingItems, Nothing, True)
                 Else
                     ' With no search options yet, the host is asked to supply them through this
                     ' event.
-                    RaiseEvent RequestJobDetail(Me.SearchOptions)
+                    RaiseEvent RequestJobDetail(Me._jobTable)
                 End If
             End If
 
@@ -379,10 +379,10 @@ Partial Public Class ListItemSearch
 
     End Sub
 
-    Private Sub OnCheckBoxToggled(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnCheckBoxToggled(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkShowLastMigation.CheckedChanged
 
         Try
-            Me.ShowHideMigrationDetail(Me.ShowDetailCheckBox.Checked, False)
+            Me.ShowHideMigrationDetail(Me.chkShowLastMigation.Checked, False)
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, LImportServices.ProgramName)
@@ -395,14 +395,14 @@ Partial Public Class ListItemSearch
 
 #Region "Export"
 
-    Private Sub OnExportClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnExportClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSaveGrid.Click
 
         Dim sFileName As String
 
         Try
-            If Me.ExportFileDialog.ShowDialog() = DialogResult.OK Then
-                sFileName = Me.ExportFileDialog.FileName
-                If Me.ExportListView(sFileName, Me.ItemListView, CStr(ResourceLookup.StringTable.ReadEntry75())) Then
+            If Me.saveFileDialog1.ShowDialog() = DialogResult.OK Then
+                sFileName = Me.saveFileDialog1.FileName
+                If Me.ExportListView(sFileName, Me.lvItemsSelected, CStr(ResourceLookup.StringTable.ReadEntry75())) Then
                     MsgBox(CStr(ResourceLookup.StringTable.ReadEntry296()) & sFileName & CStr(ResourceLookup.StringTable.ReadEntry297()), MsgBoxStyle.Information, ResourceLookup.StringTable.ReadEntry295())
                 End If
             End If
@@ -412,10 +412,10 @@ Partial Public Class ListItemSearch
 
     End Sub
 
-    Private Sub OnCopyClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnCopyClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCopyToClipBoard.Click
 
         Try
-            Dim sText As String = Common.SystemUtilities.GetDelimitedDataFromListView(Me.ItemListView, CStr(ResourceLookup.StringTable.ReadEntry75()))
+            Dim sText As String = Common.SystemUtilities.GetDelimitedDataFromListView(Me.lvItemsSelected, CStr(ResourceLookup.StringTable.ReadEntry75()))
             My.Computer.Clipboard.SetText(sText)
             MsgBox(ResourceLookup.StringTable.ReadEntry294(), MsgBoxStyle.Information, ResourceLookup.StringTable.ReadEntry295())
         Catch ex As Exception
@@ -441,25 +441,25 @@ Partial Public Class ListItemSearch
 
 #Region "NumericUpDown Events"
 
-    Private Sub OnNumericValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnNumericValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles updownFrom.ValueChanged, updownTo.ValueChanged
 
         Try
             If Me._isBusy Then Exit Sub
 
             ' Example: with 80 items, a value of 120 is set back to 80. Setting Value raises this
-            ' handler again, and _isBusy makes that nested call return at once, so LoadListView
+            ' handler again, and _isBusy makes that nested call return at once, so ApplyFilter
             ' runs only once per change.
-            If CType(sender, NumericUpDown).Value > Me.Items.Count Then
+            If CType(sender, NumericUpDown).Value > Me.SearchItems.Count Then
                 Me._isBusy = True
                 Try
-                    CType(sender, NumericUpDown).Value = Me.Items.Count
+                    CType(sender, NumericUpDown).Value = Me.SearchItems.Count
                 Catch ex As Exception
                 Finally
                     Me._isBusy = False
                 End Try
             End If
 
-            Me.LoadListView()
+            Me.ApplyFilter()
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, LImportServices.ProgramName)
@@ -468,7 +468,7 @@ Partial Public Class ListItemSearch
 
     End Sub
 
-    Private Sub OnForwardedClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnForwardedClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvItemsSelected.DoubleClick
 
         Try
             Me.RaiseFinishEvent(sender, e)

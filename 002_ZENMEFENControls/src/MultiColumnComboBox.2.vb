@@ -26,8 +26,8 @@ Partial Public Class MultiColumnComboBox
         Dim indColumnIndex As Integer = 0
 
         'Seleziona le colonne da usare
-        If Not (arColumnNames Is Nothing OrElse arColumnNames.Length <= 0) Then
-          For Each Colonna As String In arColumnNames
+        If Not (_sourceColumnNames Is Nothing OrElse _sourceColumnNames.Length <= 0) Then
+          For Each Colonna As String In _sourceColumnNames
             'Trova la colonna selezionata nell'elenco delle colonne della DataTable
             If _sourceTable.Columns.Contains(Colonna) Then
 
@@ -38,7 +38,7 @@ Partial Public Class MultiColumnComboBox
                 If indColumn.ColumnName = Colonna Then
                   ' Salva l'indice della colonna in un Array
                   'che definisce la sequenza delle colonne della ComboBox
-                  arColIndexes(indColumnIndex) = i
+                  _columnIndexes(indColumnIndex) = i
                 End If
                 i = i + 1
               Next
@@ -50,10 +50,10 @@ Partial Public Class MultiColumnComboBox
         Else
           ' With no column names, combo columns 1 to 4 take the first four table columns in
           ' order.
-          arColIndexes(0) = 0
-          arColIndexes(1) = 1
-          arColIndexes(2) = 2
-          arColIndexes(3) = 3
+          _columnIndexes(0) = 0
+          _columnIndexes(1) = 1
+          _columnIndexes(2) = 2
+          _columnIndexes(3) = 3
         End If
       End If
 
@@ -62,17 +62,17 @@ Partial Public Class MultiColumnComboBox
       If Not value Is Nothing Then
         Dim Riga As DataRow
         For Each Riga In value.Rows
-          ' intColumnNumber decides how many columns each item fills, and the rest get "". A
+          ' _columnCount decides how many columns each item fills, and the rest get "". A
           ' value outside 1 to 4 adds no rows. Rows are appended to the items already present.
-          Select Case intColumnNumber
+          Select Case _columnCount
             Case 1
-              Items.Add(New MultiColumnComboBoxItem(GetDisplayText(Riga(arColIndexes(0))), "", "", ""))
+              Items.Add(New MultiColumnComboBoxItem(GetDisplayText(Riga(_columnIndexes(0))), "", "", ""))
             Case 2
-              Items.Add(New MultiColumnComboBoxItem(GetDisplayText(Riga(arColIndexes(0))), GetDisplayText(Riga(arColIndexes(1))), "", ""))
+              Items.Add(New MultiColumnComboBoxItem(GetDisplayText(Riga(_columnIndexes(0))), GetDisplayText(Riga(_columnIndexes(1))), "", ""))
             Case 3
-              Items.Add(New MultiColumnComboBoxItem(GetDisplayText(Riga(arColIndexes(0))), GetDisplayText(Riga(arColIndexes(1))), GetDisplayText(Riga(arColIndexes(2))), ""))
+              Items.Add(New MultiColumnComboBoxItem(GetDisplayText(Riga(_columnIndexes(0))), GetDisplayText(Riga(_columnIndexes(1))), GetDisplayText(Riga(_columnIndexes(2))), ""))
             Case 4
-              Items.Add(New MultiColumnComboBoxItem(GetDisplayText(Riga(arColIndexes(0))), GetDisplayText(Riga(arColIndexes(1))), GetDisplayText(Riga(arColIndexes(2))), GetDisplayText(Riga(arColIndexes(3)))))
+              Items.Add(New MultiColumnComboBoxItem(GetDisplayText(Riga(_columnIndexes(0))), GetDisplayText(Riga(_columnIndexes(1))), GetDisplayText(Riga(_columnIndexes(2))), GetDisplayText(Riga(_columnIndexes(3)))))
           End Select
         Next
       End If
@@ -127,7 +127,7 @@ Partial Public Class MultiColumnComboBox
       Me.SelectedIndex = -1
       _allowEditing = True
       Return True
-    ElseIf colNumber <= intColumnNumber Then
+    ElseIf colNumber <= _columnCount Then
       Dim i As Integer
       Dim sItemValue As Object
       ' Ricerca il Valore richiesto all'interno della ComboBox
@@ -160,7 +160,7 @@ Partial Public Class MultiColumnComboBox
           Return True
         End If
       Next
-      ' This returns False when no item matches, and column numbers above intColumnNumber also
+      ' This returns False when no item matches, and column numbers above _columnCount also
       ' give False.
       Return False
     End If
@@ -179,7 +179,7 @@ Partial Public Class MultiColumnComboBox
       , ByVal potoA As Boolean)
     Dim l, t, w, H As Integer
 
-    If TipoBordo = TipiBordi.FlatXP Then
+    If BorderStyle = TipiBordi.FlatXP Then
       GetControlBorders(l, t, w, H)
 
       If Not potoA Then
@@ -192,7 +192,7 @@ Partial Public Class MultiColumnComboBox
           ' is 18 pixels wide.
           Dim X1 As Integer = SystemInformation.VerticalScrollBarWidth - w
           XGraph.FillRectangle(Bruxo, New Rectangle(l - X1, t - 1, SystemInformation.VerticalScrollBarWidth + 1, H + 2))
-          Dim KOlorX As New Pen(BorderColor)
+          Dim KOlorX As New Pen(HighlightBorderColor)
           XGraph.DrawRectangle(KOlorX, l - X1 - 1, t - 2, SystemInformation.VerticalScrollBarWidth + 2, H + 4)
           CheckOfGraphics(XGraph, False)
           XGraph.Dispose()
@@ -377,14 +377,15 @@ Partial Public Class MultiColumnComboBox
     MyBase.OnMouseEnter(e)
     ' The hover highlight is drawn straight to the window without waiting for a repaint, and
     ' never while focused.
-    If HotTrack AndAlso Not Me.Focused Then
-      _borderColor = BorderColor
+    If HighlightBorderOnMouseEvents AndAlso Not Me.Focused Then
+      _borderColor = HighlightBorderColor
       Dim XGraph As Graphics = Graphics.FromHwnd(Me.Handle)
       DrawDropDownButton(XGraph, Me.ClientRectangle)
       DrawFlatBorder(XGraph, False)
       XGraph.Dispose()
     End If
     _isMouseInside = True
+    If ManagingFastMouseMoving Then myTimer.Interval = ManagingFastMouseMovingInterval : myTimer.Start()
   End Sub
   Protected Overrides Sub OnMouseHover(ByVal e As EventArgs)
     MyBase.OnMouseHover(e)
@@ -405,7 +406,7 @@ Partial Public Class MultiColumnComboBox
     Dim XGraph As Graphics
     ' While focused, the hover look stays and _isMouseInside remains True.
     If Not Me.Focused Then
-      If HotTrack AndAlso Me.Enabled Then
+      If HighlightBorderOnMouseEvents AndAlso Me.Enabled Then
         XGraph = Graphics.FromHwnd(Me.Handle)
         DrawDropDownButton(XGraph, Me.ClientRectangle)
         DrawFlatBorder(XGraph, True)

@@ -28,7 +28,7 @@ Partial Public Class MultiColumnComboBox
          Dim g As Graphics = Me.CreateGraphics
          ' The drawing goes straight onto the control surface outside OnPaint, so the next
          ' normal repaint replaces it. The Graphics is disposed at once and never kept.
-         Me.DrawMultiComboPanel(g, True)
+         Me.DrawFlatBorder(g, True)
          g.Dispose()
 
       End If
@@ -103,7 +103,7 @@ Partial Public Class MultiColumnComboBox
 
          'disegna la ListBox in stato di focus (con highlight)
          Dim g As Graphics = Me.CreateGraphics
-         Me.DrawMultiComboPanel(g, False)
+         Me.DrawFlatBorder(g, False)
          g.Dispose()
 
       End If
@@ -205,7 +205,7 @@ Partial Public Class MultiColumnComboBox
          ' gives Nothing when the control is not on a form yet.
          MultiColumnComboBox._ownerForm = DirectCast(Me.FindForm, Form)
 
-         Return DirectCast(Me.ControlliBindati, ControlloAssociato)
+         Return DirectCast(Me._associatedControl, ControlloAssociato)
       End Get
    End Property
 

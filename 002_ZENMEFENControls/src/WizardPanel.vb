@@ -144,6 +144,18 @@ Public Class WizardPanel
     End Property
 
     ''' <summary>
+    ''' The host's name for PanelType.
+    ''' </summary>
+    Public Property Style() As enumWizardPanelType
+        Get
+            Return Me.PanelType
+        End Get
+        Set(ByVal value As enumWizardPanelType)
+            Me.PanelType = value
+        End Set
+    End Property
+
+    ''' <summary>
     ''' Nothing in this class assigns the host; the host must do so for refresh requests to reach
     ''' it. Assigning it does not itself refresh.
     ''' </summary>
