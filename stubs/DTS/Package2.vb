@@ -145,7 +145,7 @@ Public Class Package2Class
                 MsdbStore.AddParameter(oCmd, "@name", msName)
                 MsdbStore.AddParameter(oCmd, "@id", MsdbStore.ToGuid(msPackageID))
                 MsdbStore.AddParameter(oCmd, "@versionid", MsdbStore.ToGuid(msVersionID))
-                MsdbStore.AddParameter(oCmd, "@description", msDescription)
+                MsdbStore.AddParameter(oCmd, "@description", If(msDescription, ""))
                 MsdbStore.AddParameter(oCmd, "@categoryid", If(String.IsNullOrEmpty(PackageCategoryID), Guid.Empty, MsdbStore.ToGuid(PackageCategoryID)))
                 MsdbStore.AddParameter(oCmd, "@createdate", dtSaved)
                 MsdbStore.AddParameter(oCmd, "@owner", If(String.IsNullOrEmpty(ServerUserName), Environment.UserName, ServerUserName))
