@@ -23,10 +23,6 @@ Public MustInherit Class DTSCollection(Of T)
         mItems.Add(oItem)
     End Sub
 
-    Public Sub Remove(ByVal Index As Object)
-        mItems.RemoveAt(IndexOf(Index))
-    End Sub
-
     Friend Sub Clear()
         mItems.Clear()
     End Sub
