@@ -3,7 +3,7 @@ Imports ZENMEFEN.Common
 Public Class PackageProtectionLevel
 
     Private menuPackageLocation As ZENMEFEN.Common.WrapperGlobalDef.enumConnectionLocationType = ZENMEFEN.Common.WrapperGlobalDef.enumConnectionLocationType.LocalService
-    Private mstrDefaultDescription As String = ZENMEFEN.My.Resources.frmPackageProtectionLevel_DefaultDescription
+    Private mstrDefaultDescription As String = My.Resources.frmPackageProtectionLevel_DefaultDescription
     Private mbolControlsBeingModified As Boolean
     Private mbolPasswordPanelVisible As Boolean
     Private mbolManageVisibilityOfCtls As Boolean
@@ -40,20 +40,20 @@ Public Class PackageProtectionLevel
                     Case WrapperGlobalDef.enumProtectionLevel.Low
                         ' Items are matched by their resource text, so these strings must be the
                         ' same ones PopulateProtectionCbo adds.
-                        ZENMEFEN.Common.ControlsHelper.SetComboItemByText(ProtectionLevelCombo, ZENMEFEN.My.Resources.PackageProtectionLevel_ProtectionLow, True)
+                        ZENMEFEN.Common.ControlsHelper.SetComboItemByText(ProtectionLevelCombo, My.Resources.PackageProtectionLevel_ProtectionLow, True)
                     Case WrapperGlobalDef.enumProtectionLevel.MaximumPassive
-                        ZENMEFEN.Common.ControlsHelper.SetComboItemByText(ProtectionLevelCombo, ZENMEFEN.My.Resources.PackageProtectionLevel_ProtectionMaximumPassive, True)
+                        ZENMEFEN.Common.ControlsHelper.SetComboItemByText(ProtectionLevelCombo, My.Resources.PackageProtectionLevel_ProtectionMaximumPassive, True)
                     Case WrapperGlobalDef.enumProtectionLevel.MaximumActive
-                        ZENMEFEN.Common.ControlsHelper.SetComboItemByText(ProtectionLevelCombo, ZENMEFEN.My.Resources.PackageProtectionLevel_ProtectionMaximumActive, True)
+                        ZENMEFEN.Common.ControlsHelper.SetComboItemByText(ProtectionLevelCombo, My.Resources.PackageProtectionLevel_ProtectionMaximumActive, True)
                     Case WrapperGlobalDef.enumProtectionLevel.HighWithThreatlistExceptions
-                        ZENMEFEN.Common.ControlsHelper.SetComboItemByText(ProtectionLevelCombo, ZENMEFEN.My.Resources.PackageProtectionLevel_ProtectionHighWithThreatListException, True)
+                        ZENMEFEN.Common.ControlsHelper.SetComboItemByText(ProtectionLevelCombo, My.Resources.PackageProtectionLevel_ProtectionHighWithThreatListException, True)
                     Case WrapperGlobalDef.enumProtectionLevel.MediumWithThreatlistExceptions
-                        ZENMEFEN.Common.ControlsHelper.SetComboItemByText(ProtectionLevelCombo, ZENMEFEN.My.Resources.PackageProtectionLevel_ProtectionMediumWithThreatlistExcept, True)
+                        ZENMEFEN.Common.ControlsHelper.SetComboItemByText(ProtectionLevelCombo, My.Resources.PackageProtectionLevel_ProtectionMediumWithThreatlistExcept, True)
                     Case WrapperGlobalDef.enumProtectionLevel.WorstAntivirusScan
                         ' This throw is caught by the empty Catch below, so a caller gets no error
                         ' and the combo keeps whatever item it already had.
-                        If Me.PackageLocation = ZENMEFEN.Common.WrapperGlobalDef.enumConnectionLocationType.LocalService Then Throw New Exception(ZENMEFEN.My.Resources.PackageProtectionLevel_WorstAntivirusOnlyWithRemotePccmc)
-                        ZENMEFEN.Common.ControlsHelper.SetComboItemByText(ProtectionLevelCombo, ZENMEFEN.My.Resources.PackageProtectionLevel_ProtectionWorstAntivirusScan, True)
+                        If Me.PackageLocation = ZENMEFEN.Common.WrapperGlobalDef.enumConnectionLocationType.LocalService Then Throw New Exception(My.Resources.PackageProtectionLevel_WorstAntivirusOnlyWithRemotePccmc)
+                        ZENMEFEN.Common.ControlsHelper.SetComboItemByText(ProtectionLevelCombo, My.Resources.PackageProtectionLevel_ProtectionWorstAntivirusScan, True)
                     Case WrapperGlobalDef.enumProtectionLevel.Invalid
                         ' Index 0 is always the Invalid placeholder, because PopulateProtectionCbo
                         ' adds it first. Reordering the list would break this.
@@ -108,9 +108,9 @@ Public Class PackageProtectionLevel
                 lngIndex = Me.ProtectionLevelCombo.Items.Add(New ZENMEFEN.Common.ListItem(My.Resources.PackageProtectionLevel_ProtectionWorstAntivirusScan, CType(WrapperGlobalDef.enumProtectionLevel.WorstAntivirusScan, WrapperGlobalDef.enumProtectionLevel), My.Resources.frmPackageProtectionLevel_WorstAntivirus))
             Else
                 'Remote
-                If strProtectionLevel = ZENMEFEN.My.Resources.PackageProtectionLevel_ProtectionWorstAntivirusScan Then
+                If strProtectionLevel = My.Resources.PackageProtectionLevel_ProtectionWorstAntivirusScan Then
                     'This item is not permitted to be chosen please show a message to the user
-                    MsgBox(ZENMEFEN.My.Resources.frmPackageProtectionLevel_machineNoLongerPermitted, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, ZENMEFEN.My.Resources.Error_Caption)
+                    MsgBox(My.Resources.frmPackageProtectionLevel_machineNoLongerPermitted, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Error_Caption)
                 End If
             End If
             'Select the previously selected option
@@ -150,18 +150,18 @@ Public Class PackageProtectionLevel
             'Are both password boxes NOT empty?
             If Me.Pass1Box.Text.Trim = "" Then
                 'No entered password
-                MsgBox(ZENMEFEN.My.Resources.PackageProtectionLevel_PasswordCannotBeNull, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, ZENMEFEN.My.Resources.Error_Caption)
+                MsgBox(My.Resources.PackageProtectionLevel_PasswordCannotBeNull, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Error_Caption)
                 ' Whitespace-only input is rejected here because this check trims, but the
                 ' comparison below does not trim. For example, "abc " and "abc" are reported as
                 ' not matching.
                 Return False
             ElseIf Me.Pass1Box.Text <> "" AndAlso Me.Pass2Box.Text = "" Then
                 'No re-written password
-                MsgBox(ZENMEFEN.My.Resources.PackageProtectionLevel_PasswordMustBeRewritten, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, ZENMEFEN.My.Resources.Error_Caption)
+                MsgBox(My.Resources.PackageProtectionLevel_PasswordMustBeRewritten, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Error_Caption)
                 Return False
             ElseIf Me.Pass1Box.Text <> Me.Pass2Box.Text Then
                 'Text on 1 but wrong on 2
-                MsgBox(ZENMEFEN.My.Resources.PackageProtectionLevel_BothPasswordsMustMatch, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, ZENMEFEN.My.Resources.Error_Caption)
+                MsgBox(My.Resources.PackageProtectionLevel_BothPasswordsMustMatch, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.Error_Caption)
                 ' Comparison is exact and case-sensitive.
                 Return False
             End If
