@@ -140,7 +140,7 @@ Public Class DTSTools
                             'perform copy, transfer
                             If SourceConnInfo.IsFileConnection = True Then
                                 If TargetConnInfo.IsFileConnection = True Then
-                                    File.Copy(sPkgPath, sNewTargetPkgPath)
+                                    File.Copy(sPkgPath, sNewTargetPkgPath, True)
                                 Else
                                     ' File to server: the package is saved under its internal
                                     ' name, not the file name.
@@ -196,9 +196,8 @@ Public Class DTSTools
                                 End If
 
                         End Select
-                        ' Packages skipped by a declined overwrite are counted here as well. Only
-                        ' an exception keeps a package out of the count.
-                        iPackagesCopied += 1
+                        ' Only packages actually written are counted.
+                        If bExists Then iPackagesCopied += 1
                     Catch ex As Exception
                         'this must be from file
                         RaiseEvent Information(Me, WrapperGlobalDef.ERROR_COULD_NOT_PUT_PACKAGE_TEXT & sPkgName & WrapperGlobalDef.ERROR_COULD_NOT_PUT_PACKAGE_LINE2 & ex.Message)

@@ -224,6 +224,22 @@ Public Module DTSToolsHelper
     Public Sub PopulateTreeForDTSSQL(ByVal tv As TreeView, ByVal sServer As String, ByVal sUserName As String, ByVal sPassword As String, ByVal bWinAuth As Boolean)
         PopulatePackageList(tv, True, New ConnectionInfo(sServer, sUserName, sPassword, bWinAuth, CStr(StringDecoder.DecodeStringAt14Len8())), False, Nothing)
     End Sub
+    ''' <summary>
+    ''' One node per package stored on the server (latest version only unless bAllVersions), under
+    ''' oParentNode or at the root of the tree. Text and Tag hold the package name.
+    ''' </summary>
+    Public Sub PopulatePackageList(ByVal tv As TreeView, ByVal bClear As Boolean, ByVal oConnInfo As ConnectionInfo, ByVal bAllVersions As Boolean, ByVal oParentNode As TreeNode)
+        Dim oNodes As TreeNodeCollection = If(oParentNode Is Nothing, tv.Nodes, oParentNode.Nodes)
+        If bClear Then oNodes.Clear()
+        Dim oApp As New DTS.Application
+        Dim infos As DTS.PackageInfos = oApp.GetPackageSQLServer(oConnInfo.DataSource, oConnInfo.UserName, oConnInfo.Password, CType(IIf(oConnInfo.UseWindowsAuthentication = True, DTS.DTSSQLServerStorageFlags.DTSSQLStgFlag_UseTrustedConnection, DTS.DTSSQLServerStorageFlags.DTSSQLStgFlag_Default), DTS.DTSSQLServerStorageFlags)).EnumPackageInfos("", Not bAllVersions, vbNullString)
+        Dim oTools As New DTSTools
+        Dim Info As DTS.PackageInfo = infos.Next
+        Do Until infos.EOF
+            oTools.AddPackageNode(oNodes, Info.Name, Info.Name)
+            Info = infos.Next
+        Loop
+    End Sub
     Public Function GetOverwriteOption(ByVal sOption As String) As WrapperGlobalDef.enumOverwriteOption
 
         ' The input is upper-cased but the constants are compared exactly, so they only match if
