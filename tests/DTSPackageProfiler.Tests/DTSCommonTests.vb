@@ -71,10 +71,17 @@ Public Class DTSCommonTests
         Dim arrEvents As New List(Of String)
         AddHandler moTools.Transfered, Sub(s, sName, n) arrEvents.Add(sName)
         AddHandler moTools.Completed, Sub(s) arrEvents.Add("Completed")
+        ' The source as the program lists it: the package file's node, or the server's packages.
+        Dim sFile As String = Path.Combine(msFolder, msPkg & ".dts")
+        Dim ListSource = Sub()
+                             tvSource.Nodes.Clear()
+                             If bFromFile AndAlso File.Exists(sFile) Then moTools.AddPackageNode(tvSource.Nodes, msPkg & ".dts", sFile)
+                             If Not bFromFile Then DTSToolsHelper.PopulateTreeForDTSSQL(tvSource, "localhost", USER, USER, False)
+                         End Sub
         Dim Transfer = Function(iOverwrite As WrapperGlobalDef.enumOverwriteOption, iAction As enumClipBoardAction) As Integer
-                           tvSource.Nodes.Clear()
-                           moTools.AddPackageNode(tvSource.Nodes, If(bFromFile, msPkg & ".dts", msPkg), If(bFromFile, Path.Combine(msFolder, msPkg & ".dts"), msPkg))
-                           Return moTools.TransferDTSPackages(oSource, oTarget, New ArrayList(tvSource.Nodes), iOverwrite, iAction, tvTarget.Nodes)
+                           ListSource()
+                           Dim arrNodes As New ArrayList(tvSource.Nodes.Cast(Of TreeNode).Where(Function(n) n.Text.StartsWith(msPkg)).ToList())
+                           Return moTools.TransferDTSPackages(oSource, oTarget, arrNodes, iOverwrite, iAction, tvTarget.Nodes)
                        End Function
 
         ' Absent from the target: written, and a target node added.
@@ -89,13 +96,9 @@ Public Class DTSCommonTests
         Assert.Equal(1, tvTarget.Nodes.Count)
         ' Cut: the source package and its node are gone.
         Assert.Equal(1, Transfer(WrapperGlobalDef.enumOverwriteOption.OW_YES, enumClipBoardAction.CA_Cut))
-        Assert.Equal(0, tvSource.Nodes.Count)
-        If bFromFile Then
-            Assert.False(File.Exists(Path.Combine(msFolder, msPkg & ".dts")))
-        Else
-            DTSToolsHelper.PopulateTreeForDTSSQL(tvSource, "localhost", USER, USER, False)
-            Assert.DoesNotContain(msPkg, tvSource.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
-        End If
+        Assert.False(tvSource.Nodes.Cast(Of TreeNode).Any(Function(n) n.Text.StartsWith(msPkg)))
+        ListSource()
+        Assert.False(tvSource.Nodes.Cast(Of TreeNode).Any(Function(n) n.Text.StartsWith(msPkg)))
         ' The package arrived whole.
         Dim sTarget As String = If(bToFile, CStr(tvTarget.Nodes(0).Tag), "")
         Assert.Equal(msPkg, DTSTools.LoadDTSPackage(bToFile, sTarget, "localhost", USER, USER, False, msPkg, "", "").Name)
