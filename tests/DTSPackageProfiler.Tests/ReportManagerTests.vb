@@ -1,5 +1,8 @@
 Imports ZENMEFEN.DTSProfiler
 
+' WinForms dialogs are answered through the one Application.OpenForms: run tests one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class ReportManagerTests
     Private Shared Function ResultTable(ByVal col11 As Object) As DataTable
         Dim dt As New DataTable()
