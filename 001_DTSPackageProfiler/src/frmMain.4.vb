@@ -144,7 +144,7 @@ Partial Public Class frmMain
 	End Sub
 
 	Private Sub OnEmptyAction()
-
+		Me.EnableNavigation()
 	End Sub
 
 #End Region
@@ -430,6 +430,7 @@ Partial Public Class frmMain
 
 				_wizardMode = frmMain.enumWizardMode.MODE_PROFILE
 				Me.panelWizard.SelectedPanelIndex = 0
+				Me.ApplyPageState(0)
 				Me.OnEmptyAction()
 
 			End If
@@ -488,6 +489,9 @@ Partial Public Class frmMain
 				Case CStr(StringTable.DecodeText124())
 
 			End Select
+
+			'header texts and buttons of the page now shown
+			Me.ApplyPageState(e)
 
 		Catch ex As System.Exception
 

@@ -1,0 +1,235 @@
+Imports System.ComponentModel
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports DTSPackageProfiler
+Imports ZENMEFEN.Common
+
+''' <summary>
+''' frmMain driven through its own handlers, as a user would, on the stand-ins (PostgreSQL as
+''' "localhost", login dtsprofiler). Message boxes are answered by a timer that records their text.
+''' </summary>
+<Collection("frmMain")>
+Public Class FormTests
+    Implements IDisposable
+
+    Private ReadOnly _form As frmMain
+    Private ReadOnly _messages As New List(Of String)
+    Private _answer As String = "Yes"
+    Private WithEvents _timer As New Timer With {.Interval = 50}
+    Private ReadOnly _folder As String = Path.Combine(Path.GetTempPath(), "frmMain" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(_folder)
+        _timer.Start()
+        _form = New frmMain()
+        _form.Show()
+        Pump()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not _form.IsDisposed Then _form.Dispose()
+        For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            oForm.Dispose()
+        Next
+        _timer.Dispose()
+        Directory.Delete(_folder, True)
+    End Sub
+
+    ' Answers every modal box (a message box: its text is recorded) with the button _answer.
+    Private Sub OnTick(ByVal sender As Object, ByVal e As EventArgs) Handles _timer.Tick
+        For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If Not oForm.Modal Then Continue For
+            Dim oText As FieldInfo = oForm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            _messages.Add(If(oText Is Nothing, oForm.Text, CStr(oText.GetValue(oForm))))
+            Dim oButton As Button = oForm.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = _answer)
+            If oButton Is Nothing Then oButton = oForm.Controls.OfType(Of Button)().FirstOrDefault()
+            If oButton IsNot Nothing Then oButton.PerformClick() Else oForm.Close()
+        Next
+    End Sub
+
+    Private Shared Sub Pump()
+        For i As Integer = 1 To 5
+            Application.DoEvents()
+        Next
+    End Sub
+
+    Private Function Run(ByVal sName As String, ParamArray args() As Object) As Object
+        Dim oResult As Object = GetType(frmMain).GetMethod(sName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(_form, args)
+        Pump()
+        Return oResult
+    End Function
+
+    Private Function Message(ByVal sText As String) As Boolean
+        Return _messages.Any(Function(m) m.Contains(sText))
+    End Function
+
+    Private Sub AddFolder(ByVal sFolder As String)
+        _form.rbFileSource.Checked = True
+        _form.txtAuditCommand.Text = sFolder
+        Run("BuildConnectionInfo", Nothing, EventArgs.Empty)
+    End Sub
+
+    Private Sub AddServer(ByVal sPassword As String)
+        _form.rbOutputFile.Checked = True
+        _form.cbLogToFile.Checked = False
+        _form.txtProfilerCommand.Text = "localhost"
+        _form.txtLogFile.Text = "dtsprofiler"
+        _form.txtOutputCommand.Text = sPassword
+        Run("BuildConnectionInfo", Nothing, EventArgs.Empty)
+    End Sub
+
+    ' Saves a package with one Execute SQL task to the msdb stand-in.
+    Private Shared Function SavePackage(ByVal sName As String) As String
+        Dim oPackage As New DTS.Package2Class()
+        oPackage.Name = sName
+        oPackage.Tasks.New("DTSExecuteSQLTask").Name = "Task1"
+        oPackage.SaveToSQLServerAs(sName, "localhost", "dtsprofiler", "dtsprofiler", DTS.DTSSQLServerStorageFlags.DTSSQLStgFlag_Default, "", "", "")
+        Return sName
+    End Function
+
+    <Fact>
+    Public Sub Form_OpensOnStep1_WalksTheEmptyWizard_AndClosesWithTheNagScreen()
+        Assert.Equal(0, _form.panelWizard.SelectedPanelIndex)
+        Assert.True(_form.panelHistory.Visible)
+
+        AddFolder(_folder)
+        _form.panelWizard.SelectedPanelIndex = 1
+        Pump()
+        Assert.Equal(1, _form.panelWizard.SelectedPanelIndex)
+        Assert.Equal(0, _form.lstItems.CheckedItems.Count)
+        Assert.False(_form.panelSelectTask.HasNextButton)
+
+        _form.panelWizard.SelectedPanelIndex = 0
+        Pump()
+        Assert.Equal(0, _form.panelWizard.SelectedPanelIndex)
+
+        Run("InitializeWizard")
+        Assert.False(_form.Visible)
+        Assert.Contains(Application.OpenForms.Cast(Of Form), Function(f) TypeOf f Is frmNagScreen)
+    End Sub
+
+    <Fact>
+    Public Sub Locations_FolderIsAddedOnce_MissingFolderRefused_RemoveNeedsASelection()
+        AddFolder(_folder)
+        AddFolder(_folder)
+        AddFolder(Path.Combine(_folder, "missing"))
+        Assert.Equal(1, _form.lv.Items.Count)
+        Assert.True(Message("DecodeText049"))
+        Assert.True(Message("DecodeText048"))
+
+        Run("RemoveSelectedItems", Nothing, EventArgs.Empty)
+        Assert.True(Message("DecodeText041"))
+        _form.lv.Items(0).Selected = True
+        Run("RemoveSelectedItems", Nothing, EventArgs.Empty)
+        Assert.Equal(0, _form.lv.Items.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Locations_ServerIsAddedAfterALoginTest_AWrongPasswordIsRefused()
+        AddServer("wrong")
+        Assert.Equal(0, _form.lv.Items.Count)
+        Assert.True(Message("DecodeText051"))
+
+        AddServer("dtsprofiler")
+        Assert.Equal(1, _form.lv.Items.Count)
+        Assert.Equal("dtsprofiler", _form.lv.Items(0).SubItems(1).Text)
+    End Sub
+
+    <Fact>
+    Public Sub Options_FileOrServerAndWindowsAuthentication_EnableTheirFields()
+        _form.rbFileSource.Checked = True
+        Assert.True(_form.txtAuditCommand.Enabled)
+        Assert.False(_form.txtProfilerCommand.Enabled)
+        _form.rbOutputFile.Checked = True
+        Assert.False(_form.txtAuditCommand.Enabled)
+        _form.cbLogToFile.Checked = False
+        _form.cbLogToFile.Checked = True
+        Assert.False(_form.txtLogFile.Enabled)
+        _form.cbLogToFile.Checked = False
+        Assert.True(_form.txtOutputCommand.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub Step1_LeavingIt_ListsTheServersPackages()
+        Dim sName As String = SavePackage("FormTests" & Guid.NewGuid().ToString("N"))
+        AddServer("dtsprofiler")
+        _form.panelWizard.SelectedPanelIndex = 1
+        Pump()
+        Assert.Equal(1, _form.panelWizard.SelectedPanelIndex)
+        Assert.Contains(_form.lstItems.SearchItems.Cast(Of ListItem), Function(i) i.Text = sName)
+    End Sub
+
+    <Fact>
+    Public Sub Step2_TheFreeEditionRefusesMoreThanTenPackages()
+        Dim bCancel As Boolean
+        For i As Integer = 1 To 11
+            _form.lstItems.CheckedItems.Add(New ListItem("p" & i, i))
+        Next
+        Run("ProcessPanelTransition", _form.panelSelectTask, _form.panelCreateOrAnalyze, bCancel, 2)
+        Assert.True(Message("DecodeText121"))
+    End Sub
+
+    <Fact>
+    Public Sub Step3_TheDefaultEstimateLoads_AndARoundTripThroughAFileKeepsItsFactors()
+        Assert.True(_form.lstSelectedItems.RowCount > 0)
+        Assert.True(_form.chklstDetailLevel.Items.Count > 0)
+        Assert.Equal("50", _form.txtMaxRows.Text)
+
+        Dim sFile As String = Path.Combine(_folder, "estimate.xml")
+        _form.txtMaxRows.Text = "75"
+        Run("SaveSettings", sFile)
+        Run("LoadSettings", "")
+        Assert.Equal("50", _form.txtMaxRows.Text)
+        Run("LoadSettings", sFile)
+        Assert.Equal("75", _form.txtMaxRows.Text)
+    End Sub
+
+    <Fact>
+    Public Sub Step3_FactorBoxesRefuseEmptyOrNonNumericText()
+        Dim e As New CancelEventArgs()
+        _form.txtInputFolder.Text = "x"
+        Run("ValidateOnClosing", Nothing, e)
+        Assert.True(e.Cancel)
+        e = New CancelEventArgs()
+        _form.txtInputFolder.Text = "0"
+        Run("ValidateOnClosing", Nothing, e)
+        Assert.True(e.Cancel)
+        Assert.Equal(CStr(0.01), _form.txtInputFolder.Text)
+        e = New CancelEventArgs()
+        _form.txtMaxRows.Text = ""
+        Run("ValidateOnClosingSecondary", Nothing, e)
+        Assert.True(e.Cancel)
+        e = New CancelEventArgs()
+        _form.txtMaxRows.Text = "12.5"
+        Run("ValidateOnClosingSecondary", Nothing, e)
+        Assert.False(e.Cancel)
+    End Sub
+
+    <Fact>
+    Public Sub Closing_SavesTheCurrencyAndTheLocationsEncrypted()
+        AddFolder(_folder)
+        _form.cboAuditFilter.SelectedIndex = 3
+        _form.Close()
+        Pump()
+        Dim oSettings As Global.DTSPackageProfiler.My.MySettings = Global.DTSPackageProfiler.My.MySettings.Default
+        Assert.Equal(_form.cboAuditFilter.Text, oSettings.Currancy)
+        Assert.DoesNotContain(_folder, oSettings.SelectedLocations)
+        Assert.Contains(_folder, CStr(Run("DecryptText", oSettings.SelectedLocations, "DTSPackageProfiler")))
+    End Sub
+
+    <Fact>
+    Public Sub UpdateCheck_ReportsWhetherTheLocationHoldsANewerVersion()
+        Dim oLocation As FieldInfo = GetType(frmMain).GetField("_serverName", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim sStubs As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/updates/")
+        _answer = "No"
+        File.WriteAllText(Path.Combine(_folder, "DecodeText054"), "0.0.0.0")
+        oLocation.SetValue(_form, _folder & "/")
+        Run("OnHelpLinkClicked", Nothing, Nothing)
+        Assert.True(Message("is the latest version"))
+        oLocation.SetValue(_form, sStubs & "newer/")
+        Run("OnHelpLinkClicked", Nothing, Nothing)
+        Assert.True(Message("Version 99.0.0.0 is available"))
+    End Sub
+
+End Class
