@@ -375,7 +375,7 @@ Partial Public Class frmMain
         Me.panelCreateOrAnalyze.Location = New System.Drawing.Point(8, 60)
         Me.panelCreateOrAnalyze.Name = Global.App.Resources.StringTable.DecodeText123()
         Me.panelCreateOrAnalyze.NextButtonText = "Next >"
-        Me.panelCreateOrAnalyze.PanelType = ZENMEFEN.Controls.enumWizardPanelType.NotSet
+        Me.panelCreateOrAnalyze.PanelType = ZENMEFEN.Controls.enumWizardPanelType.STYLE_TITLE
         Me.panelCreateOrAnalyze.ParentControl = Nothing
         Me.panelCreateOrAnalyze.PreviousButtonText = "< Back"
         Me.panelCreateOrAnalyze.Size = New System.Drawing.Size(893, 389)
@@ -955,7 +955,7 @@ Partial Public Class frmMain
         Me.panelSelectSnapshot.Location = New System.Drawing.Point(8, 455)
         Me.panelSelectSnapshot.Name = Global.App.Resources.StringTable.DecodeText124()
         Me.panelSelectSnapshot.NextButtonText = "Next >"
-        Me.panelSelectSnapshot.PanelType = ZENMEFEN.Controls.enumWizardPanelType.NotSet
+        Me.panelSelectSnapshot.PanelType = ZENMEFEN.Controls.enumWizardPanelType.STYLE_TITLE
         Me.panelSelectSnapshot.ParentControl = Nothing
         Me.panelSelectSnapshot.PreviousButtonText = "< Back"
         Me.panelSelectSnapshot.Size = New System.Drawing.Size(487, 338)
@@ -1037,7 +1037,7 @@ Partial Public Class frmMain
         Me.panelSelectTask.Location = New System.Drawing.Point(721, 453)
         Me.panelSelectTask.Name = Global.App.Resources.StringTable.DecodeText120()
         Me.panelSelectTask.NextButtonText = "Next >"
-        Me.panelSelectTask.PanelType = ZENMEFEN.Controls.enumWizardPanelType.NotSet
+        Me.panelSelectTask.PanelType = ZENMEFEN.Controls.enumWizardPanelType.STYLE_TITLE
         Me.panelSelectTask.ParentControl = Nothing
         Me.panelSelectTask.PreviousButtonText = "< Back"
         Me.panelSelectTask.Size = New System.Drawing.Size(813, 309)
@@ -1101,7 +1101,7 @@ Partial Public Class frmMain
         Me.panelHistory.Margin = New System.Windows.Forms.Padding(0)
         Me.panelHistory.Name = Global.App.Resources.StringTable.DecodeText115()
         Me.panelHistory.NextButtonText = "Next >"
-        Me.panelHistory.PanelType = ZENMEFEN.Controls.enumWizardPanelType.NotSet
+        Me.panelHistory.PanelType = ZENMEFEN.Controls.enumWizardPanelType.STYLE_TITLE
         Me.panelHistory.ParentControl = Nothing
         Me.panelHistory.PreviousButtonText = "< Back"
         Me.panelHistory.Size = New System.Drawing.Size(845, 355)
