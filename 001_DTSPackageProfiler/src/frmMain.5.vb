@@ -114,7 +114,7 @@ Partial Public Class frmMain
       dtPackagesStat = oProfiler.ReportOnPackagesProfiling(colSrcPackageStorageInfo, _
         htPackageToServer, htPackageToFolder, htCategoriesToPackagesDS, _
         CDbl(txtOutputFolder.Text), dblHoursCost, dblLicenseCost, _
-        IIf(rbAuditOutput.Checked = True, PackageProfiler.enumFilterOperation.AND_, PackageProfiler.enumFilterOperation.OR_), _
+        IIf(rbSummaryOutput.Checked = True, PackageProfiler.enumFilterOperation.AND_, PackageProfiler.enumFilterOperation.OR_), _
         v_ReportType)
 
       ' A Nothing result leaves the viewers as they were. Finally still hides the progress panel.

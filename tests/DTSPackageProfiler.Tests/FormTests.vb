@@ -21,6 +21,7 @@ Public Class FormTests
 
     Public Sub New()
         Directory.CreateDirectory(_folder)
+        Global.DTSPackageProfiler.My.MySettings.Default.Reset()
         _timer.Start()
         _form = New frmMain()
         _form.Show()
@@ -83,7 +84,7 @@ Public Class FormTests
     Private Shared Function SavePackage(ByVal sName As String) As String
         Dim oPackage As New DTS.Package2Class()
         oPackage.Name = sName
-        oPackage.Tasks.New("DTSExecuteSQLTask").Name = "Task1"
+        oPackage.Tasks.Add(oPackage.Tasks.New("DTSExecuteSQLTask"))
         oPackage.SaveToSQLServerAs(sName, "localhost", "dtsprofiler", "dtsprofiler", DTS.DTSSQLServerStorageFlags.DTSSQLStgFlag_Default, "", "", "")
         Return sName
     End Function
@@ -161,6 +162,15 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub Step1_TheServerBoxRemembersTypedServers()
+        Dim sServer As String = "srv" & Guid.NewGuid().ToString("N")
+        _form.txtProfilerCommand.Text = sServer
+        Run("OnCurrencyChanged", _form.txtProfilerCommand, EventArgs.Empty)
+        Assert.Contains(sServer, Global.DTSPackageProfiler.My.MySettings.Default.AutoCompleteServerList)
+        Assert.Contains(sServer, _form.txtProfilerCommand.AutoCompleteCustomSource.Cast(Of String))
+    End Sub
+
+    <Fact>
     Public Sub Step2_TheFreeEditionRefusesMoreThanTenPackages()
         Dim bCancel As Boolean
         For i As Integer = 1 To 11
@@ -183,6 +193,49 @@ Public Class FormTests
         Assert.Equal("50", _form.txtMaxRows.Text)
         Run("LoadSettings", sFile)
         Assert.Equal("75", _form.txtMaxRows.Text)
+    End Sub
+
+    <Fact>
+    Public Sub Step3_GridEditsAreValidatedAsNumbers_AndSavedToTheBackup()
+        Dim e As DataGridViewCellValidatingEventArgs = CType(Activator.CreateInstance(GetType(DataGridViewCellValidatingEventArgs), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Object() {1, 0, "abc"}, Nothing), DataGridViewCellValidatingEventArgs)
+        Run("OnCellValidating", Nothing, e)
+        Assert.True(e.Cancel)
+        Assert.True(Message("DecodeText064"))
+
+        Dim sBackup As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TaskEstimateBackup.xml")
+        _form.lstSelectedItems(1, 0).Value = 123.5
+        Run("OnCellClick", Nothing, New DataGridViewCellEventArgs(1, 0))
+        Assert.Contains("123.5", File.ReadAllText(sBackup))
+    End Sub
+
+    <Fact>
+    Public Sub Step3_ChecklistUnselectAll_Invert_SelectAll()
+        Dim iCount As Integer = _form.chklstDetailLevel.Items.Count
+        Run("OnDeleteClick", Nothing, EventArgs.Empty)
+        Assert.Equal(0, _form.chklstDetailLevel.CheckedItems.Count)
+        _form.chklstDetailLevel.SetItemChecked(0, True)
+        Run("ExportItems", Nothing, EventArgs.Empty)
+        Assert.False(_form.chklstDetailLevel.GetItemChecked(0))
+        Assert.Equal(iCount - 1, _form.chklstDetailLevel.CheckedItems.Count)
+        Run("OnSaveClick", Nothing, EventArgs.Empty)
+        Assert.Equal(iCount, _form.chklstDetailLevel.CheckedItems.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Step4_ProfilesTheCheckedPackageIntoTheReport()
+        Dim sName As String = SavePackage("FormTests" & Guid.NewGuid().ToString("N"))
+        AddServer("dtsprofiler")
+        _form.panelWizard.SelectedPanelIndex = 1
+        Pump()
+        _form.lstItems.CheckedItems.Add(_form.lstItems.SearchItems.Cast(Of ListItem).First(Function(i) i.Text = sName))
+        _form.panelWizard.SelectedPanelIndex = 2
+        Pump()
+        _form.panelWizard.SelectedPanelIndex = 3
+        Pump()
+        Assert.Equal(3, _form.panelWizard.SelectedPanelIndex)
+        Assert.True(_form.reportViewerExecutionHistory.Visible)
+        Assert.Contains(CType(_form._bindingSourceListItemDurationDetail.DataSource, IEnumerable).Cast(Of Object), _
+                        Function(o) CStr(CallByName(o, "PackageName", CallType.Get)) = sName)
     End Sub
 
     <Fact>
