@@ -9,7 +9,7 @@ Imports ZENMEFEN.Common
 ''' </summary>
 Public Module TaskEstimate
 
-    Public Const FILE_TASK_ESTIMATE As String = "TaskEstimate.xml"
+    Private Const FILE_TASK_ESTIMATE As String = "TaskEstimate.xml"
 
     ''' <summary>
     ''' Reads the estimate file ("" is the default file beside the program). Without bSummary it

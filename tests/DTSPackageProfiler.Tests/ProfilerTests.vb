@@ -87,7 +87,10 @@ Public Class ProfilerTests
 
     <Fact>
     Public Sub TaskTypeFilterCountsSelectedTypesAndJoinsThemWithAndOr()
-        htTypes.Remove("DTSActiveScriptTask")
+        Dim htAll As Hashtable = CType(htTypes.Clone(), Hashtable)
+        htTypes.Clear()
+        htTypes("DTSExecuteSQLTask") = htAll("DTSExecuteSQLTask")
+        htTypes("DTSDataPumpTask") = htAll("DTSDataPumpTask")
         Dim lstOr = Profile(New PackageProfiler(), 0, PackageProfiler.enumFilterOperation.OR_)
         Assert.Equal({"3", "1"}, lstOr.Select(Function(r) r.TotalTaskCount).ToArray())
         Dim lstAnd = Profile(New PackageProfiler(), 0, PackageProfiler.enumFilterOperation.AND_)
