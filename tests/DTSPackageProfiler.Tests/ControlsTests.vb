@@ -176,6 +176,30 @@ Public Class ControlsTests
         End Using
     End Sub
 
+    Private Class TypingCombo
+        Inherits MultiColumnComboBox
+        Public Sub TypeKey(ByVal sText As String, ByVal oKey As Keys)
+            Me.Text = sText
+            Me.OnKeyUp(New KeyEventArgs(oKey))
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub MultiColumnComboBoxCompletesTypedTextAndEnterSelectsTheRow()
+        Dim cbo As New TypingCombo
+        cbo.Items.Add(New MultiColumnComboBoxItem("Milan", "MI", "", ""))
+        cbo.Items.Add(New MultiColumnComboBoxItem("Rome", "RM", "", ""))
+        Using f As Form = Host(cbo)
+            cbo.TypeKey("ro", Keys.O)
+            Assert.Equal("rome", cbo.Text, ignoreCase:=True)
+            Assert.Equal(2, cbo.SelectionStart)
+            cbo.TypeKey("rome", Keys.Return)
+            Assert.Equal("Rome", cbo.SelectedValue)
+            cbo.TypeKey("rx", Keys.X)
+            Assert.Null(cbo.SelectedItem)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub PackageProtectionLevelOffersLevelsByLocationAndAsksForAPassword()
         Dim ppl As New PackageProtectionLevel
