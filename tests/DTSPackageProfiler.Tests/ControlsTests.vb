@@ -21,7 +21,7 @@ Public Class ControlsTests
         Using t As New Timer With {.Interval = 50}
             AddHandler t.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                       If f.Modal Then f.Close() : iClosed += 1
+                                       If f.Modal AndAlso Not f.InvokeRequired Then f.Close() : iClosed += 1
                                    Next
                                End Sub
             t.Start()
