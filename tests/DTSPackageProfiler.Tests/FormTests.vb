@@ -7,7 +7,7 @@ Imports ZENMEFEN.Common
 
 ''' <summary>
 ''' frmMain driven through its own handlers, as a user would, on the stand-ins (PostgreSQL as
-''' "localhost", login dtsprofiler). Message boxes are answered by a timer that records their text.
+''' "localhost", login dtsprofiler). Message boxes of this thread are answered by a timer that records their text.
 ''' </summary>
 <Collection("frmMain")>
 Public Class FormTests
@@ -40,7 +40,7 @@ Public Class FormTests
     ' Answers every modal box (a message box: its text is recorded) with the button _answer.
     Private Sub OnTick(ByVal sender As Object, ByVal e As EventArgs) Handles _timer.Tick
         For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            If Not oForm.Modal Then Continue For
+            If oForm.InvokeRequired OrElse Not oForm.Modal Then Continue For
             Dim oText As FieldInfo = oForm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             _messages.Add(If(oText Is Nothing, oForm.Text, CStr(oText.GetValue(oForm))))
             Dim oButton As Button = oForm.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = _answer)
