@@ -96,6 +96,22 @@ Public Class ControlsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ListItemSearchJobDetailBoxAddsTheJobColumnsAndAsksTheHostForJobs()
+        Dim lis As New ListItemSearch
+        Using f As Form = Host(lis)
+            Dim iRequests As Integer = 0
+            AddHandler lis.RequestJobDetail, Sub(dt As DataTable) iRequests += 1
+            Dim lv As ListView = Find(Of ListView)(lis)
+            Dim chkJobs As CheckBox = Find(Of CheckBox)(lis, "Show jobs")
+            chkJobs.Checked = True
+            Assert.Equal(6, lv.Columns.Count)
+            Assert.Equal(1, iRequests)
+            chkJobs.Checked = False
+            Assert.Equal(2, lv.Columns.Count)
+        End Using
+    End Sub
+
     Private Shared Function ThreePageWizard() As Wizard
         Dim wiz As New Wizard
         For i As Integer = 0 To 2
