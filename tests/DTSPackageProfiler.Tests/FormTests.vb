@@ -21,7 +21,11 @@ Public Class FormTests
 
     Public Sub New()
         Directory.CreateDirectory(_folder)
-        Global.DTSPackageProfiler.My.MySettings.Default.Reset()
+        With Global.DTSPackageProfiler.My.MySettings.Default
+            .SelectedLocations = ""
+            .LastPackageSelectionFromSql = ""
+            .LastPackageSelectionFromFile = ""
+        End With
         _timer.Start()
         _form = New frmMain()
         _form.Show()
@@ -162,6 +166,19 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub Step1_ReturningToIt_RemembersTheCheckedPackagesForTheNextRetrieval()
+        Dim sName As String = SavePackage("FormTests" & Guid.NewGuid().ToString("N"))
+        AddServer("dtsprofiler")
+        _form.panelWizard.SelectedPanelIndex = 1
+        Pump()
+        _form.lstItems.CheckedItems.Add(_form.lstItems.SearchItems.Cast(Of ListItem).First(Function(i) i.Text = sName))
+        _form.panelWizard.SelectedPanelIndex = 0
+        _form.panelWizard.SelectedPanelIndex = 1
+        Pump()
+        Assert.Equal(sName, _form.lstItems.CheckedItems.Cast(Of ListItem).Single().Text)
+    End Sub
+
+    <Fact>
     Public Sub Step1_TheServerBoxRemembersTypedServers()
         Dim sServer As String = "srv" & Guid.NewGuid().ToString("N")
         _form.txtProfilerCommand.Text = sServer
@@ -221,21 +238,41 @@ Public Class FormTests
         Assert.Equal(iCount, _form.chklstDetailLevel.CheckedItems.Count)
     End Sub
 
-    <Fact>
-    Public Sub Step4_ProfilesTheCheckedPackageIntoTheReport()
-        Dim sName As String = SavePackage("FormTests" & Guid.NewGuid().ToString("N"))
+    ' Checks new packages on step 2 and moves on to the report, which profiles them.
+    Private Function ProfileNewPackages(ByVal iCount As Integer) As String()
+        Dim asNames() As String = Enumerable.Range(1, iCount).Select(Function(i) SavePackage("FormTests" & Guid.NewGuid().ToString("N"))).ToArray()
         AddServer("dtsprofiler")
         _form.panelWizard.SelectedPanelIndex = 1
         Pump()
-        _form.lstItems.CheckedItems.Add(_form.lstItems.SearchItems.Cast(Of ListItem).First(Function(i) i.Text = sName))
+        For Each oItem As ListItem In _form.lstItems.SearchItems.Cast(Of ListItem).Where(Function(i) asNames.Contains(i.Text)).ToArray()
+            _form.lstItems.CheckedItems.Add(oItem)
+        Next
         _form.panelWizard.SelectedPanelIndex = 2
-        Pump()
         _form.panelWizard.SelectedPanelIndex = 3
         Pump()
+        Return asNames
+    End Function
+
+    Private Function Reported() As IEnumerable(Of String)
+        Dim oRows As IEnumerable = CType(_form._bindingSourceListItemDurationDetail.DataSource, IEnumerable)
+        If oRows Is Nothing Then Return New String() {}
+        Return oRows.Cast(Of Object).Select(Function(o) CStr(CallByName(o, "PackageName", CallType.Get)))
+    End Function
+
+    <Fact>
+    Public Sub Step4_ProfilesTheCheckedPackageIntoTheReport()
+        Dim sName As String = ProfileNewPackages(1)(0)
         Assert.Equal(3, _form.panelWizard.SelectedPanelIndex)
         Assert.True(_form.reportViewerExecutionHistory.Visible)
-        Assert.Contains(CType(_form._bindingSourceListItemDurationDetail.DataSource, IEnumerable).Cast(Of Object), _
-                        Function(o) CStr(CallByName(o, "PackageName", CallType.Get)) = sName)
+        Assert.Contains(sName, Reported())
+    End Sub
+
+    <Fact>
+    Public Sub Step4_EscStopsProfiling()
+        Dim oProfiler As ZENMEFEN.DTSProfiler.PackageProfiler = CType(GetType(frmMain).GetField("_oProfiler", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(_form), ZENMEFEN.DTSProfiler.PackageProfiler)
+        AddHandler oProfiler.Message, Sub(sender, sMessage) Run("OnKeyDownCancel", Nothing, New KeyEventArgs(Keys.Escape))
+        Dim asNames() As String = ProfileNewPackages(2)
+        Assert.Empty(Reported().Intersect(asNames))
     End Sub
 
     <Fact>
