@@ -50,7 +50,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub ShowWarningMessage(ByVal sender As Object, ByVal e As EventArgs) Handles rbOutputFile.CheckedChanged
+    Private Sub ShowWarningMessage(ByVal sender As Object, ByVal e As EventArgs) Handles rbOutputFile.Click
         Try
             ' The message box appears only while the radio button returned by GetKwValue is
             ' checked. Otherwise the handler does nothing. Errors from the lookups or the box are
