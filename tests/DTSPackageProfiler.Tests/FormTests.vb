@@ -17,6 +17,7 @@ Public Class FormTests
     Private ReadOnly _messages As New List(Of String)
     Private _answer As String = "Yes"
     Private WithEvents _timer As New Timer With {.Interval = 50}
+    Private ReadOnly _packages As New List(Of String)
     Private ReadOnly _folder As String = Path.Combine(Path.GetTempPath(), "frmMain" & Guid.NewGuid().ToString("N"))
 
     Public Sub New()
@@ -33,11 +34,14 @@ Public Class FormTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Not _form.IsDisposed Then _form.Dispose()
-        For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            oForm.Dispose()
+        For Each sName As String In _packages
+            Call New DTS.Package2Class().RemoveFromSQLServer("localhost", "dtsprofiler", "dtsprofiler", DTS.DTSSQLServerStorageFlags.DTSSQLStgFlag_Default, "", "", sName)
         Next
         _timer.Dispose()
+        For Each oForm As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) Not f.InvokeRequired).ToArray()
+            oForm.Dispose()
+        Next
+        _form.Dispose()
         Directory.Delete(_folder, True)
     End Sub
 
@@ -84,12 +88,13 @@ Public Class FormTests
         Run("BuildConnectionInfo", Nothing, EventArgs.Empty)
     End Sub
 
-    ' Saves a package with one Execute SQL task to the msdb stand-in.
-    Private Shared Function SavePackage(ByVal sName As String) As String
+    ' Saves a package with one Execute SQL task to the msdb stand-in (removed again in Dispose).
+    Private Function SavePackage(ByVal sName As String) As String
         Dim oPackage As New DTS.Package2Class()
         oPackage.Name = sName
         oPackage.Tasks.Add(oPackage.Tasks.New("DTSExecuteSQLTask"))
         oPackage.SaveToSQLServerAs(sName, "localhost", "dtsprofiler", "dtsprofiler", DTS.DTSSQLServerStorageFlags.DTSSQLStgFlag_Default, "", "", "")
+        _packages.Add(sName)
         Return sName
     End Function
 
