@@ -318,8 +318,7 @@ Public Class FormTests
         Dim oLocation As FieldInfo = GetType(frmMain).GetField("_serverName", BindingFlags.NonPublic Or BindingFlags.Instance)
         Dim sStubs As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/updates/")
         _answer = "No"
-        File.WriteAllText(Path.Combine(_folder, "DecodeText054"), "0.0.0.0")
-        oLocation.SetValue(_form, _folder & "/")
+        oLocation.SetValue(_form, sStubs & "current/")
         Run("OnHelpLinkClicked", Nothing, Nothing)
         Assert.True(Message("is the latest version"))
         oLocation.SetValue(_form, sStubs & "newer/")
