@@ -50,7 +50,7 @@ Partial Public Class frmMain
 		Try
 
 			Try
-				' Restoring from FromSqlSelected leaves exactly one of the two options checked.
+				' Restoring from SqlSelected leaves exactly one of the two options checked.
 				' The inner Try lets the header text still update if this fails.
 				If iWizStep = 0 Then
 					If Not Me.rbFileSource.Checked And Not Me.rbOutputFile.Checked Then
@@ -580,7 +580,7 @@ Partial Public Class frmMain
 		Try
 			If Me.rbFileSource.Checked Then
 				' The key written here depends on rbFileSource, while the reading side picks its key
-				' from FromSqlSelected. Both sides must use the same delimiter string.
+				' from SqlSelected. Both sides must use the same delimiter string.
 				My.Settings.LastPackageSelectionFromFile = Me.lstItems.GetDelimitedListFromCheckedItems(CStr(StringTable.DecodeText111()), True)
 			Else
 				My.Settings.LastPackageSelectionFromSql = Me.lstItems.GetDelimitedListFromCheckedItems(CStr(StringTable.DecodeText111()), True)

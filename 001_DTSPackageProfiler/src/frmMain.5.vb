@@ -401,11 +401,11 @@ Partial Public Class frmMain
         ' and shows nothing.
         If File.Exists(SaveFileDialogOutput.FileName) Then
           If MsgBox(StringTable.DecodeText083(), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            SaveSettings(SaveFileDialogOutput.FileName)
+            RecalculateEstimates(SaveFileDialogOutput.FileName)
             MsgBox(CStr(StringTable.DecodeText084()) & SaveFileDialogOutput.FileName & CStr(StringTable.DecodeText085()), MsgBoxStyle.Information)
           End If
         Else
-          SaveSettings(SaveFileDialogOutput.FileName)
+          RecalculateEstimates(SaveFileDialogOutput.FileName)
           MsgBox(CStr(StringTable.DecodeText084()) & SaveFileDialogOutput.FileName & CStr(StringTable.DecodeText085()), MsgBoxStyle.Information)
         End If
       End If

@@ -76,11 +76,6 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub SaveSettings(ByVal sFile As String)
-        'save the estimate with its factors to sFile
-        RecalculateEstimates(sFile)
-    End Sub
-
     Private Sub RecalculateEstimates(Optional ByVal sPackagePath As String = "")
         ' CDbl throws on empty or non-numeric text in any factor box. Callers catch the exception
         ' and show its message.

@@ -38,7 +38,6 @@ Public Class WrapperFileFolderRoutines
     ''' Opens the file with the program the system associates with it.
     ''' </summary>
     Public Shared Sub ShowWSFile(ByVal oOwner As Form, ByVal sFile As String)
-        If Not File.Exists(sFile) Then Throw New FileNotFoundException("File not found: " & sFile, sFile)
         Process.Start(sFile)
     End Sub
 End Class

@@ -1,35 +1,20 @@
 ' Stand-in for the SQL Server Browser service, which tells clients on UDP port 1434 which SQL Server
 ' instances a machine runs (SQL Server Resolution Protocol). Own code: it answers only on 127.0.0.1,
-' for the stand-in server (PostgreSQL on localhost:5432, see stubs/msdb), and only the requests for
-' all instances: CLNT_BCAST_EX (0x02) and CLNT_UCAST_EX (0x03). The answer is SVR_RESP (0x05), the
-' data length as two bytes little-endian, then the instance text.
+' for the stand-in server (PostgreSQL on localhost:5432, see stubs/msdb), and only the request the
+' program sends, for all instances: CLNT_BCAST_EX (0x02). The answer is SVR_RESP (0x05), the data
+' length as two bytes little-endian, then the instance text.
 '
-' Usage: SqlBrowser [--server NAME] [--seconds N] [--stdin]
-'   --server   server name to announce (default localhost)
-'   --seconds  stop after N seconds
-'   --stdin    stop when standard input is closed
-' Without --seconds or --stdin it runs until killed.
+' Usage: SqlBrowser [--seconds N]
+'   --seconds  stop after N seconds; without it, it runs until killed.
 Module SqlBrowser
     Private Const BROWSER_PORT As Integer = 1434
 
     Function Main(ByVal args() As String) As Integer
         Dim strServerName As String = "localhost"
         Dim iSeconds As Integer = 0
-        Dim bUntilStdinClosed As Boolean = False
         Dim udpBrowser As System.Net.Sockets.UdpClient
 
-        For i As Integer = 0 To args.Length - 1
-            Select Case args(i)
-                Case "--server"
-                    i += 1
-                    strServerName = args(i)
-                Case "--seconds"
-                    i += 1
-                    iSeconds = CInt(args(i))
-                Case "--stdin"
-                    bUntilStdinClosed = True
-            End Select
-        Next
+        If args.Length = 2 AndAlso args(0) = "--seconds" Then iSeconds = CInt(args(1))
 
         Try
             udpBrowser = New System.Net.Sockets.UdpClient(New System.Net.IPEndPoint(System.Net.IPAddress.Loopback, BROWSER_PORT))
@@ -44,16 +29,7 @@ Module SqlBrowser
         thListener.Start()
         Console.WriteLine("SqlBrowser: answering on 127.0.0.1:" & BROWSER_PORT & " for " & strServerName)
 
-        Dim evStop As New System.Threading.ManualResetEvent(False)
-        If bUntilStdinClosed Then
-            Dim thStdin As New System.Threading.Thread(Sub()
-                                                           Console.In.ReadToEnd()
-                                                           evStop.Set()
-                                                       End Sub)
-            thStdin.IsBackground = True
-            thStdin.Start()
-        End If
-        evStop.WaitOne(If(iSeconds > 0, iSeconds * 1000, System.Threading.Timeout.Infinite))
+        System.Threading.Thread.Sleep(If(iSeconds > 0, iSeconds * 1000, System.Threading.Timeout.Infinite))
         udpBrowser.Close()
         Return 0
     End Function
@@ -76,7 +52,7 @@ Module SqlBrowser
         Do
             Try
                 abRequest = udpBrowser.Receive(epClient)
-                If abRequest.Length > 0 AndAlso (abRequest(0) = &H2 OrElse abRequest(0) = &H3) Then
+                If abRequest.Length > 0 AndAlso abRequest(0) = &H2 Then
                     udpBrowser.Send(abResponse, abResponse.Length, epClient)
                 End If
             Catch ex As System.Net.Sockets.SocketException

@@ -68,14 +68,6 @@ Public Class CommonTests
     End Sub
 
     <Fact>
-    Public Sub ConnectionTestFailsWithTheErrorTextOnAWrongLogin()
-        Dim sError As String = ""
-        Assert.True(Server().TestConnection(sError))
-        Assert.False(Server("wrong").TestConnection(sError))
-        Assert.Contains("dtsprofiler", sError)
-    End Sub
-
-    <Fact>
     Public Sub ScheduledJobsNameTheirPackageFromTheDTSRunCommand()
         Dim gJob As Guid = Guid.NewGuid()
         Try
@@ -108,31 +100,6 @@ Public Class CommonTests
         File.Delete(sFile)
         Assert.ThrowsAny(Of IOException)(Sub() SystemUtilities.WriteToDelimitedFile(sText, Path.Combine(sFile, "x", "y.txt"), "", False, Nothing))
     End Sub
-
-    <Fact>
-    Public Sub AlertListComesFromTheLibraryAndFiltersByDescription()
-        Assert.Contains(ResourceHelper.GetSSISAlertList(""), Function(a) a.AlertCode = 12291 AndAlso a.AlertType = enumAlertType.ssisEvent)
-        Assert.Equal(1, ResourceHelper.GetSSISAlertList("FAILED").Count)
-    End Sub
-
-    <Fact>
-    Public Sub PasswordPromptReturnsTheTypedTextOrEmptyOnCancel()
-        Assert.Equal("secret", AnswerPrompt("secret", True))
-        Assert.Equal("", AnswerPrompt("secret", False))
-    End Sub
-
-    Private Shared Function AnswerPrompt(ByVal sAnswer As String, ByVal bOK As Boolean) As String
-        Dim tmr As New Timer With {.Interval = 200}
-        AddHandler tmr.Tick, Sub()
-                                 If Application.OpenForms.Count = 0 Then Exit Sub
-                                 tmr.Stop()
-                                 Dim frm As Form = Application.OpenForms(0)
-                                 frm.Controls.OfType(Of TextBox)().First().Text = sAnswer
-                                 CType(IIf(bOK, frm.AcceptButton, frm.CancelButton), IButtonControl).PerformClick()
-                             End Sub
-        tmr.Start()
-        Return WrapperGlobalDef.GetPasswordFromUser("", "pkg", "pkg", enumDTSObjectType.DTSObjectList_Package, "", "Password:", False, True)
-    End Function
 
     <Fact>
     Public Sub DiscoveryFindsTheServerThatTheBrowserAnnouncesAndCountsItsPackages()

@@ -43,6 +43,7 @@ Public Class FormTests
         Next
         _form.Dispose()
         Directory.Delete(_folder, True)
+        Global.DTSPackageProfiler.My.MySettings.Default.Reset()
     End Sub
 
     ' Answers every modal box (a message box: its text is recorded) with the button _answer.
@@ -210,7 +211,7 @@ Public Class FormTests
 
         Dim sFile As String = Path.Combine(_folder, "estimate.xml")
         _form.txtMaxRows.Text = "75"
-        Run("SaveSettings", sFile)
+        Run("RecalculateEstimates", sFile)
         Run("LoadSettings", "")
         Assert.Equal("50", _form.txtMaxRows.Text)
         Run("LoadSettings", sFile)
@@ -228,6 +229,7 @@ Public Class FormTests
         _form.lstSelectedItems(1, 0).Value = 123.5
         Run("OnCellClick", Nothing, New DataGridViewCellEventArgs(1, 0))
         Assert.Contains("123.5", File.ReadAllText(sBackup))
+        File.Delete(sBackup)
     End Sub
 
     <Fact>

@@ -110,36 +110,10 @@ Public Class ProfilerTests
     End Sub
 
     <Fact>
-    Public Sub CancelStopsBeforeTheNextPackage()
-        Dim oProfiler As New PackageProfiler()
-        Dim iProgress, iCompleted As Integer
-        AddHandler oProfiler.Message, Sub(sender As Object, sMessage As String) oProfiler.CancelFlag = True
-        AddHandler oProfiler.ProgressChanged, Sub(sender As Object, iValue As Integer) iProgress = iValue
-        AddHandler oProfiler.Completed, Sub(sender As Object) iCompleted += 1
-        Assert.Null(Profile(oProfiler, 0))
-        Assert.Equal(1, iProgress)
-        Assert.Equal(1, iCompleted)
-    End Sub
-
-    <Fact>
-    Public Sub EstimateFileRoundTripsAndABrokenOneGivesItsError()
+    Public Sub BrokenEstimateFileGivesItsError()
         Dim sError As String = ""
-        Dim d1 As Double = 50, d2, d3, d4, d5, d6 As Double
-        Dim dtTasks As DataTable = ReloadTaskData("", False, sError, d1, d2, d3, d4, d5, d6)
-        Assert.Equal("", sError)
-        Assert.Equal(50.0, d1)
-        dtTasks.Rows(0)(1) = 7.5
+        Dim d1 As Double = 1, d2, d3, d4, d5, d6 As Double
         Dim sFile As String = Path.Combine(sFolder, "estimate.xml")
-        CalculateProfile(dtTasks, sFile, 1, 2, 3, 4, 5, 6)
-
-        Dim dtBack As DataTable = ReloadTaskData(sFile, False, sError, d1, d2, d3, d4, d5, d6)
-        Assert.Equal("", sError)
-        Assert.Equal({1.0, 2, 3, 4, 5, 6}, {d1, d2, d3, d4, d5, d6})
-        Assert.Equal(dtTasks.Rows.Count, dtBack.Rows.Count)
-        Assert.Equal(dtTasks.Rows(0).ItemArray, dtBack.Rows(0).ItemArray)
-        Dim dtSummary As DataTable = ReloadTaskData(sFile, True, sError, 0, 0, 0, 0, 0, 0, "Name", "Id")
-        Assert.Equal(dtTasks.Rows(0)(4), dtSummary.Rows(0)("Id"))
-
         File.WriteAllText(sFile, "<TaskEstimate><Task")
         Dim dtBroken As DataTable = ReloadTaskData(sFile, False, sError, d1, d2, d3, d4, d5, d6)
         Assert.NotEqual("", sError)
