@@ -165,7 +165,7 @@ Partial Public Class frmMain
                 Dim oNagScreenForm As New frmNagScreen()
 
                 'Show nag screen
-                oNagScreenForm.Show()
+                oNagScreenForm.ShowDialog()
             End If
         Catch ex As Exception
         End Try

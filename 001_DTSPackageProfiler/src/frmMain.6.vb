@@ -104,7 +104,7 @@ Partial Public Class frmMain
             ' columns are never checked. The check is skipped while _isLoading, so binding the
             ' grid raises no prompts.
             Try
-                If (e.ColumnIndex = 1 Or e.ColumnIndex = 2) AndAlso e.FormattedValue <> "" AndAlso IsNumeric(e.FormattedValue) Then
+                If (e.ColumnIndex = 1 Or e.ColumnIndex = 2) AndAlso CStr(e.FormattedValue) <> "" AndAlso IsNumeric(e.FormattedValue) Then
                 ElseIf e.ColumnIndex = 1 Or e.ColumnIndex = 2 Then
                     MsgBox(StringTable.DecodeText064(), MsgBoxStyle.Critical)
                     My.Computer.Audio.PlaySystemSound(Media.SystemSounds.Exclamation)

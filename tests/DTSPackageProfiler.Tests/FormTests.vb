@@ -115,9 +115,10 @@ Public Class FormTests
         Pump()
         Assert.Equal(0, _form.panelWizard.SelectedPanelIndex)
 
+        ' The nag screen is modal, so it is answered (and recorded by its title) before the program ends.
         Run("InitializeWizard")
         Assert.False(_form.Visible)
-        Assert.Contains(Application.OpenForms.Cast(Of Form), Function(f) TypeOf f Is frmNagScreen)
+        Assert.True(Message("DTS Package Profiler"))
     End Sub
 
     <Fact>
@@ -224,6 +225,11 @@ Public Class FormTests
         Run("OnCellValidating", Nothing, e)
         Assert.True(e.Cancel)
         Assert.True(Message("DecodeText064"))
+        ' Mono hands the value over already parsed: a number passes without a message.
+        e = CType(Activator.CreateInstance(GetType(DataGridViewCellValidatingEventArgs), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Object() {1, 0, 123.5}, Nothing), DataGridViewCellValidatingEventArgs)
+        Run("OnCellValidating", Nothing, e)
+        Assert.False(e.Cancel)
+        Assert.Single(_messages)
 
         Dim sBackup As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TaskEstimateBackup.xml")
         _form.lstSelectedItems(1, 0).Value = 123.5
