@@ -335,6 +335,13 @@ Partial Public Class frmMain
     End Sub
 
     Public Sub LogEvent(ByVal sMsg As String, Optional ByVal bError As Boolean = False, Optional ByVal bAddTimeStamp As Boolean = True)
+        ' One line per call in DTSPackageProfiler.log beside the program; a failure to write is ignored.
+        Try
+            Dim sLine As String = If(bError, "ERROR: ", "") & sMsg
+            If bAddTimeStamp Then sLine = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & " " & sLine
+            IO.File.AppendAllText(IO.Path.Combine(Application.StartupPath, "DTSPackageProfiler.log"), sLine & Environment.NewLine)
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Function IsValidPath(ByVal sPath As String) As Boolean

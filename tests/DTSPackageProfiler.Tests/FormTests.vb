@@ -252,13 +252,14 @@ Public Class FormTests
     End Sub
 
     ' Checks new packages on step 2 and moves on to the report, which profiles them.
-    Private Function ProfileNewPackages(ByVal iCount As Integer) As String()
+    Private Function ProfileNewPackages(ByVal iCount As Integer, Optional ByVal bRemoveAfterListing As Boolean = False) As String()
         Dim asNames() As String = Enumerable.Range(1, iCount).Select(Function(i) SavePackage("FormTests" & Guid.NewGuid().ToString("N"))).ToArray()
         AddServer("dtsprofiler")
         _form.panelWizard.SelectedPanelIndex = 1
         Pump()
         For Each oItem As ListItem In _form.lstItems.SearchItems.Cast(Of ListItem).Where(Function(i) asNames.Contains(i.Text)).ToArray()
             _form.lstItems.CheckedItems.Add(oItem)
+            If bRemoveAfterListing Then Call New DTS.Package2Class().RemoveFromSQLServer("localhost", "dtsprofiler", "dtsprofiler", DTS.DTSSQLServerStorageFlags.DTSSQLStgFlag_Default, "", "", oItem.Text)
         Next
         _form.panelWizard.SelectedPanelIndex = 2
         _form.panelWizard.SelectedPanelIndex = 3
@@ -278,6 +279,16 @@ Public Class FormTests
         Assert.Equal(3, _form.panelWizard.SelectedPanelIndex)
         Assert.True(_form.reportViewerExecutionHistory.Visible)
         Assert.Contains(sName, Reported())
+    End Sub
+
+    <Fact>
+    Public Sub Step4_APackageRemovedFromMsdbAfterListing_IsLoggedAsAnError()
+        Dim sLog As String = Path.Combine(Application.StartupPath, "DTSPackageProfiler.log")
+        File.Delete(sLog)
+        Dim sName As String = ProfileNewPackages(1, True)(0)
+        Assert.DoesNotContain(sName, Reported())
+        Assert.Contains(File.ReadAllLines(sLog), Function(l) l.Contains("ERROR: " & sName & ": "))
+        File.Delete(sLog)
     End Sub
 
     <Fact>
