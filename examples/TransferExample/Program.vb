@@ -6,7 +6,17 @@ Module Program
     Private WithEvents oTools As New DTSTools
     Private ReadOnly arrCopied As New List(Of String)
 
-    Sub Main(ByVal args As String())
+    Function Main(ByVal args As String()) As Integer
+        Try
+            Transfer(args)
+            Return 0
+        Catch ex As Exception
+            Console.WriteLine("Error: " & ex.Message)
+            Return 1
+        End Try
+    End Function
+
+    Private Sub Transfer(ByVal args As String())
         Dim sFolder As String = If(args.Length > 0, args(0), MakeSampleFolder())
         Dim oFolder As New ConnectionInfo With {.IsFileConnection = True, .DataSource = sFolder}
         Dim oBack As New ConnectionInfo With {.IsFileConnection = True, .DataSource = Path.Combine(sFolder, "back")}
