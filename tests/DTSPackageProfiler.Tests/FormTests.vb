@@ -35,7 +35,7 @@ Public Class FormTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each sName As String In _packages
-            Call New DTS.Package2Class().RemoveFromSQLServer("localhost", "dtsprofiler", "dtsprofiler", DTS.DTSSQLServerStorageFlags.DTSSQLStgFlag_Default, "", "", sName)
+            RemovePackage(sName)
         Next
         _timer.Dispose()
         For Each oForm As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) Not f.InvokeRequired).ToArray()
@@ -97,6 +97,19 @@ Public Class FormTests
         oPackage.SaveToSQLServerAs(sName, "localhost", "dtsprofiler", "dtsprofiler", DTS.DTSSQLServerStorageFlags.DTSSQLStgFlag_Default, "", "", "")
         _packages.Add(sName)
         Return sName
+    End Function
+
+    Private Shared Sub RemovePackage(ByVal sName As String)
+        Call New DTS.Package2Class().RemoveFromSQLServer("localhost", "dtsprofiler", "dtsprofiler", DTS.DTSSQLServerStorageFlags.DTSSQLStgFlag_Default, "", "", sName)
+    End Sub
+
+    ' Saves new packages and lists them: the server is added and step 2 opened.
+    Private Function ListNewPackages(ByVal iCount As Integer) As String()
+        Dim asNames() As String = Enumerable.Range(1, iCount).Select(Function(i) SavePackage("FormTests" & Guid.NewGuid().ToString("N"))).ToArray()
+        AddServer("dtsprofiler")
+        _form.panelWizard.SelectedPanelIndex = 1
+        Pump()
+        Return asNames
     End Function
 
     <Fact>
@@ -164,20 +177,14 @@ Public Class FormTests
 
     <Fact>
     Public Sub Step1_LeavingIt_ListsTheServersPackages()
-        Dim sName As String = SavePackage("FormTests" & Guid.NewGuid().ToString("N"))
-        AddServer("dtsprofiler")
-        _form.panelWizard.SelectedPanelIndex = 1
-        Pump()
+        Dim sName As String = ListNewPackages(1)(0)
         Assert.Equal(1, _form.panelWizard.SelectedPanelIndex)
         Assert.Contains(_form.lstItems.SearchItems.Cast(Of ListItem), Function(i) i.Text = sName)
     End Sub
 
     <Fact>
     Public Sub Step1_ReturningToIt_RemembersTheCheckedPackagesForTheNextRetrieval()
-        Dim sName As String = SavePackage("FormTests" & Guid.NewGuid().ToString("N"))
-        AddServer("dtsprofiler")
-        _form.panelWizard.SelectedPanelIndex = 1
-        Pump()
+        Dim sName As String = ListNewPackages(1)(0)
         _form.lstItems.CheckedItems.Add(_form.lstItems.SearchItems.Cast(Of ListItem).First(Function(i) i.Text = sName))
         _form.panelWizard.SelectedPanelIndex = 0
         _form.panelWizard.SelectedPanelIndex = 1
@@ -253,13 +260,10 @@ Public Class FormTests
 
     ' Checks new packages on step 2 and moves on to the report, which profiles them.
     Private Function ProfileNewPackages(ByVal iCount As Integer, Optional ByVal bRemoveAfterListing As Boolean = False) As String()
-        Dim asNames() As String = Enumerable.Range(1, iCount).Select(Function(i) SavePackage("FormTests" & Guid.NewGuid().ToString("N"))).ToArray()
-        AddServer("dtsprofiler")
-        _form.panelWizard.SelectedPanelIndex = 1
-        Pump()
+        Dim asNames() As String = ListNewPackages(iCount)
         For Each oItem As ListItem In _form.lstItems.SearchItems.Cast(Of ListItem).Where(Function(i) asNames.Contains(i.Text)).ToArray()
             _form.lstItems.CheckedItems.Add(oItem)
-            If bRemoveAfterListing Then Call New DTS.Package2Class().RemoveFromSQLServer("localhost", "dtsprofiler", "dtsprofiler", DTS.DTSSQLServerStorageFlags.DTSSQLStgFlag_Default, "", "", oItem.Text)
+            If bRemoveAfterListing Then RemovePackage(oItem.Text)
         Next
         _form.panelWizard.SelectedPanelIndex = 2
         _form.panelWizard.SelectedPanelIndex = 3
