@@ -146,6 +146,7 @@ Partial Public Class frmMain
             For Each sTmp As String In sArgs
                 If sTmp.ToUpper() = CStr(StringTable.DecodeText147()) Then
                     Me._isCurrencyListed = True
+                    Exit For
                 Else
                     Me._isCurrencyListed = False
                 End If
@@ -280,7 +281,7 @@ Partial Public Class frmMain
             Return sEncryptedText
         Catch ex As Exception
             Me.LogEvent(ex.Message, True, True)
-            Return ex.Message
+            Return ""
         End Try
 
 
@@ -306,7 +307,7 @@ Partial Public Class frmMain
             Return sDecryptedText
         Catch ex As Exception
             Me.LogEvent(ex.Message, True, True)
-            Return ex.Message
+            Return ""
         End Try
     End Function
 
@@ -326,6 +327,7 @@ Partial Public Class frmMain
             ms.Close()
             cs.Close()
         Catch ex As Exception
+            Throw
         End Try
         Return byEncrypted
     End Function
@@ -354,7 +356,7 @@ Partial Public Class frmMain
             Return oEncoding.GetString(oMemoryStream.ToArray())
         Catch ex As Exception
             Me.LogEvent(ex.Message, True, True)
-            Return ex.Message
+            Return ""
         End Try
     End Function
 
@@ -378,7 +380,7 @@ Partial Public Class frmMain
             Return Convert.ToBase64String(oMemoryStream.ToArray())
         Catch ex As Exception
             Me.LogEvent(ex.Message, True, True)
-            Return ex.Message
+            Return ""
         End Try
     End Function
 

@@ -85,15 +85,15 @@ Partial Public Class frmMain
         colSrcPackageStorageInfo.Add(psiPackage)
       Next
 
-      ' IIf evaluates both branches, so each of these fields must parse as a number even when its
-      ' box is unchecked. Otherwise CDbl throws and the outer Catch rethrows. Example: rate 50,
+      ' An item's fields are read only when its box is checked, so an unchecked item's boxes may be
+      ' empty; a read field that is not a number makes CDbl throw. Example: rate 50,
       ' analysis 10, design 4 (included), testing 2 (excluded), maintenance 3 months at 200
       ' (included) gives 500 + 200 + 0 + 600 = 1300.
       dblHoursCost = CDbl(txtMaxRows.Text) * CDbl(txtInputFolder.Text)
-      dblHoursCost = dblHoursCost + IIf(cbIncludeWarningsList.Checked, CDbl(txtMaxRows.Text) * CDbl(txtMaxConnectionStringLength.Text), 0)
-      dblHoursCost = dblHoursCost + IIf(cbIncludeComponentTypes.Checked, CDbl(txtMaxRows.Text) * CDbl(txtMaxBarLength.Text), 0)
+      dblHoursCost = dblHoursCost + If(cbIncludeWarningsList.Checked, CDbl(txtMaxRows.Text) * CDbl(txtMaxConnectionStringLength.Text), 0)
+      dblHoursCost = dblHoursCost + If(cbIncludeComponentTypes.Checked, CDbl(txtMaxRows.Text) * CDbl(txtMaxBarLength.Text), 0)
       ' Maintenance is months times its own rate. The hourly rate plays no part in it.
-      dblHoursCost = dblHoursCost + IIf(cbIncludePackageConfig.Checked, CDbl(txtMaxPropertyLength.Text) * CDbl(txtMaintenanceRate.Text), 0)
+      dblHoursCost = dblHoursCost + If(cbIncludePackageConfig.Checked, CDbl(txtMaxPropertyLength.Text) * CDbl(txtMaintenanceRate.Text), 0)
 
       ' Example: 5 licenses at 120 each give 600.
       dblLicenseCost = CDbl(txtLicenseCount.Text) * CDbl(txtLicensePrice.Text)
@@ -211,7 +211,7 @@ Partial Public Class frmMain
 
   ''' <summary>
   ''' Sets only the two parameters the tasks report takes. They have the same names as the last two
-  ''' set by SetFilterParameter. Any failure is ignored.
+  ''' set by SetFilterParameter. A failure is shown to the user.
   ''' </summary>
   Private Sub SetReportParameters()
     Dim repPrms(1) As ReportParameter
@@ -232,6 +232,7 @@ Partial Public Class frmMain
       reportViewerInstances.LocalReport.SetParameters(repPrms)
 
     Catch ex As Exception
+      ShowErrorMessage(ex.Message, True, "")
     End Try
   End Sub
 
@@ -242,7 +243,7 @@ Partial Public Class frmMain
   ''' <summary>
   ''' Builds nine parameters. Index 0 targets the basic viewer and any other value the optimized
   ''' one. If that fails, the same set is tried on the tasks viewer, and a second failure is
-  ''' ignored.
+  ''' shown to the user.
   ''' </summary>
   Private Sub SetFilterParameter(ByVal idx As Integer)
     Dim repPrms(8) As ReportParameter
@@ -362,6 +363,7 @@ Partial Public Class frmMain
       Try
         reportViewerInstances.LocalReport.SetParameters(repPrms)
       Catch ex1 As Exception
+        ShowErrorMessage(ex1.Message, True, "")
       End Try
     End Try
   End Sub

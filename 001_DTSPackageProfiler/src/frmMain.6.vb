@@ -375,6 +375,7 @@ Partial Public Class frmMain
                 oItem.SubItems.Add("")
                 oItem.Tag = oConnection
                 lv.Items.Add(oItem)
+                AddConnection = True
             End If
         Else
             sError = ""
@@ -401,6 +402,7 @@ Partial Public Class frmMain
                 End If
                 oItem.Tag = oConnection
                 lv.Items.Add(oItem)
+                AddConnection = True
             End If
         End If
     End Function
@@ -526,6 +528,7 @@ Partial Public Class frmMain
                 End Try
             Next
         Catch ex As Exception
+            ShowErrorMessage(ex.Message, True, "")
         Finally
             frmWaitDialog.Hide()
         End Try

@@ -118,14 +118,14 @@ Partial Public Class ListItemSearch
             Dim iEndIndex As Integer
 
             ' Both range values at 0 mean the whole list. Otherwise the values are 1-based
-            ' positions, so start 3 and end 5 give indexes 2 to 4. Positions are not clamped to
-            ' Items.Count.
+            ' positions, so start 3 and end 5 give indexes 2 to 4. An end of 0, or one beyond the
+            ' last item, stops at the last item.
             If Me.updownFrom.Value = 0 And Me.updownTo.Value = 0 Then
                 iStartIndex = 0
                 iEndIndex = iItemCount - 1
             Else
                 iStartIndex = CInt(IIf(Me.updownFrom.Value > 0, Me.updownFrom.Value - 1, 0))
-                iEndIndex = CInt(IIf(Me.updownTo.Value > 0, Me.updownTo.Value - 1, 0))
+                iEndIndex = CInt(IIf(Me.updownTo.Value > 0, Math.Min(Me.updownTo.Value, iItemCount) - 1, iItemCount - 1))
             End If
 
 

@@ -220,6 +220,8 @@ Partial Public Class ListItemSearch
                     Next
                 End If
             Next
+            ' Rows that were checked already raise no check event, so the listbox is rebuilt here.
+            Me.CheckItemsByPackage()
 
         Catch ex As Exception
             Debug.WriteLine(ex.Message)
@@ -249,7 +251,7 @@ Partial Public Class ListItemSearch
 
         ' Example: checked items a.txt and b.txt with ";" build "a.txt;b.txt;" and end as
         ' "a.txt;b.txt". Order follows the order in which items were checked.
-        If Not String.IsNullOrEmpty(sFilenames) Then sFilenames = sFilenames.TrimEnd(";"c)
+        If Not String.IsNullOrEmpty(sFilenames) Then sFilenames = sFilenames.Substring(0, sFilenames.Length - sDelimiter.Length)
 
         Return sFilenames
 

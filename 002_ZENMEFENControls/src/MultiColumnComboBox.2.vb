@@ -87,6 +87,7 @@ Partial Public Class MultiColumnComboBox
       Return MyBase.SelectedItem
     End Get
     Set(ByVal Value As MultiColumnComboBoxItem)
+      MyBase.SelectedItem = Value
       _currentItem = Value
     End Set
   End Property
@@ -194,6 +195,8 @@ Partial Public Class MultiColumnComboBox
           XGraph.FillRectangle(Bruxo, New Rectangle(l - X1, t - 1, SystemInformation.VerticalScrollBarWidth + 1, H + 2))
           Dim KOlorX As New Pen(HighlightBorderColor)
           XGraph.DrawRectangle(KOlorX, l - X1 - 1, t - 2, SystemInformation.VerticalScrollBarWidth + 2, H + 4)
+          Bruxo.Dispose()
+          KOlorX.Dispose()
           CheckOfGraphics(XGraph, False)
           XGraph.Dispose()
           Exit Sub
@@ -202,12 +205,14 @@ Partial Public Class MultiColumnComboBox
           Dim Bruxo As New SolidBrush(GradientEndingColor)
           Dim X1 As Integer = SystemInformation.VerticalScrollBarWidth - w
           Grf.FillRectangle(Bruxo, New Rectangle(l - X1, t - 1, SystemInformation.VerticalScrollBarWidth + 1, H + 2))
+          Bruxo.Dispose()
         End If
       Else
         ' Leaving hover repaints the whole border area, one pixel wider on each side, in
         ' GradientUpBorderColor.
         Dim Bruxo As New SolidBrush(GradientUpBorderColor)
         Grf.FillRectangle(Bruxo, l - 1, t - 1, w + 2, H + 2)
+        Bruxo.Dispose()
       End If
       If PrimaGrafica Then CheckOfGraphics(Grf, False)
       _drawBorder = True

@@ -148,13 +148,14 @@ Partial Public Class MultiColumnComboBox
         Public Overrides Function ConvertFrom(ByVal context As System.ComponentModel.ITypeDescriptorContext, ByVal cultureInfo As Globalization.CultureInfo, ByVal value As Object) As Object
             If TypeOf value Is String Then
                 Dim v As String = CType(value, String)
-                ' Each field is indexed directly. Fewer than three parts, or a first part that is
-                ' not "True" or "False", ends in the InvalidCastException below.
+                ' Each field is indexed directly, in the order ConvertTo writes them. Fewer than
+                ' three parts, or a last part that is not "True" or "False", ends in the
+                ' InvalidCastException below.
                 Dim s As String() = v.Split(New Char() {";"c})
 
 
                 Try
-                    Return New ControlloAssociato(Convert.ToString(Trim(s(1))), Convert.ToString(Trim(s(2))), Boolean.Parse(s(0)))
+                    Return New ControlloAssociato(Convert.ToString(Trim(s(0))), Convert.ToString(Trim(s(1))), Boolean.Parse(s(2)))
                 Catch
                     Throw New InvalidCastException("Can't convert " & value)
                 End Try

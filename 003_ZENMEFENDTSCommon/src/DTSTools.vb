@@ -76,6 +76,8 @@ Public Class DTSTools
                         ' For a server source, sSourcePath holds the package name. It is later
                         ' compared with sNewPkgName to decide whether the source node is removed.
                         sSourcePath = oPkg.Name
+                        ' A file target is named after the stored name, as the save below names it.
+                        sNewTargetPkgPath = Path.Combine(TargetConnInfo.DataSource, oPkg.Name & CStr(StringDecoder.DecodeStringAt798Len8()))
                     End If
                     ' From here on, sPkgName is the name stored in the package, not the node text.
                     ' Lookups, messages and the new node all use it.
@@ -181,14 +183,13 @@ Public Class DTSTools
                                         target.Remove()
                                     End If
                                 Else
-                                    DeleteDTSPackage(oPkg, SourceConnInfo.DataSource, SourceConnInfo.UserName, SourceConnInfo.Password, SourceConnInfo.UseWindowsAuthentication)
-
-                                    ' The node is removed when the name changed or the servers
-                                    ' differ. For a same-named package on the same server, the
-                                    ' node stays.
+                                    ' The package and its node are removed when the name changed
+                                    ' or the servers differ. A same-named package on the same
+                                    ' server is the copy just saved, so it and its node stay.
                                     If sSourcePath <> sNewPkgName Or _
                                         FileFodersHelper.ParseServerName(SourceConnInfo.DataSource) <> _
                                         FileFodersHelper.ParseServerName(TargetConnInfo.DataSource) Then
+                                        DeleteDTSPackage(oPkg, SourceConnInfo.DataSource, SourceConnInfo.UserName, SourceConnInfo.Password, SourceConnInfo.UseWindowsAuthentication)
                                         'itis unzero if  this was a file
                                         'or the pakage was deleted from a different server
                                         target.Remove()
@@ -303,18 +304,14 @@ Public Class DTSTools
                         Dim dtPkgVersions As DataTable = ZENMEFEN.Common.DatabaseHelper.GetLatestPackages(oDBConnInfo, sDTSPackageName)
                         If dtPkgVersions.Rows.Count > 0 Then
                             sDTSPackageVersion = dtPkgVersions.Rows(0)("versionid").ToString()
-                            ' The value is wrapped in single quotes, so a versionid of X is passed
-                            ' as 'X'.
-                            sDTSPackageVersion = "'" & sDTSPackageVersion & "'"
                             sPackageID = dtPkgVersions.Rows(0)(CStr(StringDecoder.DecodeStringAt554Len4())).ToString()
-                            sPackageID = "'" & sPackageID & "'"
                         End If
                     Catch ex As Exception
                         ' move on
                     End Try
                 End If
                 ' The user is asked for a password at most once. Attempt 0 prompts and retries; a
-                ' second encrypted error exits the loop.
+                ' second encrypted error goes to the caller.
                 Do 'there are two cases when we land in do loop. first, packege can be encripted and second, the package is not encripted but we still need to use the password
                     'if that was a successful attempt, lets get out
 
@@ -339,11 +336,11 @@ Public Class DTSTools
                                 Continue Do
                             End If
                         Else
-                            ' Any other load error is not rethrown, and the caller gets the
-                            ' package object as it stands.
-                            Return oPackage2
+                            ' Any other load error goes to the caller.
+                            Throw
                         End If
-                        Exit Do
+                        ' A second encrypted error, after the password was asked for.
+                        Throw
                     End Try
                 Loop
 

@@ -141,11 +141,12 @@ Public Module DTSToolsHelper
             Return sCommand
         Else
             sCommand = sCommand.Substring(iStart)
-            iEnd = sCommand.IndexOf(CStr(StringDecoder.DecodeStringAt12Len2()), iStart)
+            ' The tag now starts the string; the delimiters are looked for after its first character.
+            iEnd = sCommand.IndexOf(CStr(StringDecoder.DecodeStringAt12Len2()), 1)
             If iEnd < 0 Then
-                iEnd = sCommand.IndexOf(CStr(StringDecoder.DecodeStringAt3214Len2()), iStart)
+                iEnd = sCommand.IndexOf(CStr(StringDecoder.DecodeStringAt3214Len2()), 1)
                 If iEnd < 0 Then
-                    iEnd = sCommand.IndexOf(CStr(StringDecoder.DecodeStringAt284Len2()), iStart)
+                    iEnd = sCommand.IndexOf(CStr(StringDecoder.DecodeStringAt284Len2()), 1)
                     If iEnd > 0 Then
                         sCommand = Left(sCommand, iEnd)
                     End If

@@ -112,8 +112,7 @@ Public Class PackageProfiler
             oPackage = DTSTools.LoadDTSPackage(False, "", psiPackage.SqlServerName, psiPackage.SqlUserName, psiPackage.SqlPassword, psiPackage.UseWinAuth, psiPackage.PackageName, psiPackage.PackageVersion, psiPackage.PackagePassword)
             oProfiled.Location = psiPackage.SqlServerName
         End If
-        ' LoadDTSPackage hands back an empty package when a server load fails for any reason but a
-        ' password.
+        ' A package that comes back without a name is not profiled.
         If String.IsNullOrEmpty(oPackage.Name) Then Throw New ApplicationException("the package could not be loaded")
 
         oProfiled.Name = oPackage.Name

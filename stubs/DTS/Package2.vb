@@ -232,7 +232,7 @@ Public Class Package2Class
         Return "{" & Guid.NewGuid().ToString().ToUpperInvariant() & "}"
     End Function
 
-    ' The callers may pass ids wrapped in single quotes or braces; blank matches any.
+    ' The callers may pass ids with or without braces; blank matches any.
     Private Shared Function SameId(ByVal sWanted As String, ByVal sStored As String) As Boolean
         Return String.IsNullOrEmpty(sWanted) OrElse MsdbStore.ToGuid(sWanted) = MsdbStore.ToGuid(sStored)
     End Function

@@ -134,9 +134,9 @@ Friend Module MsdbStore
         oCmd.Parameters.Add(oParam)
     End Sub
 
-    ' Ids may come as {GUID}, 'GUID' or '{GUID}'.
+    ' Ids may come as GUID or {GUID}.
     Friend Function ToGuid(ByVal sId As String) As Guid
-        Return Guid.Parse(sId.Trim().Trim("'"c).Trim("{"c, "}"c))
+        Return Guid.Parse(sId.Trim().Trim("{"c, "}"c))
     End Function
 
     Friend Function FromGuid(ByVal oValue As Object) As String

@@ -101,16 +101,22 @@ Public Class CommonTests
         Assert.ThrowsAny(Of IOException)(Sub() SystemUtilities.WriteToDelimitedFile(sText, Path.Combine(sFile, "x", "y.txt"), "", False, Nothing))
     End Sub
 
+    ' Starts the SQL Server Browser stand-in and waits until discovery finds its server.
+    Friend Shared Function StartBrowser(ByRef colServers As Collections.ObjectModel.Collection(Of SqlServerInfo)) As Process
+        Dim pBrowser As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SqlBrowser.exe") & """ --seconds 20") With {.UseShellExecute = False})
+        For i As Integer = 1 To 20
+            Threading.Thread.Sleep(500)
+            colServers = DatabaseHelper.GetSQLInstanceOnNetwork()
+            If colServers.Count > 0 Then Exit For
+        Next
+        Return pBrowser
+    End Function
+
     <Fact>
     Public Sub DiscoveryFindsTheServerThatTheBrowserAnnouncesAndCountsItsPackages()
-        Dim pBrowser As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SqlBrowser.exe") & """ --seconds 20") With {.UseShellExecute = False})
+        Dim colServers As Collections.ObjectModel.Collection(Of SqlServerInfo) = Nothing
+        Dim pBrowser As Process = StartBrowser(colServers)
         Try
-            Dim colServers As Collections.ObjectModel.Collection(Of SqlServerInfo) = Nothing
-            For i As Integer = 1 To 20
-                Threading.Thread.Sleep(500)
-                colServers = DatabaseHelper.GetSQLInstanceOnNetwork()
-                If colServers.Count > 0 Then Exit For
-            Next
             Dim oServer As SqlServerInfo = colServers.Single()
             Assert.Equal("localhost", oServer.FullInstanceName)
             Dim oConn As New ConnectionInfo("", "dtsprofiler", "dtsprofiler", False, "") With {.DataSource = oServer.FullInstanceName}

@@ -68,6 +68,7 @@ Public Class ControlsTests
             lis.ApplyFilter()
             lis.SetListItemCheckedFromDelimitedList("Beta.dts", True)
             Assert.Equal(3, lv.CheckedItems.Count)
+            Assert.Equal(3, Find(Of ListBox)(lis).Items.Count)
             lis.AllItemsChecked = False
             Assert.Equal(0, lis.CheckedItems.Count)
             Assert.Equal(0, lv.CheckedItems.Count)
@@ -93,6 +94,14 @@ Public Class ControlsTests
             lv.Items(0).Checked = False
             Assert.Empty(lst.Items)
             Assert.Equal(0, lis.CheckedItems.Count)
+
+            ' The list shrinks below the range end: the rows stop at the last item and checks return.
+            lv.Items(0).Checked = True
+            lis.SearchItems.RemoveAt(4)
+            lis.SearchItems.RemoveAt(3)
+            lis.RefreshListItems(False, Nothing, Nothing, Nothing, True)
+            Assert.Equal({"p2", "p3"}, lv.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+            Assert.True(lv.Items(0).Checked)
         End Using
     End Sub
 
@@ -189,6 +198,13 @@ Public Class ControlsTests
             Assert.Equal("Italy", cbo.SelectedItem.colonna1)
             Assert.True(cbo.ItemSelect(0, ""))
             Assert.Null(cbo.SelectedValue)
+            cbo.SelectedItem = CType(cbo.Items(1), MultiColumnComboBoxItem)
+            Assert.Equal("France", cbo.SelectedValue)
+
+            ' The bound control round-trips through its designer string.
+            Dim oConverter As System.ComponentModel.TypeConverter = System.ComponentModel.TypeDescriptor.GetConverter(cbo.BindedControl)
+            Dim oBound As MultiColumnComboBox.ControlloAssociato = CType(oConverter.ConvertFromString(oConverter.ConvertToString(New MultiColumnComboBox.ControlloAssociato("txtName", "abc", True))), MultiColumnComboBox.ControlloAssociato)
+            Assert.Equal({"txtName", "abc", "True"}, {oBound.Control, oBound.Text, CStr(oBound.Clear)})
         End Using
     End Sub
 
@@ -220,7 +236,7 @@ Public Class ControlsTests
     Public Sub PackageProtectionLevelOffersLevelsByLocationAndAsksForAPassword()
         Dim ppl As New PackageProtectionLevel
         Using f As Form = Host(ppl)
-            ppl.ProtectionLevel = WrapperGlobalDef.enumProtectionLevel.WorstAntivirusScan
+            Assert.ThrowsAny(Of Exception)(Sub() ppl.ProtectionLevel = WrapperGlobalDef.enumProtectionLevel.WorstAntivirusScan)
             Assert.Equal(WrapperGlobalDef.enumProtectionLevel.Invalid, ppl.ProtectionLevel)
             ppl.PackageLocation = WrapperGlobalDef.enumConnectionLocationType.LocalMachine
             ppl.ProtectionLevel = WrapperGlobalDef.enumProtectionLevel.WorstAntivirusScan

@@ -10,7 +10,7 @@ Public Class DTSCommonTests
 
     Private Const USER As String = "dtsprofiler"
     Private ReadOnly msFolder As String = Path.Combine(Path.GetTempPath(), "DTSCommonTests_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly msPkg As String = "DTSCommonTest" & Guid.NewGuid().ToString("N").Substring(0, 8)
+    Private ReadOnly msPkg As String = "DTSCommonTest." & Guid.NewGuid().ToString("N").Substring(0, 8)
     Private ReadOnly moServer As New ConnectionInfo("localhost", USER, USER, False, "")
     Private ReadOnly moTools As New DTSTools
 
@@ -125,6 +125,16 @@ Public Class DTSCommonTests
         ' From the server the load is tried again once, with the password asked for.
         Call New DTS.Package2Class With {.Name = msPkg}.SaveToSQLServerAs(msPkg, "localhost", USER, USER, DTS.DTSSQLServerStorageFlags.DTSSQLStgFlag_Default, "secret", "", "", "", True)
         Assert.Equal(msPkg, Answering("OK", "secret", Function() DTSTools.LoadDTSPackage(False, "", "localhost", USER, USER, False, msPkg, "", "")).Name)
-        Assert.Equal("", Answering("OK", "wrong", Function() DTSTools.LoadDTSPackage(False, "", "localhost", USER, USER, False, msPkg, "", "")).Name)
+        Assert.ThrowsAny(Of Exception)(Function() Answering("OK", "wrong", Function() DTSTools.LoadDTSPackage(False, "", "localhost", USER, USER, False, msPkg, "", "")))
+    End Sub
+
+    <Fact>
+    Public Sub CutOntoTheSameServerKeepsThePackage()
+        Call New DTS.Package2Class With {.Name = msPkg}.SaveToSQLServerAs(msPkg, "localhost", USER, USER, DTS.DTSSQLServerStorageFlags.DTSSQLStgFlag_Default, "", "", "", "", True)
+        Dim tvSource As New TreeView
+        DTSToolsHelper.PopulateTreeForDTSSQL(tvSource, "localhost", USER, USER, False)
+        Dim arrNodes As New ArrayList(tvSource.Nodes.Cast(Of TreeNode).Where(Function(n) n.Text = msPkg).ToList())
+        Assert.Equal(1, moTools.TransferDTSPackages(moServer, moServer, arrNodes, WrapperGlobalDef.enumOverwriteOption.OW_YES, enumClipBoardAction.CA_Cut, New TreeView().Nodes))
+        Assert.Equal(msPkg, DTSTools.LoadDTSPackage(False, "", "localhost", USER, USER, False, msPkg, "", "").Name)
     End Sub
 End Class

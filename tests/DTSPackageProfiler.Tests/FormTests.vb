@@ -193,6 +193,19 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub Step1_DiscoveryThatFailsShowsItsError()
+        Dim colServers As Collections.ObjectModel.Collection(Of SqlServerInfo) = Nothing
+        Dim pBrowser As Process = CommonTests.StartBrowser(colServers)
+        Try
+            ' The found server's row is filled through a hidden method name, which fails here.
+            Run("DiscoverSqlServers", Nothing, EventArgs.Empty)
+            Assert.True(Message("DecodeText038"))
+        Finally
+            pBrowser.Kill()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Step1_TheServerBoxRemembersTypedServers()
         Dim sServer As String = "srv" & Guid.NewGuid().ToString("N")
         _form.txtProfilerCommand.Text = sServer
@@ -279,6 +292,9 @@ Public Class FormTests
 
     <Fact>
     Public Sub Step4_ProfilesTheCheckedPackageIntoTheReport()
+        ' An unchecked item's empty box is not read.
+        _form.cbIncludePackageConfig.Checked = False
+        _form.txtMaintenanceRate.Text = ""
         Dim sName As String = ProfileNewPackages(1)(0)
         Assert.Equal(3, _form.panelWizard.SelectedPanelIndex)
         Assert.True(_form.reportViewerExecutionHistory.Visible)
