@@ -281,7 +281,7 @@ Partial Public Class frmMain
             Return sEncryptedText
         Catch ex As Exception
             Me.LogEvent(ex.Message, True, True)
-            Return ""
+            Return ex.Message
         End Try
 
 
@@ -307,7 +307,7 @@ Partial Public Class frmMain
             Return sDecryptedText
         Catch ex As Exception
             Me.LogEvent(ex.Message, True, True)
-            Return ""
+            Return ex.Message
         End Try
     End Function
 
@@ -327,7 +327,6 @@ Partial Public Class frmMain
             ms.Close()
             cs.Close()
         Catch ex As Exception
-            Throw
         End Try
         Return byEncrypted
     End Function
@@ -356,7 +355,7 @@ Partial Public Class frmMain
             Return oEncoding.GetString(oMemoryStream.ToArray())
         Catch ex As Exception
             Me.LogEvent(ex.Message, True, True)
-            Return ""
+            Return ex.Message
         End Try
     End Function
 
@@ -380,7 +379,7 @@ Partial Public Class frmMain
             Return Convert.ToBase64String(oMemoryStream.ToArray())
         Catch ex As Exception
             Me.LogEvent(ex.Message, True, True)
-            Return ""
+            Return ex.Message
         End Try
     End Function
 
