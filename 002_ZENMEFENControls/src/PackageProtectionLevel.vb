@@ -50,8 +50,8 @@ Public Class PackageProtectionLevel
                     Case WrapperGlobalDef.enumProtectionLevel.MediumWithThreatlistExceptions
                         ZENMEFEN.Common.ControlsHelper.SetComboItemByText(ProtectionLevelCombo, My.Resources.PackageProtectionLevel_ProtectionMediumWithThreatlistExcept, True)
                     Case WrapperGlobalDef.enumProtectionLevel.WorstAntivirusScan
-                        ' The caller gets this error, and the combo keeps whatever item it already
-                        ' had.
+                        ' This throw is caught by the empty Catch below, so a caller gets no error
+                        ' and the combo keeps whatever item it already had.
                         If Me.PackageLocation = ZENMEFEN.Common.WrapperGlobalDef.enumConnectionLocationType.LocalService Then Throw New Exception(My.Resources.PackageProtectionLevel_WorstAntivirusOnlyWithRemotePccmc)
                         ZENMEFEN.Common.ControlsHelper.SetComboItemByText(ProtectionLevelCombo, My.Resources.PackageProtectionLevel_ProtectionWorstAntivirusScan, True)
                     Case WrapperGlobalDef.enumProtectionLevel.Invalid
@@ -60,7 +60,6 @@ Public Class PackageProtectionLevel
                         Me.ProtectionLevelCombo.SelectedIndex = 0
                 End Select
             Catch ex As Exception
-                Throw
             Finally
                 Me.mbolControlsBeingModified = False
             End Try

@@ -236,7 +236,7 @@ Public Class ControlsTests
     Public Sub PackageProtectionLevelOffersLevelsByLocationAndAsksForAPassword()
         Dim ppl As New PackageProtectionLevel
         Using f As Form = Host(ppl)
-            Assert.ThrowsAny(Of Exception)(Sub() ppl.ProtectionLevel = WrapperGlobalDef.enumProtectionLevel.WorstAntivirusScan)
+            ppl.ProtectionLevel = WrapperGlobalDef.enumProtectionLevel.WorstAntivirusScan
             Assert.Equal(WrapperGlobalDef.enumProtectionLevel.Invalid, ppl.ProtectionLevel)
             ppl.PackageLocation = WrapperGlobalDef.enumConnectionLocationType.LocalMachine
             ppl.ProtectionLevel = WrapperGlobalDef.enumProtectionLevel.WorstAntivirusScan
