@@ -1,6 +1,6 @@
 ' Stand-in for the report viewer control of Microsoft.Reporting.WinForms (Microsoft.ReportViewer.WinForms),
 ' a report renderer that no package registry here serves. Own code written from the program's calls
-' (frmMain.2.vb, frmMain.5.vb), with only the members it uses. No report definition (.rdlc) is loaded:
+' (frmMain.Designer.vb, frmMain.Report.vb), with only the members it uses. No report definition (.rdlc) is loaded:
 ' RefreshReport shows the rows of each data source in a grid and the parameters set as text.
 
 ''' <summary>
