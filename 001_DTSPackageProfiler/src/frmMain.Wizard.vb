@@ -68,7 +68,7 @@ Partial Public Class frmMain
 
 			If iWizStep = 1 Then
 				' On step 1, Next is available only while at least one package is checked,
-				' matching OnConnectionChecked.
+				' matching OnPackageChecked.
 				Me.panelSelectTask.HasNextButton = (Me.lstItems.CheckedItems.Count > 0)
 				Me.ResetPageIndex(-1)
 			End If
@@ -103,7 +103,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub InitializeWizard() Handles panelWizard.CancelClick
+	Private Sub OnWizardCancelClick() Handles panelWizard.CancelClick
 
 		Try
 			Me.Close()
@@ -116,7 +116,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub ResetWizard() Handles panelWizard.FinishClick
+	Private Sub OnWizardFinishClick() Handles panelWizard.FinishClick
 
 		Try
 			Me.Close()
@@ -143,8 +143,8 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub OnEmptyAction()
-		Me.EnableNavigation()
+	Private Sub HideProcessPanel()
+		Me.OnLoadingFinish()
 	End Sub
 
 #End Region
@@ -154,7 +154,7 @@ Partial Public Class frmMain
 	Private Function CollectConnections() As Boolean
 		'return true if connections retrieved, else false
 
-		Dim bInvokeCombosDownstream As Boolean
+		Dim bHasFileConnection As Boolean
 		Dim custom_connections As New System.Collections.ObjectModel.Collection(Of ConnectionInfo)
 		Dim custom_connection As New ConnectionInfo
 
@@ -216,7 +216,7 @@ Partial Public Class frmMain
 
 				If custom_connection.IsFileConnection Then
 
-					bInvokeCombosDownstream = True
+					bHasFileConnection = True
 					Exit For
 
 				End If
@@ -225,7 +225,7 @@ Partial Public Class frmMain
 
 			' If any connection is a file connection, the job detail control is initialized;
 			' otherwise it is only toggled.
-			If bInvokeCombosDownstream Then
+			If bHasFileConnection Then
 				Me.lstItems.ShowHideJobDetail(False, True)
 			Else
 				Me.lstItems.ShowHideMigrationDetail(False, True)
@@ -269,7 +269,7 @@ Partial Public Class frmMain
 			End If
 
 			' The wrapper is passed only when no connection is a file connection.
-			If bInvokeCombosDownstream Then
+			If bHasFileConnection Then
 				Me.lstItems.RefreshListItems(True, dtPackages, Nothing, Nothing, False)
 			Else
 				Me.lstItems.RefreshListItems(True, dtPackages, Me.m_sqlwrapper, Nothing, False)
@@ -277,7 +277,7 @@ Partial Public Class frmMain
 
 			' Earlier selections are re-checked here, which must happen after every source has
 			' added its items.
-			Me.SaveProfileSettings()
+			Me.RestoreCheckedPackages()
 
 			Return True
 
@@ -316,10 +316,10 @@ Partial Public Class frmMain
 
 		Try
 
-			Dim o As New ConnectionInfo(Me.txtProfilerCommand.Text, Me.txtLogFile.Text, Me.txtOutputCommand.Text, Me.cbLogToFile.Checked, "")
+			Dim oConnection As New ConnectionInfo(Me.txtProfilerCommand.Text, Me.txtLogFile.Text, Me.txtOutputCommand.Text, Me.cbLogToFile.Checked, "")
 
 			' Whatever table was passed in is replaced by the freshly loaded list.
-			dt = CType(o.LoadLastExecutedPackageList(), System.Data.DataTable)
+			dt = CType(oConnection.LoadLastExecutedPackageList(), System.Data.DataTable)
 
 			Me.lstItems.RefreshListItems(False, dt, Me.m_sqlwrapper, Nothing, True)
 
@@ -350,7 +350,7 @@ Partial Public Class frmMain
 
 		Try
 
-			Me.ApplyLayoutSettings()
+			Me.EnableSourceFields()
 
 		Catch ex As System.Exception
 
@@ -360,11 +360,11 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub OnCancelClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbOutputFile.CheckedChanged
+	Private Sub OnSqlServerOptionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbOutputFile.CheckedChanged
 
 		Try
 
-			Me.ApplyLayoutSettings()
+			Me.EnableSourceFields()
 
 		Catch ex As System.Exception
 
@@ -374,7 +374,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub ApplyLayoutSettings()
+	Private Sub EnableSourceFields()
 		'enable file or server connection controls
 
 		Me.txtAuditCommand.Enabled = Me.rbFileSource.Checked
@@ -390,7 +390,7 @@ Partial Public Class frmMain
 
 		Try
 
-			Me.UpdatePanelVisibility()
+			Me.UpdateLoginFields()
 
 		Catch ex As System.Exception
 
@@ -400,7 +400,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub UpdatePanelVisibility()
+	Private Sub UpdateLoginFields()
 		'enable login controls unless windows authentication is used
 
 		If Me.rbOutputFile.Checked Then
@@ -431,7 +431,7 @@ Partial Public Class frmMain
 				_wizardMode = frmMain.enumWizardMode.MODE_PROFILE
 				Me.panelWizard.SelectedPanelIndex = 0
 				Me.ApplyPageState(0)
-				Me.OnEmptyAction()
+				Me.HideProcessPanel()
 
 			End If
 
@@ -443,7 +443,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub CheckPanelTypes(ByVal sender As WizardPanel, ByVal id As WizardPanel, ByRef Cancel As Boolean, ByRef e As Integer) Handles panelWizard.AfterSwitchPages
+	Private Sub OnAfterSwitchPages(ByVal sender As WizardPanel, ByVal oNextPanel As WizardPanel, ByRef Cancel As Boolean, ByRef iNewIndex As Integer) Handles panelWizard.AfterSwitchPages
 
 		Try
 
@@ -476,7 +476,7 @@ Partial Public Class frmMain
 
 			End Select
 
-			Select Case id.Name
+			Select Case oNextPanel.Name
 
 				Case CStr(StringTable.DecodeText119())
 
@@ -491,7 +491,7 @@ Partial Public Class frmMain
 			End Select
 
 			'header texts and buttons of the page now shown
-			Me.ApplyPageState(e)
+			Me.ApplyPageState(iNewIndex)
 
 		Catch ex As System.Exception
 
@@ -501,7 +501,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub ProcessPanelTransition(ByVal sender As WizardPanel, ByVal id As WizardPanel, ByRef Cancel As Boolean, ByRef e As Integer) Handles panelWizard.BeforeSwitchPages
+	Private Sub ProcessPanelTransition(ByVal sender As WizardPanel, ByVal oNextPanel As WizardPanel, ByRef Cancel As Boolean, ByRef iNewIndex As Integer) Handles panelWizard.BeforeSwitchPages
 		'before flipping panels, validate and prepare the next panel
 
 		Try
@@ -514,7 +514,7 @@ Partial Public Class frmMain
 				Case CStr(StringTable.DecodeText113())
 
 				Case CStr(StringTable.DecodeText114())
-					Me.OnEmptyAction()
+					Me.HideProcessPanel()
 
 				Case CStr(StringTable.DecodeText115())
 					' Leaving this panel is cancelled when connections cannot be retrieved, so the
@@ -532,7 +532,7 @@ Partial Public Class frmMain
 				Case CStr(StringTable.DecodeText120())
 					' The limit of 10 applies only when mblnLimitSelection is set. For example, 11
 					' checked items cancel the move, and Exit Select also skips
-					' UpdateNavigationButtons.
+					' UpdateConnectionSelection.
 					If Me.mblnLimitSelection Then
 						If Me.lstItems.CheckedItems.Count > 10 Then
 							MsgBox(CStr(StringTable.DecodeText121()) & 10 & CStr(StringTable.DecodeText122()), MsgBoxStyle.Critical)
@@ -540,7 +540,7 @@ Partial Public Class frmMain
 							Exit Select
 						End If
 					End If
-					Me.UpdateNavigationButtons()
+					Me.UpdateConnectionSelection()
 
 				Case CStr(StringTable.DecodeText123())
 					' Profiling starts only if the version check passes; otherwise the move is
@@ -555,12 +555,12 @@ Partial Public Class frmMain
 
 			End Select
 
-			Select Case id.Name
+			Select Case oNextPanel.Name
 
 				Case CStr(StringTable.DecodeText115())
 					' Entering this panel stores the current checked items before the lists are
 					' refilled.
-					Me.LoadProfileSettings()
+					Me.SaveCheckedPackages()
 
 				Case CStr(StringTable.DecodeText116())
 
@@ -574,7 +574,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub LoadProfileSettings()
+	Private Sub SaveCheckedPackages()
 		'store checked packages in settings
 
 		Try
@@ -595,7 +595,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub SaveProfileSettings()
+	Private Sub RestoreCheckedPackages()
 		'check packages selected last time
 
 		Try
@@ -622,17 +622,17 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub EnableNavigation() Handles lstItems.LoadingFinish
+	Private Sub OnLoadingFinish() Handles lstItems.LoadingFinish
 
 		Me.panelWizard.ProcessPanelHidden = True
 
 	End Sub
 
-	Private Sub OnIdle() Handles lstItems.LoadingStart
+	Private Sub OnLoadingStart() Handles lstItems.LoadingStart
 
 	End Sub
 
-	Private Sub OnConnectionChecked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles lstItems.ItemCheck
+	Private Sub OnPackageChecked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles lstItems.ItemCheck
 		'enable Next button if any are checked
 
 		Try
@@ -649,7 +649,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub OnSaveClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReportOptionsClearAllItems.Click
+	Private Sub OnCheckAllItemsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReportOptionsClearAllItems.Click
 		'check all items
 
 		Try
@@ -663,7 +663,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub OnDeleteClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReportOptionsOk.Click
+	Private Sub OnUncheckAllItemsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReportOptionsOk.Click
 		'uncheck all items
 
 		Try
@@ -696,7 +696,7 @@ Partial Public Class frmMain
 		End Get
 	End Property
 
-	Private Sub OnHelpLinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkPackageUpdate.LinkClicked
+	Private Sub OnPackageUpdateLinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkPackageUpdate.LinkClicked
 		'check for a newer version and say so either way
 		With My.Application.Info.Version
 			Me.oUpdater.CheckForUpdates(.Major, .Minor, .Build, .Revision, Me.BuildConnectionString(), False, True, Me)
@@ -718,7 +718,7 @@ Partial Public Class frmMain
 
 	End Sub
 
-	Private Sub UpdateNavigationButtons()
+	Private Sub UpdateConnectionSelection()
 		'select all connections if more than one
 
 		Try

@@ -129,7 +129,7 @@ Public Class FormTests
         Assert.Equal(0, _form.panelWizard.SelectedPanelIndex)
 
         ' The nag screen is modal, so it is answered (and recorded by its title) before the program ends.
-        Run("InitializeWizard")
+        Run("OnWizardCancelClick")
         Assert.False(_form.Visible)
         Assert.True(Message("DTS Package Profiler"))
     End Sub
@@ -261,13 +261,13 @@ Public Class FormTests
     <Fact>
     Public Sub Step3_ChecklistUnselectAll_Invert_SelectAll()
         Dim iCount As Integer = _form.chklstDetailLevel.Items.Count
-        Run("OnDeleteClick", Nothing, EventArgs.Empty)
+        Run("OnUncheckAllItemsClick", Nothing, EventArgs.Empty)
         Assert.Equal(0, _form.chklstDetailLevel.CheckedItems.Count)
         _form.chklstDetailLevel.SetItemChecked(0, True)
         Run("ExportItems", Nothing, EventArgs.Empty)
         Assert.False(_form.chklstDetailLevel.GetItemChecked(0))
         Assert.Equal(iCount - 1, _form.chklstDetailLevel.CheckedItems.Count)
-        Run("OnSaveClick", Nothing, EventArgs.Empty)
+        Run("OnCheckAllItemsClick", Nothing, EventArgs.Empty)
         Assert.Equal(iCount, _form.chklstDetailLevel.CheckedItems.Count)
     End Sub
 
@@ -358,10 +358,10 @@ Public Class FormTests
         Dim sStubs As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/updates/")
         _answer = "No"
         oLocation.SetValue(_form, sStubs & "current/")
-        Run("OnHelpLinkClicked", Nothing, Nothing)
+        Run("OnPackageUpdateLinkClicked", Nothing, Nothing)
         Assert.True(Message("is the latest version"))
         oLocation.SetValue(_form, sStubs & "newer/")
-        Run("OnHelpLinkClicked", Nothing, Nothing)
+        Run("OnPackageUpdateLinkClicked", Nothing, Nothing)
         Assert.True(Message("Version 99.0.0.0 is available"))
     End Sub
 
