@@ -88,7 +88,7 @@ Partial Public Class frmMain
                          CDbl(txtMaxBarLength.Text))
     End Sub
 
-    Private Sub OnCellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles lstSelectedItems.CellEndEdit
+    Private Sub OnCellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles lstSelectedItems.CellEndEdit
         Try
             RecalculateEstimates()
         Catch ex As Exception
@@ -118,7 +118,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub ApplyFilterText(ByVal sender As Object, ByVal sMessage As String) Handles oProfiler.Message
+    Private Sub OnProfilerMessage(ByVal sender As Object, ByVal sMessage As String) Handles oProfiler.Message
         Try
             panelWizard.ProcessLabel.Text = sMessage
             ' Lets the label repaint while long work runs on the UI thread.
@@ -128,7 +128,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub OnRefreshClicked(ByVal sender As Object) Handles oProfiler.Completed
+    Private Sub OnProfilerCompleted(ByVal sender As Object) Handles oProfiler.Completed
         Try
             panelWizard.ProgressBar.Visible = False
         Catch ex As Exception
@@ -136,7 +136,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub OnIndexChanged(ByVal sender As Object, ByVal iValue As Integer) Handles oProfiler.ProgressChanged
+    Private Sub OnProfilerProgressChanged(ByVal sender As Object, ByVal iValue As Integer) Handles oProfiler.ProgressChanged
         Try
             ' A value outside Minimum to Maximum throws ArgumentOutOfRangeException, which is
             ' shown as a message.
@@ -146,7 +146,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub ApplyOptionValue(ByVal sender As Object, ByVal iMaximum As Integer) Handles oProfiler.ProgressStarted
+    Private Sub OnProfilerProgressStarted(ByVal sender As Object, ByVal iMaximum As Integer) Handles oProfiler.ProgressStarted
         Try
             panelWizard.ProgressBar.Visible = True
             ' Value is reset before Maximum changes, so each run starts with an empty bar whatever
@@ -165,7 +165,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub OnColumnChanged(ByVal sender As Object, ByVal e As DataGridViewColumnEventArgs) Handles lstSelectedItems.ColumnWidthChanged
+    Private Sub OnColumnWidthChanged(ByVal sender As Object, ByVal e As DataGridViewColumnEventArgs) Handles lstSelectedItems.ColumnWidthChanged
         Try
             Me.Refresh()
         Catch ex As Exception
@@ -246,7 +246,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub ExportItems(ByVal sender As Object, ByVal e As EventArgs) Handles btnEnqueuePackage.Click
+    Private Sub InvertCheckedItems(ByVal sender As Object, ByVal e As EventArgs) Handles btnEnqueuePackage.Click
         Dim colChecked As Collection
         Dim oItem As Object
         Try
@@ -268,31 +268,31 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub UpdateProgressBar(ByVal bSilent As Boolean)
+    Private Sub CheckForUpdates(ByVal bSilent As Boolean)
         ' Sends the four parts of the running assembly version, for example 2.1.0.7.
         Dim iMajor As Integer = My.Application.Info.Version.Major
         Dim iMinor As Integer = My.Application.Info.Version.Minor
         Dim iBuild As Integer = My.Application.Info.Version.Build
         Dim iRevision As Integer = My.Application.Info.Version.Revision
-        oUpdater.CheckForUpdates(iMajor, iMinor, iBuild, iRevision, BuildConnectionString(), bSilent, False, Nothing)
+        oUpdater.CheckForUpdates(iMajor, iMinor, iBuild, iRevision, GetUpdateLocation(), bSilent, False, Nothing)
     End Sub
 
-    Private Function BuildConnectionString() As String
+    Private Function GetUpdateLocation() As String
         Return _serverName & _databaseName & StringTable.DecodeText054()
     End Function
 
-    Private Sub ReloadServers(ByVal sender As Object) Handles oUpdater.ExitToInstall
+    Private Sub OnExitToInstall(ByVal sender As Object) Handles oUpdater.ExitToInstall
         Try
             Me.Close()
         Catch ex As Exception
         End Try
     End Sub
 
-    Private Sub ShowMessageText(ByVal sender As Object, ByVal sMessage As String) Handles oProfiler.Error, oUpdater.Error
+    Private Sub LogError(ByVal sender As Object, ByVal sMessage As String) Handles oProfiler.Error, oUpdater.Error
         LogEvent(sMessage, True, True)
     End Sub
 
-    Private Sub ShowWarningText(ByVal sender As Object, ByVal sMessage As String) Handles oProfiler.Information
+    Private Sub LogInformation(ByVal sender As Object, ByVal sMessage As String) Handles oProfiler.Information
         LogEvent(sMessage, False, True)
     End Sub
 
@@ -407,7 +407,7 @@ Partial Public Class frmMain
         End If
     End Function
 
-    Private Sub BuildConnectionInfo(ByVal sender As Object, ByVal e As EventArgs) Handles btnSelectSnapshot.Click
+    Private Sub AddConnectionClick(ByVal sender As Object, ByVal e As EventArgs) Handles btnSelectSnapshot.Click
         Dim frmWaitDialog As frmWait = Nothing
         Try
             frmWaitDialog = frmWait.ShowWait(StringTable.DecodeText046(), Me, False)

@@ -204,7 +204,7 @@ Partial Public Class frmMain
 
             Me.LogEvent(CStr(StringTable.DecodeText146()), False, True)
 
-            Me.UpdateProgressBar(False)
+            Me.CheckForUpdates(False)
             If Me.oUpdater.InstallingUpdates Then
                 Return
             End If
@@ -221,7 +221,7 @@ Partial Public Class frmMain
     Private Sub InitializeSession()
         Try
 
-            Me.Text = CStr(StringTable.DecodeText143()) & Me.BuildConnectionString(True)
+            Me.Text = CStr(StringTable.DecodeText143()) & Me.GetVersionString(True)
 
             Me.panelWizard.WizardPanels.Add(Me.panelHistory)
             Me.panelWizard.WizardPanels.Add(Me.panelSelectTask)
@@ -519,7 +519,7 @@ Partial Public Class frmMain
         End If
     End Function
 
-    Private Function BuildConnectionString(Optional ByVal bShortVersion As Boolean = False) As String
+    Private Function GetVersionString(Optional ByVal bShortVersion As Boolean = False) As String
         If bShortVersion Then
             Dim sTempVersionString(4) As String
 

@@ -699,7 +699,7 @@ Partial Public Class frmMain
 	Private Sub OnPackageUpdateLinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkPackageUpdate.LinkClicked
 		'check for a newer version and say so either way
 		With My.Application.Info.Version
-			Me.oUpdater.CheckForUpdates(.Major, .Minor, .Build, .Revision, Me.BuildConnectionString(), False, True, Me)
+			Me.oUpdater.CheckForUpdates(.Major, .Minor, .Build, .Revision, Me.GetUpdateLocation(), False, True, Me)
 		End With
 	End Sub
 

@@ -77,7 +77,7 @@ Public Class FormTests
     Private Sub AddFolder(ByVal sFolder As String)
         _form.rbFileSource.Checked = True
         _form.txtAuditCommand.Text = sFolder
-        Run("BuildConnectionInfo", Nothing, EventArgs.Empty)
+        Run("AddConnectionClick", Nothing, EventArgs.Empty)
     End Sub
 
     Private Sub AddServer(ByVal sPassword As String)
@@ -86,7 +86,7 @@ Public Class FormTests
         _form.txtProfilerCommand.Text = "localhost"
         _form.txtLogFile.Text = "dtsprofiler"
         _form.txtOutputCommand.Text = sPassword
-        Run("BuildConnectionInfo", Nothing, EventArgs.Empty)
+        Run("AddConnectionClick", Nothing, EventArgs.Empty)
     End Sub
 
     ' Saves a package with one Execute SQL task to the msdb stand-in (removed again in Dispose).
@@ -253,7 +253,7 @@ Public Class FormTests
 
         Dim sBackup As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TaskEstimateBackup.xml")
         _form.lstSelectedItems(1, 0).Value = 123.5
-        Run("OnCellClick", Nothing, New DataGridViewCellEventArgs(1, 0))
+        Run("OnCellEndEdit", Nothing, New DataGridViewCellEventArgs(1, 0))
         Assert.Contains("123.5", File.ReadAllText(sBackup))
         File.Delete(sBackup)
     End Sub
@@ -264,7 +264,7 @@ Public Class FormTests
         Run("OnUncheckAllItemsClick", Nothing, EventArgs.Empty)
         Assert.Equal(0, _form.chklstDetailLevel.CheckedItems.Count)
         _form.chklstDetailLevel.SetItemChecked(0, True)
-        Run("ExportItems", Nothing, EventArgs.Empty)
+        Run("InvertCheckedItems", Nothing, EventArgs.Empty)
         Assert.False(_form.chklstDetailLevel.GetItemChecked(0))
         Assert.Equal(iCount - 1, _form.chklstDetailLevel.CheckedItems.Count)
         Run("OnCheckAllItemsClick", Nothing, EventArgs.Empty)
