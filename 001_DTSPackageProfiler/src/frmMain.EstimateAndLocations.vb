@@ -32,7 +32,7 @@ Partial Public Class frmMain
             dParam6 = 0.25
             ' The factors start at 50, 2, 1, 0.5, 0.25 and 0.25. The text boxes are filled from
             ' these variables after the call, rounded to two places, so 0.333 would show as 0.33.
-            _locationTable = ReloadTaskData(sPackagePath, False, sError, dParam1, dParam2, dParam3, dParam4, dParam5, dParam6)
+            _taskEstimateTable = ReloadTaskData(sPackagePath, False, sError, dParam1, dParam2, dParam3, dParam4, dParam5, dParam6)
             ' The second call passes True with zero factors. Its rows fill the package checklist,
             ' while the first table is bound to the grid.
             dtSummary = ReloadTaskData(sPackagePath, True, sError, 0, 0, 0, 0, 0, 0, CStr(StringTable.DecodeText065()), CStr(StringTable.DecodeText066()))
@@ -57,7 +57,7 @@ Partial Public Class frmMain
                                       drRow(StringTable.DecodeText066())), True)
             Next
 
-            lstSelectedItems.DataSource = _locationTable
+            lstSelectedItems.DataSource = _taskEstimateTable
             Me.Refresh()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
@@ -79,7 +79,7 @@ Partial Public Class frmMain
     Private Sub RecalculateEstimates(Optional ByVal sPackagePath As String = "")
         ' CDbl throws on empty or non-numeric text in any factor box. Callers catch the exception
         ' and show its message.
-        CalculateProfile(_locationTable, sPackagePath, _
+        CalculateProfile(_taskEstimateTable, sPackagePath, _
                          CDbl(txtMaxRows.Text), _
                          CDbl(txtInputFolder.Text), _
                          CDbl(txtOutputFolder.Text), _
@@ -278,7 +278,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Function GetUpdateLocation() As String
-        Return _serverName & _databaseName & StringTable.DecodeText054()
+        Return _updateLocation & _databaseName & StringTable.DecodeText054()
     End Function
 
     Private Sub OnExitToInstall(ByVal sender As Object) Handles oUpdater.ExitToInstall

@@ -43,7 +43,7 @@ Partial Public Class frmMain
       linkImporySnapshot.Visible = True
 
       ' Prepare source info for filter task
-      For Each drRow In _locationTable.Rows
+      For Each drRow In _taskEstimateTable.Rows
         ' Keys come from column 4 (the task type) and values from columns 1 and 2. Both value columns
         ' must convert to Double, or the report build fails and the error is rethrown.
         AddSetHashTableValue(htPackageToServer, drRow(4), CDbl(drRow(1)))
@@ -305,7 +305,7 @@ Partial Public Class frmMain
         strPackageList = ""
         ' Each row becomes column 4, column 1 and column 2, joined by separators and ending with
         ' the list separator.
-        For Each drRow In _locationTable.Rows
+        For Each drRow In _taskEstimateTable.Rows
           strPackageList = CStr(strPackageList & drRow(4) & StringTable.DecodeText092() & drRow(1) & StringTable.DecodeText093() & drRow(2) & StringTable.DecodeText087())
         Next
 

@@ -32,10 +32,10 @@ Partial Public Class frmMain
     Private ReadOnly sEncryptionKey As String = "DTSPackageProfiler"
 
     'package GUIDs of the server locations, in the order of the package list
-    Private m_sqlwrapper As New ArrayList
+    Private _packageGuids As New ArrayList
 
     'update location (appSetting UpdateLocation)
-    Private _serverName As String = System.Configuration.ConfigurationManager.AppSettings("UpdateLocation")
+    Private _updateLocation As String = System.Configuration.ConfigurationManager.AppSettings("UpdateLocation")
     Private _databaseName As String = ""
 
     Private Property AdvancedMode As Boolean
@@ -441,14 +441,14 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub SetupAutoComplete(ByVal oAutoCompleteList As AutoCompleteStringCollection, ByVal oComboBox As TextBox)
-        oComboBox.AutoCompleteSource = AutoCompleteSource.CustomSource
-        oComboBox.AutoCompleteMode = AutoCompleteMode.SuggestAppend
-        oComboBox.AutoCompleteCustomSource = oAutoCompleteList
-        AddHandler oComboBox.Validated, AddressOf OnCurrencyChanged
+    Private Sub SetupAutoComplete(ByVal oAutoCompleteList As AutoCompleteStringCollection, ByVal oTextBox As TextBox)
+        oTextBox.AutoCompleteSource = AutoCompleteSource.CustomSource
+        oTextBox.AutoCompleteMode = AutoCompleteMode.SuggestAppend
+        oTextBox.AutoCompleteCustomSource = oAutoCompleteList
+        AddHandler oTextBox.Validated, AddressOf OnServerValidated
     End Sub
 
-    Private Sub ShowNotice(ByVal sEntry As String)
+    Private Sub RememberServer(ByVal sEntry As String)
         Dim sList As String = Me.JoinSuggestions(Me._autoCompleteStrings, My.Settings.AutoCompleteServerList, sEntry, 100)
         If Not String.IsNullOrEmpty(sList) Then
             My.Settings.AutoCompleteServerList = sList
@@ -456,9 +456,9 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub OnCurrencyChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnServerValidated(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            Me.ShowNotice(CType(sender, Control).Text)
+            Me.RememberServer(CType(sender, Control).Text)
         Catch ex As Exception
         End Try
     End Sub
@@ -472,24 +472,24 @@ Partial Public Class frmMain
         Dim sErrMessageTmp As String = CStr(StringTable.DecodeText134())
 
         If eVersionRequired = WrapperGlobalDef.enumSqlVersion.SQLServer2008 Then
-            If Not Me._isEstimateSaved Then
+            If Not Me._isSql2008Found Then
                 bSqlServerFound = ValidateSSEnvironment(WrapperGlobalDef.enumSqlVersion.SQLServer2008, False, False)
-                Me._isEstimateSaved = bSqlServerFound
+                Me._isSql2008Found = bSqlServerFound
             Else
-                Me._isEstimateSaved = True
+                Me._isSql2008Found = True
                 bSqlServerFound = True
             End If
         ElseIf eVersionRequired = WrapperGlobalDef.enumSqlVersion.SQLServer2012 Then
-            If Not Me._isUpdateChecked Then
+            If Not Me._isSql2012Found Then
                 bSqlServerFound = ValidateSSEnvironment(WrapperGlobalDef.enumSqlVersion.SQLServer2012, False, False)
-                Me._isUpdateChecked = bSqlServerFound
+                Me._isSql2012Found = bSqlServerFound
             Else
                 bSqlServerFound = True
             End If
         ElseIf eVersionRequired = WrapperGlobalDef.enumSqlVersion.SQLServer2000 Then
-            If Not Me._isDirty Then
+            If Not Me._isSql2000Found Then
                 bSqlServerFound = ValidateSSEnvironment(WrapperGlobalDef.enumSqlVersion.SQLServer2000, False, False)
-                Me._isDirty = bSqlServerFound
+                Me._isSql2000Found = bSqlServerFound
             Else
                 bSqlServerFound = True
             End If

@@ -254,7 +254,7 @@ Partial Public Class frmMain
 						dtPackages = CType(ci.LoadLastExecutedPackageList(), System.Data.DataTable)
 					End If
 
-					Me.lstItems.SearchItems.AddFromServer(CBool(IIf(ix > 1, False, True)), custom_connection, True, Me.m_sqlwrapper)
+					Me.lstItems.SearchItems.AddFromServer(CBool(IIf(ix > 1, False, True)), custom_connection, True, Me._packageGuids)
 
 				End If
 
@@ -268,11 +268,11 @@ Partial Public Class frmMain
 				Me.lstItems.SupportMultiLocation = False
 			End If
 
-			' The wrapper is passed only when no connection is a file connection.
+			' The GUID list is passed only when no connection is a file connection.
 			If bHasFileConnection Then
 				Me.lstItems.RefreshListItems(True, dtPackages, Nothing, Nothing, False)
 			Else
-				Me.lstItems.RefreshListItems(True, dtPackages, Me.m_sqlwrapper, Nothing, False)
+				Me.lstItems.RefreshListItems(True, dtPackages, Me._packageGuids, Nothing, False)
 			End If
 
 			' Earlier selections are re-checked here, which must happen after every source has
@@ -301,7 +301,7 @@ Partial Public Class frmMain
 
 		Try
 
-			Me.lstItems.RefreshListItems(False, Nothing, Me.m_sqlwrapper, dt, True)
+			Me.lstItems.RefreshListItems(False, Nothing, Me._packageGuids, dt, True)
 
 		Catch ex As System.Exception
 
@@ -321,7 +321,7 @@ Partial Public Class frmMain
 			' Whatever table was passed in is replaced by the freshly loaded list.
 			dt = CType(oConnection.LoadLastExecutedPackageList(), System.Data.DataTable)
 
-			Me.lstItems.RefreshListItems(False, dt, Me.m_sqlwrapper, Nothing, True)
+			Me.lstItems.RefreshListItems(False, dt, Me._packageGuids, Nothing, True)
 
 		Catch ex As System.Exception
 

@@ -162,7 +162,7 @@ Partial Public Class frmMain
 
     Private _appAssembly As System.Reflection.Assembly
     Private _overwriteOption As ZENMEFEN.Common.WrapperGlobalDef.enumOverwriteOption
-    Private _locationTable As System.Data.DataTable
+    Private _taskEstimateTable As System.Data.DataTable
     ''' <summary>
     ''' Each of these flags is a single Boolean per form instance, so it cannot track
     ''' overlapping runs of the same operation.
@@ -189,9 +189,9 @@ Partial Public Class frmMain
     Private _pendingCount As Integer
     Private _isCancelled As Boolean
     Private _pendingItems As System.Collections.ArrayList
-    Private _isDirty As Boolean
-    Private _isEstimateSaved As Boolean
-    Private _isUpdateChecked As Boolean
+    Private _isSql2000Found As Boolean
+    Private _isSql2008Found As Boolean
+    Private _isSql2012Found As Boolean
     Private _isCurrencyListed As Boolean
 
     ''' <summary>

@@ -209,7 +209,7 @@ Public Class FormTests
     Public Sub Step1_TheServerBoxRemembersTypedServers()
         Dim sServer As String = "srv" & Guid.NewGuid().ToString("N")
         _form.txtProfilerCommand.Text = sServer
-        Run("OnCurrencyChanged", _form.txtProfilerCommand, EventArgs.Empty)
+        Run("OnServerValidated", _form.txtProfilerCommand, EventArgs.Empty)
         Assert.Contains(sServer, Global.DTSPackageProfiler.My.MySettings.Default.AutoCompleteServerList)
         Assert.Contains(sServer, _form.txtProfilerCommand.AutoCompleteCustomSource.Cast(Of String))
     End Sub
@@ -354,7 +354,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub UpdateCheck_ReportsWhetherTheLocationHoldsANewerVersion()
-        Dim oLocation As FieldInfo = GetType(frmMain).GetField("_serverName", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim oLocation As FieldInfo = GetType(frmMain).GetField("_updateLocation", BindingFlags.NonPublic Or BindingFlags.Instance)
         Dim sStubs As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/updates/")
         _answer = "No"
         oLocation.SetValue(_form, sStubs & "current/")
