@@ -24,9 +24,9 @@ Partial Public Class frmMain
     Dim dblHoursCost As Double
     Dim dblLicenseCost As Double
     Dim colSrcPackageStorageInfo As New PackageStorageInfoCollection
-    Dim htPackageToServer As New Hashtable
-    Dim htPackageToFolder As New Hashtable
-    Dim htCategoriesToPackagesDS As New Hashtable
+    Dim htTaskHours As New Hashtable
+    Dim htTaskHoursDTSxChange As New Hashtable
+    Dim htTaskTypes As New Hashtable
     Dim dpProfilerData As New ProfilerData
     Dim psiPackage As PackageStorageInfo
     Dim ciConnectionInfo As ConnectionInfo
@@ -46,15 +46,15 @@ Partial Public Class frmMain
       For Each drRow In _taskEstimateTable.Rows
         ' Keys come from column 4 (the task type) and values from columns 1 and 2. Both value columns
         ' must convert to Double, or the report build fails and the error is rethrown.
-        AddSetHashTableValue(htPackageToServer, drRow(4), CDbl(drRow(1)))
-        AddSetHashTableValue(htPackageToFolder, drRow(4), CDbl(drRow(2)))
+        AddSetHashTableValue(htTaskHours, drRow(4), CDbl(drRow(1)))
+        AddSetHashTableValue(htTaskHoursDTSxChange, drRow(4), CDbl(drRow(2)))
       Next
 
       ' Only checked folder entries are passed. The item Value is the key and its Text is the
       ' value.
       For iIndex = 0 To chklstDetailLevel.Items.Count - 1
         If chklstDetailLevel.GetItemChecked(iIndex) Then _
-          AddSetHashTableValue(htCategoriesToPackagesDS, DirectCast(chklstDetailLevel.Items(iIndex), ListItem).Value, DirectCast(chklstDetailLevel.Items(iIndex), ListItem).Text)
+          AddSetHashTableValue(htTaskTypes, DirectCast(chklstDetailLevel.Items(iIndex), ListItem).Value, DirectCast(chklstDetailLevel.Items(iIndex), ListItem).Text)
       Next
 
       For Each ilstItem In lstItems.CheckedItems
@@ -112,7 +112,7 @@ Partial Public Class frmMain
 
       ' The filter runs with AND only when that radio button is checked. Any other state gives OR.
       dtPackagesStat = oProfiler.ReportOnPackagesProfiling(colSrcPackageStorageInfo, _
-        htPackageToServer, htPackageToFolder, htCategoriesToPackagesDS, _
+        htTaskHours, htTaskHoursDTSxChange, htTaskTypes, _
         CDbl(txtOutputFolder.Text), dblHoursCost, dblLicenseCost, _
         IIf(rbSummaryOutput.Checked = True, PackageProfiler.enumFilterOperation.AND_, PackageProfiler.enumFilterOperation.OR_), _
         v_ReportType)
@@ -248,8 +248,8 @@ Partial Public Class frmMain
   Private Sub SetFilterParameter(ByVal idx As Integer)
     Dim repPrms(8) As ReportParameter
     Dim strListItem As String
-    Dim strPackageList As String
-    Dim sbuObject As String
+    Dim strTaskHours As String
+    Dim strTaskFilter As String
     Dim drRow As DataRow
     Dim iIndex As Integer
 
@@ -302,14 +302,14 @@ Partial Public Class frmMain
       With repPrms(4)
         .Name = CStr(StringTable.DecodeText091())
 
-        strPackageList = ""
+        strTaskHours = ""
         ' Each row becomes column 4, column 1 and column 2, joined by separators and ending with
         ' the list separator.
         For Each drRow In _taskEstimateTable.Rows
-          strPackageList = CStr(strPackageList & drRow(4) & StringTable.DecodeText092() & drRow(1) & StringTable.DecodeText093() & drRow(2) & StringTable.DecodeText087())
+          strTaskHours = CStr(strTaskHours & drRow(4) & StringTable.DecodeText092() & drRow(1) & StringTable.DecodeText093() & drRow(2) & StringTable.DecodeText087())
         Next
 
-        .Values.Add(strPackageList)
+        .Values.Add(strTaskHours)
       End With
 
       With repPrms(5)
@@ -333,13 +333,13 @@ Partial Public Class frmMain
       With repPrms(6)
         .Name = CStr(StringTable.DecodeText097())
 
-        sbuObject = ""
+        strTaskFilter = ""
         ' Only checked filters add text, so with none checked the value is empty.
-        If chbTaskNameFilter.Checked Then sbuObject = sbuObject & CStr(StringTable.DecodeText098()) & txtTaskNameFilter.Text & CStr(StringTable.DecodeText099())
-        If chbTaskDescriptionFilter.Checked Then sbuObject = sbuObject & CStr(StringTable.DecodeText100()) & txtTaskDescriptionFilter.Text & CStr(StringTable.DecodeText099())
-        If chbTaskTypeFilter.Checked Then sbuObject = sbuObject & CStr(StringTable.DecodeText101()) & txtTaskTypeFilter.Text & CStr(StringTable.DecodeText099())
+        If chbTaskNameFilter.Checked Then strTaskFilter = strTaskFilter & CStr(StringTable.DecodeText098()) & txtTaskNameFilter.Text & CStr(StringTable.DecodeText099())
+        If chbTaskDescriptionFilter.Checked Then strTaskFilter = strTaskFilter & CStr(StringTable.DecodeText100()) & txtTaskDescriptionFilter.Text & CStr(StringTable.DecodeText099())
+        If chbTaskTypeFilter.Checked Then strTaskFilter = strTaskFilter & CStr(StringTable.DecodeText101()) & txtTaskTypeFilter.Text & CStr(StringTable.DecodeText099())
 
-        .Values.Add(sbuObject)
+        .Values.Add(strTaskFilter)
       End With
 
       With repPrms(7)
@@ -432,7 +432,7 @@ Partial Public Class frmMain
   ''' The order of checks matters. Non-numeric text is caught first, so CDbl below only sees numeric
   ''' text. A value of zero or less is replaced with 0.01 and the event stays cancelled.
   ''' </summary>
-  Private Sub ValidateOnClosing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtInputFolder.Validating
+  Private Sub OnInputFolderValidating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtInputFolder.Validating
     If Not (txtInputFolder.Text = "" OrElse IsNumeric(txtInputFolder.Text)) Then
       MsgBox(StringTable.DecodeText078(), MsgBoxStyle.Critical)
       e.Cancel = True
@@ -449,7 +449,7 @@ Partial Public Class frmMain
   ''' <summary>
   ''' Only empty or non-numeric input is refused here, so zero or negative rates pass.
   ''' </summary>
-  Private Sub ValidateOnClosingSecondary(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtMaxRows.Validating
+  Private Sub OnMaxRowsValidating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtMaxRows.Validating
     If Not (txtMaxRows.Text = "" OrElse IsNumeric(txtMaxRows.Text)) Then
       MsgBox(StringTable.DecodeText076(), MsgBoxStyle.Critical)
       e.Cancel = True
@@ -459,7 +459,7 @@ Partial Public Class frmMain
     End If
   End Sub
 
-  Private Sub ValidateOnClosingTertiary(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtOutputFolder.Validating
+  Private Sub OnOutputFolderValidating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtOutputFolder.Validating
     If Not (txtOutputFolder.Text = "" OrElse IsNumeric(txtOutputFolder.Text)) Then
       MsgBox(StringTable.DecodeText073(), MsgBoxStyle.Critical)
       e.Cancel = True
@@ -476,7 +476,7 @@ Partial Public Class frmMain
   ''' <summary>
   ''' As with the hourly rate, there is no lower bound, so 0 is accepted.
   ''' </summary>
-  Private Sub ValidateOnClosingQuaternary(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtMaxConnectionStringLength.Validating
+  Private Sub OnMaxConnectionStringLengthValidating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtMaxConnectionStringLength.Validating
     If Not (txtMaxConnectionStringLength.Text = "" OrElse IsNumeric(txtMaxConnectionStringLength.Text)) Then
       MsgBox(StringTable.DecodeText071(), MsgBoxStyle.Critical)
       e.Cancel = True
@@ -486,7 +486,7 @@ Partial Public Class frmMain
     End If
   End Sub
 
-  Private Sub ValidateOnClosingFinal(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtMaxBarLength.Validating
+  Private Sub OnMaxBarLengthValidating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtMaxBarLength.Validating
     If Not (txtMaxBarLength.Text = "" OrElse IsNumeric(txtMaxBarLength.Text)) Then
       MsgBox(StringTable.DecodeText069(), MsgBoxStyle.Critical)
       e.Cancel = True

@@ -323,20 +323,20 @@ Public Class FormTests
     Public Sub Step3_FactorBoxesRefuseEmptyOrNonNumericText()
         Dim e As New CancelEventArgs()
         _form.txtInputFolder.Text = "x"
-        Run("ValidateOnClosing", Nothing, e)
+        Run("OnInputFolderValidating", Nothing, e)
         Assert.True(e.Cancel)
         e = New CancelEventArgs()
         _form.txtInputFolder.Text = "0"
-        Run("ValidateOnClosing", Nothing, e)
+        Run("OnInputFolderValidating", Nothing, e)
         Assert.True(e.Cancel)
         Assert.Equal(CStr(0.01), _form.txtInputFolder.Text)
         e = New CancelEventArgs()
         _form.txtMaxRows.Text = ""
-        Run("ValidateOnClosingSecondary", Nothing, e)
+        Run("OnMaxRowsValidating", Nothing, e)
         Assert.True(e.Cancel)
         e = New CancelEventArgs()
         _form.txtMaxRows.Text = "12.5"
-        Run("ValidateOnClosingSecondary", Nothing, e)
+        Run("OnMaxRowsValidating", Nothing, e)
         Assert.False(e.Cancel)
     End Sub
 
