@@ -13,20 +13,20 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Any exception from these lookups is caught and discarded. A failure during load leaves the
-    ''' form open with the text box unchanged and shows no message.
+    ''' Any exception from these lookups is caught and discarded. A failure leaves the text box
+    ''' unchanged and shows no message.
     ''' </summary>
-    Private Sub FormLoaded(ByVal sender As Object, ByVal e As EventArgs) Handles lvTaskSelect.SelectedIndexChanged
+    Private Sub OnDiscoveredServerSelected(ByVal sender As Object, ByVal e As EventArgs) Handles lvTaskSelect.SelectedIndexChanged
         Try
             ' The count check guards the read at index 0. With nothing selected, the text box
             ' keeps its current text instead of failing on an empty collection. Only the first
             ' selected item is copied, and any further selections are ignored here.
-            If DesignerAccessors.GetSelectedCountForRun(DesignerAccessors.GetSelectedItemsForRun(DesignerAccessors.GetKmValueForRun(Me))) > 0 Then DesignerAccessors.SetTextBoxValue(DesignerAccessors.GetIjValueForRun(Me), DesignerAccessors.GetItemTextForStop(DesignerAccessors.GetSelectedItemAtForStop(DesignerAccessors.GetSelectedItemsForStop(DesignerAccessors.GetKmValueForStop(Me)), 0)))
+            If DesignerAccessors.GetSelectedCount(DesignerAccessors.GetSelectedItems(DesignerAccessors.GetLvTaskSelect(Me))) > 0 Then DesignerAccessors.SetTextBoxValue(DesignerAccessors.GetTxtProfilerCommand(Me), DesignerAccessors.GetItemText(DesignerAccessors.GetSelectedItemAt(DesignerAccessors.GetSelectedItems2(DesignerAccessors.GetLvTaskSelect2(Me)), 0)))
         Catch ex As Exception
         End Try
     End Sub
 
-    Private Sub HandleLinkLabelClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles linkAbout.LinkClicked
+    Private Sub OnAboutLinkClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles linkAbout.LinkClicked
         Try
             ' CStr turns the decoded value into a String before it is passed on. If starting the
             ' process throws, the exception is discarded and the click has no visible result.
@@ -45,17 +45,17 @@ Partial Public Class frmMain
             ' pass to stop, and nothing clears the flag again. If the stored value is Nothing or
             ' is not a PackageProfiler, the cast or the member access throws, the catch drops it,
             ' and the click has no effect.
-            CType(DesignerAccessors.GetOProfilerValue(Me), PackageProfiler).CancelFlag = True
+            CType(DesignerAccessors.GetOProfiler(Me), PackageProfiler).CancelFlag = True
         Catch ex As Exception
         End Try
     End Sub
 
     Private Sub ShowWarningMessage(ByVal sender As Object, ByVal e As EventArgs) Handles rbOutputFile.Click
         Try
-            ' The message box appears only while the radio button returned by GetKwValue is
+            ' The message box appears only while the radio button returned by GetRbOutputFile is
             ' checked. Otherwise the handler does nothing. Errors from the lookups or the box are
             ' discarded.
-            If DesignerAccessors.IsRadioCheckedForExport(DesignerAccessors.GetKwValue(Me)) Then DesignerAccessors.ShowErrorBox(StringTable.DecodeText033(), MsgBoxStyle.Exclamation, StringTable.DecodeText034())
+            If DesignerAccessors.IsRadioChecked(DesignerAccessors.GetRbOutputFile(Me)) Then DesignerAccessors.ShowErrorBox(StringTable.DecodeText033(), MsgBoxStyle.Exclamation, StringTable.DecodeText034())
         Catch ex As Exception
         End Try
     End Sub
@@ -64,10 +64,10 @@ Partial Public Class frmMain
         ' This handler has no Try, so a sender that is not a RadioButton makes CType throw
         ' InvalidCastException out of the handler. Visibility follows the Checked state of
         ' whichever radio button raised the event, not of one fixed button.
-        If DesignerAccessors.IsRadioCheckedForSave(CType(sender, RadioButton)) Then
-            DesignerAccessors.SetControlVisibleForSave(DesignerAccessors.GetKlValue(Me), True)
+        If DesignerAccessors.IsRadioChecked2(CType(sender, RadioButton)) Then
+            DesignerAccessors.SetVisible2(DesignerAccessors.GetCbIncludeDTSFilesInSubdirectories(Me), True)
         Else
-            DesignerAccessors.SetControlVisibleForShow(DesignerAccessors.GetKlValueForShow(Me), False)
+            DesignerAccessors.SetVisible3(DesignerAccessors.GetCbIncludeDTSFilesInSubdirectories2(Me), False)
         End If
     End Sub
 
@@ -75,7 +75,7 @@ Partial Public Class frmMain
         Try
             ' The currency symbol comes first and the decoded text follows it. If either lookup
             ' throws, the label keeps its previous text.
-            DesignerAccessors.SetLabelText10(DesignerAccessors.GetDValue(Me), DesignerAccessors.ConcatTwoForLabel(DesignerAccessors.GetCurrencySymbol(Me), CStr(StringTable.DecodeText032())))
+            DesignerAccessors.SetLabelText3(DesignerAccessors.GetLblVariableCount(Me), DesignerAccessors.ConcatTwoForLabel(DesignerAccessors.GetCurrencySymbol(Me), CStr(StringTable.DecodeText032())))
         Catch ex As Exception
         End Try
     End Sub
@@ -125,23 +125,23 @@ Partial Public Class frmMain
         ''' InvalidCastException if the value is a different control type, and a value of Nothing is
         ''' stored as Nothing.
         ''' </summary>
-        Friend Shared Sub AssignPrimaryLinkLabel(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLinkAbout(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).linkAbout = DirectCast(value, LinkLabel)
         End Sub
 
-        Friend Shared Sub AssignSecondaryLinkLabel(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLinkPackageUpdate(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).linkPackageUpdate = DirectCast(value, LinkLabel)
         End Sub
 
-        Friend Shared Sub AssignTertiaryLinkLabel(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLinkSelectFolderSource(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).linkSelectFolderSource = DirectCast(value, LinkLabel)
         End Sub
 
-        Friend Shared Sub AssignPrimaryLabel(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblStep1(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblStep1 = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignSecondaryLabel(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblStep2(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblStep2 = DirectCast(value, Label)
         End Sub
 
@@ -153,15 +153,15 @@ Partial Public Class frmMain
             Return DirectCast(o, frmMain)._components
         End Function
 
-        Friend Shared Sub AssignOptionCheckBox(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignCbIncludeDTSFilesInSubdirectories(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).cbIncludeDTSFilesInSubdirectories = DirectCast(value, CheckBox)
         End Sub
 
-        Friend Shared Sub AssignFirstTextBox(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignTxtInputFolder(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).txtInputFolder = DirectCast(value, TextBox)
         End Sub
 
-        Friend Shared Sub AssignSecondTextBox(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignTxtOutputFolder(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).txtOutputFolder = DirectCast(value, TextBox)
         End Sub
 
@@ -169,319 +169,319 @@ Partial Public Class frmMain
             Return DirectCast(o, frmMain)._components
         End Function
 
-        Friend Shared Sub AssignMainWizardPanel(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignPanelCreateOrAnalyze(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).panelCreateOrAnalyze = DirectCast(value, WizardPanel)
         End Sub
 
-        Friend Shared Sub AssignMainGroupBox(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignGrpCreateOrAnalyze(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).grpCreateOrAnalyze = DirectCast(value, GroupBox)
         End Sub
 
-        Friend Shared Sub AssignFirstRadioButton(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignRbCreateOnly(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).rbCreateOnly = DirectCast(value, RadioButton)
         End Sub
 
-        Friend Shared Sub AssignSecondRadioButton(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignRbAnalyzeExecution(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).rbAnalyzeExecution = DirectCast(value, RadioButton)
         End Sub
 
-        Friend Shared Sub AssignThirdRadioButton(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignRbCreateAndAnalyzeExecution(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).rbCreateAndAnalyzeExecution = DirectCast(value, RadioButton)
         End Sub
 
-        Friend Shared Sub AssignLabelM(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblStep1CreateOrAnalyze(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblStep1CreateOrAnalyze = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelMUpper(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblStep2CreateOrAnalyze(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblStep2CreateOrAnalyze = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignSupplementaryLinkLabel(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLinkImporySnapshot(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).linkImporySnapshot = DirectCast(value, LinkLabel)
         End Sub
 
-        Friend Shared Sub AssignPanel(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignPnlDetail(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).pnlDetail = DirectCast(value, Panel)
         End Sub
 
-        Friend Shared Sub AssignFourthRadioButton(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignRbAuditOutput(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).rbAuditOutput = DirectCast(value, RadioButton)
         End Sub
 
-        Friend Shared Sub AssignFifthRadioButton(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignRbSummaryOutput(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).rbSummaryOutput = DirectCast(value, RadioButton)
         End Sub
 
-        Friend Shared Sub AssignLabelI(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblContainerCount(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblContainerCount = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelJ(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblPackageCount(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblPackageCount = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelJUpper(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblFolderCount(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblFolderCount = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelK(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblTotalContainerCount(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblTotalContainerCount = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelH(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblTotalPackageCount(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblTotalPackageCount = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelIAlt(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblTotalFolderCount(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblTotalFolderCount = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignFirstButton(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignBtnEnqueuePackage(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).btnEnqueuePackage = DirectCast(value, Button)
         End Sub
 
-        Friend Shared Sub AssignSecondButton(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignBtnRemovePackage(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).btnRemovePackage = DirectCast(value, Button)
         End Sub
 
-        Friend Shared Sub AssignLabelA(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblDTSPackageSource(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblDTSPackageSource = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignThirdButton(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignBtnClearAllItems(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).btnClearAllItems = DirectCast(value, Button)
         End Sub
 
-        Friend Shared Sub AssignLabelAUpper(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblLabelFor_lblDTSPackageSource(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblLabelFor_lblDTSPackageSource = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelB(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblLabel_lblConnectionCount(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblLabel_lblConnectionCount = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelBUpper(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblLabel_lblVariableCount(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblLabel_lblVariableCount = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelC(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblLabel_lblTaskCount(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblLabel_lblTaskCount = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelCUpper(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblConnectionCount(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblConnectionCount = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelD(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblVariableCount(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblVariableCount = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelDUpper(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblTaskCount(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblTaskCount = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignThirdTextBoxAlt(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignTxtMaxRows(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).txtMaxRows = DirectCast(value, TextBox)
         End Sub
 
-        Friend Shared Sub AssignLabelE(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblStep1RunReport(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblStep1RunReport = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelEUpper(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblStepOptionalStep4SelectedCount(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblStepOptionalStep4SelectedCount = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignFourthButton(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignBtnRemovePackageTotal(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).btnRemovePackageTotal = DirectCast(value, Button)
         End Sub
 
-        Friend Shared Sub AssignFifthButton(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignBtnPrintReport(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).btnPrintReport = DirectCast(value, Button)
         End Sub
 
-        Friend Shared Sub AssignSixthButton(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignBtnSaveReport(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).btnSaveReport = DirectCast(value, Button)
         End Sub
 
-        Friend Shared Sub AssignSecondGroupBox(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignGrpOptionsStep3(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).grpOptionsStep3 = DirectCast(value, GroupBox)
         End Sub
 
-        Friend Shared Sub AssignFirstCheckBox(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignCbIncludeWarningsList(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).cbIncludeWarningsList = DirectCast(value, CheckBox)
         End Sub
 
-        Friend Shared Sub AssignSecondCheckBox(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignCbIncludeComponentTypes(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).cbIncludeComponentTypes = DirectCast(value, CheckBox)
         End Sub
 
-        Friend Shared Sub AssignThirdCheckBox(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignCbIncludePackageConfig(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).cbIncludePackageConfig = DirectCast(value, CheckBox)
         End Sub
 
-        Friend Shared Sub AssignLabelF(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblLabel_chklstDetailLevel(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblLabel_chklstDetailLevel = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignFourthTextBox(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignTxtMaxConnectionStringLength(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).txtMaxConnectionStringLength = DirectCast(value, TextBox)
         End Sub
 
-        Friend Shared Sub AssignLabelFUpper(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblLabel_txtMaxConnectionStringLength(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblLabel_txtMaxConnectionStringLength = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignFifthTextBox(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignTxtMaxBarLength(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).txtMaxBarLength = DirectCast(value, TextBox)
         End Sub
 
-        Friend Shared Sub AssignLabelG(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblLabel_txtMaxBarLength(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblLabel_txtMaxBarLength = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignSixthTextBox(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignTxtMaxPropertyLength(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).txtMaxPropertyLength = DirectCast(value, TextBox)
         End Sub
 
-        Friend Shared Sub AssignSeventhButton(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignBtnReportOptionsOk(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).btnReportOptionsOk = DirectCast(value, Button)
         End Sub
 
-        Friend Shared Sub AssignEighthButton(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignBtnReportOptionsClearAllItems(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).btnReportOptionsClearAllItems = DirectCast(value, Button)
         End Sub
 
-        Friend Shared Sub AssignLabelGUpper(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblProfileDetail(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblProfileDetail = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelHLower(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblCurrentSummaryTotal(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblCurrentSummaryTotal = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignSecondWizardPanel(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignPanelSelectSnapshot(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).panelSelectSnapshot = DirectCast(value, WizardPanel)
         End Sub
 
-        Friend Shared Sub AssignPrimaryReportViewer(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignReportViewerInstances(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).reportViewerInstances = DirectCast(value, ReportViewer)
         End Sub
 
-        Friend Shared Sub AssignLabelJd(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLabelFor_reportViewerInstance(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).labelFor_reportViewerInstance = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignSecondaryReportViewer(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignReportViewerExecutionHistory(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).reportViewerExecutionHistory = DirectCast(value, ReportViewer)
         End Sub
 
-        Friend Shared Sub AssignThirdWizardPanel(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignPanelSelectTask(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).panelSelectTask = DirectCast(value, WizardPanel)
         End Sub
 
-        Friend Shared Sub AssignLabelIp(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblStepOptionalStep4Duration(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblStepOptionalStep4Duration = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignFourthLinkLabel(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLinkOpenSnapshot(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).linkOpenSnapshot = DirectCast(value, LinkLabel)
         End Sub
 
-        Friend Shared Sub AssignLabelL(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblStep2SelectSnapshot(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblStep2SelectSnapshot = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelKUpper(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblStep1SelectSnapshot(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblStep1SelectSnapshot = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignNinthButton(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignBtnLoadSnapshot(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).btnLoadSnapshot = DirectCast(value, Button)
         End Sub
 
-        Friend Shared Sub AssignFirstColumnHeader(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignColvPackageFile(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).colvPackageFile = DirectCast(value, ColumnHeader)
         End Sub
 
-        Friend Shared Sub AssignTenthButton(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignBtnSelectSnapshot(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).btnSelectSnapshot = DirectCast(value, Button)
         End Sub
 
-        Friend Shared Sub AssignSecondPanel(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignPnlOptionalStep4(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).pnlOptionalStep4 = DirectCast(value, Panel)
         End Sub
 
-        Friend Shared Sub AssignLabelLUpper(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblStepOptionalStep4(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblStepOptionalStep4 = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignFourthCheckBox(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignCbLoadSaveSnapshotList(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).cbLoadSaveSnapshotList = DirectCast(value, CheckBox)
         End Sub
 
-        Friend Shared Sub AssignEleventhButton(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignBtnLoadHistory(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).btnLoadHistory = DirectCast(value, Button)
         End Sub
 
-        Friend Shared Sub AssignListView(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLvTaskSelect(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lvTaskSelect = DirectCast(value, ListView)
         End Sub
 
-        Friend Shared Sub AssignSecondColumnHeader(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignColvTaskPackageName(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).colvTaskPackageName = DirectCast(value, ColumnHeader)
         End Sub
 
-        Friend Shared Sub AssignThirdColumnHeader(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignColvTaskName(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).colvTaskName = DirectCast(value, ColumnHeader)
         End Sub
 
-        Friend Shared Sub AssignFourthColumnHeader(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignColvTaskType(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).colvTaskType = DirectCast(value, ColumnHeader)
         End Sub
 
-        Friend Shared Sub AssignFifthColumnHeader(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignColvTaskDuration(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).colvTaskDuration = DirectCast(value, ColumnHeader)
         End Sub
 
-        Friend Shared Sub AssignLabelIb(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblStep2SelectTask(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblStep2SelectTask = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelId(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblStep1SelectTask(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblStep1SelectTask = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelIg(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblStep3(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblStep3 = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelIi(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblServer(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblServer = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignSixthRadioButton(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignRbFileSource(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).rbFileSource = DirectCast(value, RadioButton)
         End Sub
 
-        Friend Shared Sub AssignLabelIm(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblConnectionStatus(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblConnectionStatus = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignLabelN(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignLblStep2Effects(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).lblStep2Effects = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignSeventhTextBox(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignTxtAuditCommand(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).txtAuditCommand = DirectCast(value, TextBox)
         End Sub
 
-        Friend Shared Sub AssignEighthTextBox(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignTxtOutputCommand(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).txtOutputCommand = DirectCast(value, TextBox)
         End Sub
 
-        Friend Shared Sub AssignNinthTextBox(ByVal o As Object, ByVal value As Object)
+        Friend Shared Sub AssignTxtLogFile(ByVal o As Object, ByVal value As Object)
             DirectCast(o, frmMain).txtLogFile = DirectCast(value, TextBox)
         End Sub
 
@@ -501,7 +501,7 @@ Partial Public Class frmMain
             DirectCast(o, ISupportInitialize).BeginInit()
         End Sub
 
-        Friend Shared Function GetMainWizardPanel(ByVal o As Object) As Object
+        Friend Shared Function GetPanelCreateOrAnalyze(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).panelCreateOrAnalyze
         End Function
 
@@ -509,7 +509,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).SuspendLayout()
         End Sub
 
-        Friend Shared Function GetMainGroupBox(ByVal o As Object) As Object
+        Friend Shared Function GetGrpCreateOrAnalyze(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).grpCreateOrAnalyze
         End Function
 
@@ -517,7 +517,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).SuspendLayout()
         End Sub
 
-        Friend Shared Function GetPanel(ByVal o As Object) As Object
+        Friend Shared Function GetPnlDetail(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).pnlDetail
         End Function
 
@@ -529,7 +529,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).SuspendLayout()
         End Sub
 
-        Friend Shared Function GetSecondGroupBox(ByVal o As Object) As Object
+        Friend Shared Function GetGrpOptionsStep3(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).grpOptionsStep3
         End Function
 
@@ -541,7 +541,7 @@ Partial Public Class frmMain
             DirectCast(o, ISupportInitialize).BeginInit()
         End Sub
 
-        Friend Shared Function GetSecondWizardPanel(ByVal o As Object) As Object
+        Friend Shared Function GetPanelSelectSnapshot(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).panelSelectSnapshot
         End Function
 
@@ -549,7 +549,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).SuspendLayout()
         End Sub
 
-        Friend Shared Function GetThirdWizardPanel(ByVal o As Object) As Object
+        Friend Shared Function GetPanelSelectTask(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).panelSelectTask
         End Function
 
@@ -561,7 +561,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).SuspendLayout()
         End Sub
 
-        Friend Shared Function GetSecondPanel(ByVal o As Object) As Object
+        Friend Shared Function GetPnlOptionalStep4(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).pnlOptionalStep4
         End Function
 
@@ -601,7 +601,7 @@ Partial Public Class frmMain
             Return DirectCast(o, Control).Controls
         End Function
 
-        Friend Shared Function GetPrimaryLinkLabel(ByVal o As Object) As Object
+        Friend Shared Function GetLinkAbout(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkAbout
         End Function
 
@@ -616,7 +616,7 @@ Partial Public Class frmMain
             Return DirectCast(o, Control).Controls
         End Function
 
-        Friend Shared Function GetSecondaryLinkLabel(ByVal o As Object) As Object
+        Friend Shared Function GetLinkPackageUpdate(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
@@ -636,7 +636,7 @@ Partial Public Class frmMain
             Return DirectCast(o, Control).Controls
         End Function
 
-        Friend Shared Function GetTertiaryLinkLabel(ByVal o As Object) As Object
+        Friend Shared Function GetLinkSelectFolderSource(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
@@ -656,7 +656,7 @@ Partial Public Class frmMain
             Return DirectCast(o, Control).Controls
         End Function
 
-        Friend Shared Function GetPrimaryLabel(ByVal o As Object) As Object
+        Friend Shared Function GetLblStep1(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lblStep1
         End Function
 
@@ -668,7 +668,7 @@ Partial Public Class frmMain
             Return DirectCast(o, Control).Controls
         End Function
 
-        Friend Shared Function GetSecondaryLabel(ByVal o As Object) As Object
+        Friend Shared Function GetLblStep2(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lblStep2
         End Function
 
@@ -696,7 +696,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).TabIndex = value
         End Sub
 
-        Friend Shared Function GetPrimaryLinkLabel2(ByVal o As Object) As Object
+        Friend Shared Function GetLinkAbout2(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkAbout
         End Function
 
@@ -704,7 +704,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Anchor = value
         End Sub
 
-        Friend Shared Function GetPrimaryLinkLabel3(ByVal o As Object) As Object
+        Friend Shared Function GetLinkAbout3(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkAbout
         End Function
 
@@ -720,7 +720,7 @@ Partial Public Class frmMain
             DirectCast(o, Label).Image = DirectCast(value, Image)
         End Sub
 
-        Friend Shared Function GetPrimaryLinkLabel4(ByVal o As Object) As Object
+        Friend Shared Function GetLinkAbout4(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkAbout
         End Function
 
@@ -730,7 +730,7 @@ Partial Public Class frmMain
             DirectCast(o, Label).ImageAlign = value
         End Sub
 
-        Friend Shared Function GetPrimaryLinkLabel5(ByVal o As Object) As Object
+        Friend Shared Function GetLinkAbout5(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkAbout
         End Function
 
@@ -738,7 +738,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Location = value
         End Sub
 
-        Friend Shared Function GetPrimaryLinkLabel6(ByVal o As Object) As Object
+        Friend Shared Function GetLinkAbout6(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkAbout
         End Function
 
@@ -746,7 +746,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Name = value
         End Sub
 
-        Friend Shared Function GetPrimaryLinkLabel7(ByVal o As Object) As Object
+        Friend Shared Function GetLinkAbout7(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkAbout
         End Function
 
@@ -754,7 +754,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Size = value
         End Sub
 
-        Friend Shared Function GetPrimaryLinkLabel8(ByVal o As Object) As Object
+        Friend Shared Function GetLinkAbout8(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkAbout
         End Function
 
@@ -762,7 +762,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).TabIndex = value
         End Sub
 
-        Friend Shared Function GetPrimaryLinkLabel9(ByVal o As Object) As Object
+        Friend Shared Function GetLinkAbout9(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkAbout
         End Function
 
@@ -772,7 +772,7 @@ Partial Public Class frmMain
             DirectCast(o, Label).TabStop = value
         End Sub
 
-        Friend Shared Function GetPrimaryLinkLabel10(ByVal o As Object) As Object
+        Friend Shared Function GetLinkAbout10(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkAbout
         End Function
 
@@ -782,7 +782,7 @@ Partial Public Class frmMain
             DirectCast(o, LinkLabel).Text = value
         End Sub
 
-        Friend Shared Function GetPrimaryLinkLabel11(ByVal o As Object) As Object
+        Friend Shared Function GetLinkAbout11(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkAbout
         End Function
 
@@ -792,7 +792,7 @@ Partial Public Class frmMain
             DirectCast(o, Label).TextAlign = value
         End Sub
 
-        Friend Shared Function GetSecondaryLinkLabel2(ByVal o As Object) As Object
+        Friend Shared Function GetLinkPackageUpdate2(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
@@ -800,7 +800,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Anchor = value
         End Sub
 
-        Friend Shared Function GetSecondaryLinkLabel3(ByVal o As Object) As Object
+        Friend Shared Function GetLinkPackageUpdate3(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
@@ -812,7 +812,7 @@ Partial Public Class frmMain
             DirectCast(o, Label).Image = DirectCast(value, Image)
         End Sub
 
-        Friend Shared Function GetSecondaryLinkLabel4(ByVal o As Object) As Object
+        Friend Shared Function GetLinkPackageUpdate4(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
@@ -820,7 +820,7 @@ Partial Public Class frmMain
             DirectCast(o, Label).ImageAlign = value
         End Sub
 
-        Friend Shared Function GetSecondaryLinkLabel5(ByVal o As Object) As Object
+        Friend Shared Function GetLinkPackageUpdate5(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
@@ -828,7 +828,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Location = value
         End Sub
 
-        Friend Shared Function GetSecondaryLinkLabel6(ByVal o As Object) As Object
+        Friend Shared Function GetLinkPackageUpdate6(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
@@ -836,7 +836,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Name = value
         End Sub
 
-        Friend Shared Function GetSecondaryLinkLabel7(ByVal o As Object) As Object
+        Friend Shared Function GetLinkPackageUpdate7(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
@@ -844,7 +844,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Size = value
         End Sub
 
-        Friend Shared Function GetSecondaryLinkLabel8(ByVal o As Object) As Object
+        Friend Shared Function GetLinkPackageUpdate8(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
@@ -852,7 +852,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).TabIndex = value
         End Sub
 
-        Friend Shared Function GetSecondaryLinkLabel9(ByVal o As Object) As Object
+        Friend Shared Function GetLinkPackageUpdate9(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
@@ -860,7 +860,7 @@ Partial Public Class frmMain
             DirectCast(o, Label).TabStop = value
         End Sub
 
-        Friend Shared Function GetSecondaryLinkLabel10(ByVal o As Object) As Object
+        Friend Shared Function GetLinkPackageUpdate10(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
@@ -868,7 +868,7 @@ Partial Public Class frmMain
             DirectCast(o, LinkLabel).Text = value
         End Sub
 
-        Friend Shared Function GetSecondaryLinkLabel11(ByVal o As Object) As Object
+        Friend Shared Function GetLinkPackageUpdate11(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkPackageUpdate
         End Function
 
@@ -920,7 +920,7 @@ Partial Public Class frmMain
             DirectCast(o, Label).TextAlign = value
         End Sub
 
-        Friend Shared Function GetTertiaryLinkLabel2(ByVal o As Object) As Object
+        Friend Shared Function GetLinkSelectFolderSource2(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
@@ -928,7 +928,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Anchor = value
         End Sub
 
-        Friend Shared Function GetTertiaryLinkLabel3(ByVal o As Object) As Object
+        Friend Shared Function GetLinkSelectFolderSource3(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
@@ -940,7 +940,7 @@ Partial Public Class frmMain
             DirectCast(o, Label).Image = DirectCast(value, Image)
         End Sub
 
-        Friend Shared Function GetTertiaryLinkLabel4(ByVal o As Object) As Object
+        Friend Shared Function GetLinkSelectFolderSource4(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
@@ -948,7 +948,7 @@ Partial Public Class frmMain
             DirectCast(o, Label).ImageAlign = value
         End Sub
 
-        Friend Shared Function GetTertiaryLinkLabel5(ByVal o As Object) As Object
+        Friend Shared Function GetLinkSelectFolderSource5(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
@@ -956,7 +956,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Location = value
         End Sub
 
-        Friend Shared Function GetTertiaryLinkLabel6(ByVal o As Object) As Object
+        Friend Shared Function GetLinkSelectFolderSource6(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
@@ -964,7 +964,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Name = value
         End Sub
 
-        Friend Shared Function GetTertiaryLinkLabel7(ByVal o As Object) As Object
+        Friend Shared Function GetLinkSelectFolderSource7(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
@@ -972,7 +972,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Size = value
         End Sub
 
-        Friend Shared Function GetTertiaryLinkLabel8(ByVal o As Object) As Object
+        Friend Shared Function GetLinkSelectFolderSource8(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
@@ -980,7 +980,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).TabIndex = value
         End Sub
 
-        Friend Shared Function GetTertiaryLinkLabel9(ByVal o As Object) As Object
+        Friend Shared Function GetLinkSelectFolderSource9(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
@@ -988,7 +988,7 @@ Partial Public Class frmMain
             DirectCast(o, Label).TabStop = value
         End Sub
 
-        Friend Shared Function GetTertiaryLinkLabel10(ByVal o As Object) As Object
+        Friend Shared Function GetLinkSelectFolderSource10(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
@@ -996,7 +996,7 @@ Partial Public Class frmMain
             DirectCast(o, LinkLabel).Text = value
         End Sub
 
-        Friend Shared Function GetTertiaryLinkLabel11(ByVal o As Object) As Object
+        Friend Shared Function GetLinkSelectFolderSource11(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
@@ -1004,7 +1004,7 @@ Partial Public Class frmMain
             DirectCast(o, Label).TextAlign = value
         End Sub
 
-        Friend Shared Function GetTertiaryLinkLabel12(ByVal o As Object) As Object
+        Friend Shared Function GetLinkSelectFolderSource12(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).linkSelectFolderSource
         End Function
 
@@ -1051,7 +1051,7 @@ Partial Public Class frmMain
             DirectCast(o, PictureBox).TabStop = value
         End Sub
 
-        Friend Shared Function GetPrimaryLabel2(ByVal o As Object) As Object
+        Friend Shared Function GetLblStep1_2(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lblStep1
         End Function
 
@@ -1059,7 +1059,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Anchor = value
         End Sub
 
-        Friend Shared Function GetPrimaryLabel3(ByVal o As Object) As Object
+        Friend Shared Function GetLblStep1_3(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lblStep1
         End Function
 
@@ -1067,7 +1067,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Location = value
         End Sub
 
-        Friend Shared Function GetPrimaryLabel4(ByVal o As Object) As Object
+        Friend Shared Function GetLblStep1_4(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lblStep1
         End Function
 
@@ -1075,7 +1075,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Name = value
         End Sub
 
-        Friend Shared Function GetPrimaryLabel5(ByVal o As Object) As Object
+        Friend Shared Function GetLblStep1_5(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lblStep1
         End Function
 
@@ -1084,7 +1084,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Size = value
         End Sub
 
-        Friend Shared Function GetPrimaryLabel6(ByVal o As Object) As Object
+        Friend Shared Function GetLblStep1_6(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lblStep1
         End Function
 
@@ -1092,7 +1092,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).TabIndex = value
         End Sub
 
-        Friend Shared Function GetPrimaryLabel7(ByVal o As Object) As Object
+        Friend Shared Function GetLblStep1_7(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lblStep1
         End Function
 
@@ -1101,7 +1101,7 @@ Partial Public Class frmMain
             DirectCast(o, Label).Text = value
         End Sub
 
-        Friend Shared Function GetSecondaryLabel2(ByVal o As Object) As Object
+        Friend Shared Function GetLblStep2_2(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lblStep2
         End Function
 
@@ -1111,7 +1111,7 @@ Partial Public Class frmMain
             DirectCast(o, Label).AutoSize = value
         End Sub
 
-        Friend Shared Function GetSecondaryLabel3(ByVal o As Object) As Object
+        Friend Shared Function GetLblStep2_3(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lblStep2
         End Function
 
@@ -1120,7 +1120,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Font = DirectCast(value, Font)
         End Sub
 
-        Friend Shared Function GetSecondaryLabel4(ByVal o As Object) As Object
+        Friend Shared Function GetLblStep2_4(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lblStep2
         End Function
 
@@ -1128,7 +1128,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Location = value
         End Sub
 
-        Friend Shared Function GetSecondaryLabel5(ByVal o As Object) As Object
+        Friend Shared Function GetLblStep2_5(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lblStep2
         End Function
 
@@ -1136,7 +1136,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Name = value
         End Sub
 
-        Friend Shared Function GetSecondaryLabel6(ByVal o As Object) As Object
+        Friend Shared Function GetLblStep2_6(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lblStep2
         End Function
 
@@ -1144,7 +1144,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).Size = value
         End Sub
 
-        Friend Shared Function GetSecondaryLabel7(ByVal o As Object) As Object
+        Friend Shared Function GetLblStep2_7(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lblStep2
         End Function
 
@@ -1152,7 +1152,7 @@ Partial Public Class frmMain
             DirectCast(o, Control).TabIndex = value
         End Sub
 
-        Friend Shared Function GetSecondaryLabel8(ByVal o As Object) As Object
+        Friend Shared Function GetLblStep2_8(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lblStep2
         End Function
 
@@ -1311,35 +1311,35 @@ Partial Public Class frmMain
             Return DirectCast(o, ImageList).Images
         End Function
 
-        Friend Shared Function GetKmValueForRun(ByVal o As Object) As Object
+        Friend Shared Function GetLvTaskSelect(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lvTaskSelect
         End Function
 
-        Friend Shared Function GetSelectedItemsForRun(ByVal o As Object) As Object
+        Friend Shared Function GetSelectedItems(ByVal o As Object) As Object
             Return DirectCast(o, ListView).SelectedItems
         End Function
 
-        Friend Shared Function GetSelectedCountForRun(ByVal o As Object) As Integer
+        Friend Shared Function GetSelectedCount(ByVal o As Object) As Integer
             Return DirectCast(o, ListView.SelectedListViewItemCollection).Count
         End Function
 
-        Friend Shared Function GetKmValueForStop(ByVal o As Object) As Object
+        Friend Shared Function GetLvTaskSelect2(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lvTaskSelect
         End Function
 
-        Friend Shared Function GetSelectedItemsForStop(ByVal o As Object) As Object
+        Friend Shared Function GetSelectedItems2(ByVal o As Object) As Object
             Return DirectCast(o, ListView).SelectedItems
         End Function
 
-        Friend Shared Function GetSelectedItemAtForStop(ByVal o As Object, ByVal index As Integer) As Object
+        Friend Shared Function GetSelectedItemAt(ByVal o As Object, ByVal index As Integer) As Object
             Return DirectCast(o, ListView.SelectedListViewItemCollection)(index)
         End Function
 
-        Friend Shared Function GetItemTextForStop(ByVal o As Object) As Object
+        Friend Shared Function GetItemText(ByVal o As Object) As Object
             Return DirectCast(o, ListViewItem).Text
         End Function
 
-        Friend Shared Function GetIjValueForRun(ByVal o As Object) As Object
+        Friend Shared Function GetTxtProfilerCommand(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).txtProfilerCommand
         End Function
 
@@ -1351,15 +1351,15 @@ Partial Public Class frmMain
             Process.Start(url)
         End Sub
 
-        Friend Shared Function GetOProfilerValue(ByVal o As Object) As Object
+        Friend Shared Function GetOProfiler(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).oProfiler
         End Function
 
-        Friend Shared Function GetKwValue(ByVal o As Object) As Object
+        Friend Shared Function GetRbOutputFile(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).rbOutputFile
         End Function
 
-        Friend Shared Function IsRadioCheckedForExport(ByVal o As Object) As Boolean
+        Friend Shared Function IsRadioChecked(ByVal o As Object) As Boolean
             Return DirectCast(o, RadioButton).Checked
         End Function
 
@@ -1367,27 +1367,27 @@ Partial Public Class frmMain
             Return MsgBox(prompt, style, title)
         End Function
 
-        Friend Shared Function IsRadioCheckedForSave(ByVal o As Object) As Boolean
+        Friend Shared Function IsRadioChecked2(ByVal o As Object) As Boolean
             Return DirectCast(o, RadioButton).Checked
         End Function
 
-        Friend Shared Function GetKlValue(ByVal o As Object) As Object
+        Friend Shared Function GetCbIncludeDTSFilesInSubdirectories(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).cbIncludeDTSFilesInSubdirectories
         End Function
 
-        Friend Shared Sub SetControlVisibleForSave(ByVal o As Object, ByVal value As Boolean)
+        Friend Shared Sub SetVisible2(ByVal o As Object, ByVal value As Boolean)
             DirectCast(o, Control).Visible = value
         End Sub
 
-        Friend Shared Function GetKlValueForShow(ByVal o As Object) As Object
+        Friend Shared Function GetCbIncludeDTSFilesInSubdirectories2(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).cbIncludeDTSFilesInSubdirectories
         End Function
 
-        Friend Shared Sub SetControlVisibleForShow(ByVal o As Object, ByVal value As Boolean)
+        Friend Shared Sub SetVisible3(ByVal o As Object, ByVal value As Boolean)
             DirectCast(o, Control).Visible = value
         End Sub
 
-        Friend Shared Function GetDValue(ByVal o As Object) As Object
+        Friend Shared Function GetLblVariableCount(ByVal o As Object) As Object
             Return DirectCast(o, frmMain).lblVariableCount
         End Function
 
@@ -1399,7 +1399,7 @@ Partial Public Class frmMain
             Return DirectCast(o, frmMain).CurrancySymbol
         End Function
 
-        Friend Shared Sub SetLabelText10(ByVal o As Object, ByVal value As String)
+        Friend Shared Sub SetLabelText3(ByVal o As Object, ByVal value As String)
             DirectCast(o, Label).Text = value
         End Sub
 
