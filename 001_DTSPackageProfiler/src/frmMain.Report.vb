@@ -375,7 +375,7 @@ Partial Public Class frmMain
   Private Sub BackupEstimateClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClearAllItems.Click
     Try
       ' The estimate backup file is always looked up in the application startup folder.
-      Dim strFileName As String = Path.Combine(Application.StartupPath, FILE_TASK_ESTIMATE_BACKUP.ToString())
+      Dim strFileName As String = Path.Combine(Application.StartupPath, FILE_TASK_ESTIMATE_BACKUP)
       ShowWSFile(Me, strFileName)
 
     Catch ex As Exception

@@ -251,7 +251,7 @@ Partial Public Class frmMain
 					' is kept. Otherwise dtPackages stays Nothing.
 					If Me.lstItems.IsJobDetailVisible Then
 						Dim ci As New ConnectionInfo(Me.txtProfilerCommand.Text, Me.txtLogFile.Text, Me.txtOutputCommand.Text, Me.cbLogToFile.Checked, "")
-						dtPackages = CType(ci.LoadLastExecutedPackageList(), System.Data.DataTable)
+						dtPackages = ci.LoadLastExecutedPackageList()
 					End If
 
 					Me.lstItems.SearchItems.AddFromServer(CBool(IIf(ix > 1, False, True)), custom_connection, True, Me._packageGuids)
@@ -319,7 +319,7 @@ Partial Public Class frmMain
 			Dim oConnection As New ConnectionInfo(Me.txtProfilerCommand.Text, Me.txtLogFile.Text, Me.txtOutputCommand.Text, Me.cbLogToFile.Checked, "")
 
 			' Whatever table was passed in is replaced by the freshly loaded list.
-			dt = CType(oConnection.LoadLastExecutedPackageList(), System.Data.DataTable)
+			dt = oConnection.LoadLastExecutedPackageList()
 
 			Me.lstItems.RefreshListItems(False, dt, Me._packageGuids, Nothing, True)
 
