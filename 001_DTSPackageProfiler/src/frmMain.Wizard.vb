@@ -52,7 +52,7 @@ Partial Public Class frmMain
 			Try
 				' Restoring from SqlSelected leaves exactly one of the two options checked.
 				' The inner Try lets the header text still update if this fails.
-				If iWizStep = 0 Then
+				If iWizStep = enumWizardPages.WP_SELECT_SOURCE_TARGET Then
 					If Not Me.rbFileSource.Checked And Not Me.rbOutputFile.Checked Then
 						'might not have been set
 						Me.rbOutputFile.Checked = My.Settings.SqlSelected
@@ -66,7 +66,7 @@ Partial Public Class frmMain
 
 			End Try
 
-			If iWizStep = 1 Then
+			If iWizStep = enumWizardPages.WP_SELECT_SELECT_PKG Then
 				' On step 1, Next is available only while at least one package is checked,
 				' matching OnPackageChecked.
 				Me.panelSelectTask.HasNextButton = (Me.lstItems.CheckedItems.Count > 0)
@@ -133,7 +133,7 @@ Partial Public Class frmMain
 		'go to first wizard panel
 
 		Try
-			Me.panelWizard.SelectedPanelIndex = 0
+			Me.panelWizard.SelectedPanelIndex = enumWizardPages.WP_SELECT_SOURCE_TARGET
 
 		Catch ex As System.Exception
 
@@ -336,7 +336,7 @@ Partial Public Class frmMain
 
 		Try
 			' The jump to panel 2 happens only in profile mode.
-			If Me._wizardMode = frmMain.enumWizardMode.MODE_PROFILE Then Me.panelWizard.SelectedPanelIndex = 2
+			If Me._wizardMode = frmMain.enumWizardMode.MODE_PROFILE Then Me.panelWizard.SelectedPanelIndex = enumWizardPages.WP_PROFILE_ESTIMATE
 
 		Catch ex As System.Exception
 
@@ -429,8 +429,8 @@ Partial Public Class frmMain
 			If Me.CheckSqlVersion(enumSqlVersion.SQL_VERSION_2000) Then
 
 				_wizardMode = frmMain.enumWizardMode.MODE_PROFILE
-				Me.panelWizard.SelectedPanelIndex = 0
-				Me.ApplyPageState(0)
+				Me.panelWizard.SelectedPanelIndex = enumWizardPages.WP_SELECT_SOURCE_TARGET
+				Me.ApplyPageState(enumWizardPages.WP_SELECT_SOURCE_TARGET)
 				Me.HideProcessPanel()
 
 			End If
