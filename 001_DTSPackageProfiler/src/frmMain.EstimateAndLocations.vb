@@ -18,7 +18,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub LoadPackageData(Optional ByVal sPackagePath As String = "")
+    Private Sub LoadEstimate(Optional ByVal sEstimateFile As String = "")
         Dim dtSummary As DataTable
         Dim dParam1, dParam2, dParam3, dParam4, dParam5, dParam6 As Double
         Dim sError As String
@@ -32,10 +32,10 @@ Partial Public Class frmMain
             dParam6 = 0.25
             ' The factors start at 50, 2, 1, 0.5, 0.25 and 0.25. The text boxes are filled from
             ' these variables after the call, rounded to two places, so 0.333 would show as 0.33.
-            _taskEstimateTable = ReloadTaskData(sPackagePath, False, sError, dParam1, dParam2, dParam3, dParam4, dParam5, dParam6)
+            _taskEstimateTable = ReloadTaskData(sEstimateFile, False, sError, dParam1, dParam2, dParam3, dParam4, dParam5, dParam6)
             ' The second call passes True with zero factors. Its rows fill the package checklist,
             ' while the first table is bound to the grid.
-            dtSummary = ReloadTaskData(sPackagePath, True, sError, 0, 0, 0, 0, 0, 0, CStr(StringTable.DecodeText065()), CStr(StringTable.DecodeText066()))
+            dtSummary = ReloadTaskData(sEstimateFile, True, sError, 0, 0, 0, 0, 0, 0, CStr(StringTable.DecodeText065()), CStr(StringTable.DecodeText066()))
 
             txtMaxRows.Text = CStr(Math.Round(dParam1, 2))
             txtInputFolder.Text = CStr(Math.Round(dParam2, 2))
@@ -69,17 +69,17 @@ Partial Public Class frmMain
         'load the estimate file, or the default estimate when sFile is empty
         _isLoading = True
         Try
-            LoadPackageData(sFile)
+            LoadEstimate(sFile)
             ConfigureGridColumns()
         Finally
             _isLoading = False
         End Try
     End Sub
 
-    Private Sub RecalculateEstimates(Optional ByVal sPackagePath As String = "")
+    Private Sub RecalculateEstimates(Optional ByVal sEstimateFile As String = "")
         ' CDbl throws on empty or non-numeric text in any factor box. Callers catch the exception
         ' and show its message.
-        CalculateProfile(_taskEstimateTable, sPackagePath, _
+        CalculateProfile(_taskEstimateTable, sEstimateFile, _
                          CDbl(txtMaxRows.Text), _
                          CDbl(txtInputFolder.Text), _
                          CDbl(txtOutputFolder.Text), _
