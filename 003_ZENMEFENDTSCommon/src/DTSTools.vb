@@ -57,27 +57,27 @@ Public Class DTSTools
                     Dim bPkgExists As Boolean
                     ' For a file target, the target is the source name without its extension, plus
                     ' a fixed suffix, inside the target folder.
-                    sNewTargetPkgPath = Path.Combine(TargetConnInfo.DataSource, Path.GetFileNameWithoutExtension(sPkgName) & CStr(StringDecoder.DecodeStringAt798Len8()))
+                    sNewTargetPkgPath = Path.Combine(TargetConnInfo.DataSource, Path.GetFileNameWithoutExtension(sPkgName) & StringDecoder.DecodeStringAt798Len8())
 
                     Dim oPkg As DTS.Package2
                     If SourceConnInfo.IsFileConnection = True Then
                         sPkgPath = Path.Combine(SourceConnInfo.DataSource, sPkgName)
                         sSourcePath = sPkgPath
-                        oPkg = CType(LoadDTSPackage(SourceConnInfo.IsFileConnection, sPkgPath, SourceConnInfo.DataSource, _
+                        oPkg = LoadDTSPackage(SourceConnInfo.IsFileConnection, sPkgPath, SourceConnInfo.DataSource, _
                             SourceConnInfo.UserName, SourceConnInfo.Password, SourceConnInfo.UseWindowsAuthentication, _
-                            sPkgName, "", sCopyText), DTS.Package2)
+                            sPkgName, "", sCopyText)
                     Else
                         ' Server packages are loaded by name. sPkgPath is cleared so the file
                         ' branches never use it as a path.
                         sPkgPath = ""
-                        oPkg = CType(LoadDTSPackage(SourceConnInfo.IsFileConnection, sPkgPath, SourceConnInfo.DataSource, _
+                        oPkg = LoadDTSPackage(SourceConnInfo.IsFileConnection, sPkgPath, SourceConnInfo.DataSource, _
                             SourceConnInfo.UserName, SourceConnInfo.Password, SourceConnInfo.UseWindowsAuthentication, _
-                            sPkgName, "", sCopyText), DTS.Package2)
+                            sPkgName, "", sCopyText)
                         ' For a server source, sSourcePath holds the package name. It is later
                         ' compared with sNewPkgName to decide whether the source node is removed.
                         sSourcePath = oPkg.Name
                         ' A file target is named after the stored name, as the save below names it.
-                        sNewTargetPkgPath = Path.Combine(TargetConnInfo.DataSource, oPkg.Name & CStr(StringDecoder.DecodeStringAt798Len8()))
+                        sNewTargetPkgPath = Path.Combine(TargetConnInfo.DataSource, oPkg.Name & StringDecoder.DecodeStringAt798Len8())
                     End If
                     ' From here on, sPkgName is the name stored in the package, not the node text.
                     ' Lookups, messages and the new node all use it.
@@ -149,7 +149,7 @@ Public Class DTSTools
                                     SaveDTSPackage(oPkg, TargetConnInfo.IsFileConnection, oPkg.Name, TargetConnInfo.DataSource, TargetConnInfo.UserName, TargetConnInfo.Password, TargetConnInfo.UseWindowsAuthentication, sCopyText)
                                 End If
                             Else
-                                Dim sPkgNameForTargetPath As String = sPkgName & CStr(StringDecoder.DecodeStringAt798Len8())
+                                Dim sPkgNameForTargetPath As String = sPkgName & StringDecoder.DecodeStringAt798Len8()
                                 If TargetConnInfo.IsFileConnection = True Then
                                     SaveDTSPackage(oPkg, TargetConnInfo.IsFileConnection, _
                                        Path.Combine(TargetConnInfo.DataSource, sPkgNameForTargetPath), _
@@ -288,7 +288,7 @@ Public Class DTSTools
                 Next
                 ' The password prompt appears only when the stored version is marked encrypted.
                 If savedInfo.IsVersionEncrypted Then
-                    sPrompt = CStr(StringDecoder.DecodeStringAt920Len122()) & savedInfo.PackageName & WrapperGlobalDef.PACKAGE_PASSWORD_URL_SECOND_LINE
+                    sPrompt = StringDecoder.DecodeStringAt920Len122() & savedInfo.PackageName & WrapperGlobalDef.PACKAGE_PASSWORD_URL_SECOND_LINE
                     sDTSPackagePassword = WrapperGlobalDef.GetPasswordFromUser("", savedInfo.PackageName, savedInfo.PackageID, enumDTSObjectType.DTSObjectList_Package, savedInfo.Description, sPrompt, False, True)
                     bHasPassword = True
                 End If
@@ -304,7 +304,7 @@ Public Class DTSTools
                         Dim dtPkgVersions As DataTable = ZENMEFEN.Common.DatabaseHelper.GetLatestPackages(oDBConnInfo, sDTSPackageName)
                         If dtPkgVersions.Rows.Count > 0 Then
                             sDTSPackageVersion = dtPkgVersions.Rows(0)("versionid").ToString()
-                            sPackageID = dtPkgVersions.Rows(0)(CStr(StringDecoder.DecodeStringAt554Len4())).ToString()
+                            sPackageID = dtPkgVersions.Rows(0)(StringDecoder.DecodeStringAt554Len4()).ToString()
                         End If
                     Catch ex As Exception
                         ' move on
@@ -329,7 +329,7 @@ Public Class DTSTools
                         If ex.Message.ToUpper = ZENMEFEN.Common.WrapperGlobalDef.ERROR_ENCRYPETED_PACKAGE Then
                             If attempt = 0 Then
                                 attempt += 1
-                                sPrompt = CStr(StringDecoder.DecodeStringAt920Len122()) & sDTSPackageName & WrapperGlobalDef.PACKAGE_PASSWORD_URL_SECOND_LINE
+                                sPrompt = StringDecoder.DecodeStringAt920Len122() & sDTSPackageName & WrapperGlobalDef.PACKAGE_PASSWORD_URL_SECOND_LINE
                                 sDTSPackagePassword = WrapperGlobalDef.GetPasswordFromUser("", sDTSPackageName, sDTSPackageName, enumDTSObjectType.DTSObjectList_Package, "", sPrompt, False, True)
                                 bHasPassword = True
                                 'continue if bHasPassword. we want to repeat load operation now with the password
@@ -370,7 +370,7 @@ Public Class DTSTools
     ''' </summary>
     Public Shared Sub DeleteDTSPackage(ByVal PackageName As String, ByVal Server As String, ByVal UserName As String, ByVal Password As String, ByVal UseWinAuth As Boolean)
         Dim oPkg As DTS.Package2 = New DTS.Package2Class
-        oPkg = CType(LoadDTSPackage(False, PackageName, Server, UserName, Password, UseWinAuth, PackageName, "", ""), DTS.Package2)
+        oPkg = LoadDTSPackage(False, PackageName, Server, UserName, Password, UseWinAuth, PackageName, "", "")
         If UseWinAuth = True Then
             oPkg.RemoveFromSQLServer(Server, "", "", DTS.DTSSQLServerStorageFlags.DTSSQLStgFlag_UseTrustedConnection, "", "", oPkg.Name)
         Else

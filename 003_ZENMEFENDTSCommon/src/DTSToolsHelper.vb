@@ -19,10 +19,10 @@ Public Module DTSToolsHelper
             FullCommand = GetDTSRunCommandLine(FullCommand)
 
             Dim bDTSRin64 As Boolean = _
-              CBool((FullCommand.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt388Len6())) >= 0) _
-                Or (FullCommand.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt84Len4())) >= 0) _
-                Or (FullCommand.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt48Len6())) >= 0) _
-                Or (FullCommand.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt0Len4())) >= 0))
+              (FullCommand.ToUpper.IndexOf(StringDecoder.DecodeStringAt388Len6()) >= 0) _
+                Or (FullCommand.ToUpper.IndexOf(StringDecoder.DecodeStringAt84Len4()) >= 0) _
+                Or (FullCommand.ToUpper.IndexOf(StringDecoder.DecodeStringAt48Len6()) >= 0) _
+                Or (FullCommand.ToUpper.IndexOf(StringDecoder.DecodeStringAt0Len4()) >= 0)
 
             Dim bUsed64 As Boolean
 
@@ -33,16 +33,16 @@ Public Module DTSToolsHelper
             End If
 
 
-            FullCommand = Replace(FullCommand, CStr(StringDecoder.DecodeStringAt388Len6()), "", 1, -1, CompareMethod.Text)
-            FullCommand = Replace(FullCommand, CStr(StringDecoder.DecodeStringAt84Len4()), "", 1, -1, CompareMethod.Text)
-            FullCommand = Replace(FullCommand, CStr(StringDecoder.DecodeStringAt48Len6()), "", 1, -1, CompareMethod.Text)
-            FullCommand = Replace(FullCommand, CStr(StringDecoder.DecodeStringAt0Len4()), "", 1, -1, CompareMethod.Text)
+            FullCommand = Replace(FullCommand, StringDecoder.DecodeStringAt388Len6(), "", 1, -1, CompareMethod.Text)
+            FullCommand = Replace(FullCommand, StringDecoder.DecodeStringAt84Len4(), "", 1, -1, CompareMethod.Text)
+            FullCommand = Replace(FullCommand, StringDecoder.DecodeStringAt48Len6(), "", 1, -1, CompareMethod.Text)
+            FullCommand = Replace(FullCommand, StringDecoder.DecodeStringAt0Len4(), "", 1, -1, CompareMethod.Text)
 
             ' When bUsed64 is set, the stripped command is passed as arguments to a program in the
             ' application folder. That program's standard output replaces FullCommand, so every
             ' tag search below runs on that output rather than on the scheduled command.
             If bUsed64 Then
-                cmd.StartInfo.FileName = Path.Combine(FileFodersHelper.AppPath(), CStr(StringDecoder.DecodeStringAt558Len28()))
+                cmd.StartInfo.FileName = Path.Combine(FileFodersHelper.AppPath(), StringDecoder.DecodeStringAt558Len28())
 
                 cmd.StartInfo.Arguments = FullCommand
                 cmd.StartInfo.UseShellExecute = False
@@ -59,7 +59,7 @@ Public Module DTSToolsHelper
                 Dim sErr As StreamReader = cmd.StandardError
                 ' ReadToEnd returns only when the child closes its output, so the process has
                 ' normally ended before the check below. Kill only runs if it is still alive.
-                FullCommand = CType(sOut.ReadToEnd, String)
+                FullCommand = sOut.ReadToEnd
 
                 If cmd.HasExited <> True Then
                     cmd.Kill()
@@ -75,19 +75,19 @@ Public Module DTSToolsHelper
             ' Lookup order matters. The first tag pair gives the name directly. Only when it is
             ' empty are the ID tags read into sPkgID and then the second tag pair used. So sPkgID
             ' stays untouched whenever the first lookup succeeds.
-            sPkgPath = GetDTSPkgNameFromCmdLine(FullCommand, CStr(StringDecoder.DecodeStringAt3674Len4()), CStr(StringDecoder.DecodeStringAt3620Len6()))
+            sPkgPath = GetDTSPkgNameFromCmdLine(FullCommand, StringDecoder.DecodeStringAt3674Len4(), StringDecoder.DecodeStringAt3620Len6())
             If String.IsNullOrEmpty(sPkgPath) Then
-                sPkgID = GetDTSPkgNameFromCmdLine(FullCommand, CStr(StringDecoder.DecodeStringAt3396Len4()), CStr(StringDecoder.DecodeStringAt3318Len6()))
-                sPkgID = sPkgID.Replace(CStr(StringDecoder.DecodeStringAt3396Len4()), "").Replace(CStr(StringDecoder.DecodeStringAt3318Len6()), "").Replace(CStr(StringDecoder.DecodeStringAt3214Len2()), "").Replace(CStr(StringDecoder.DecodeStringAt796Len2()), "").Replace(CStr(StringDecoder.DecodeStringAt586Len2()), "").Trim()
+                sPkgID = GetDTSPkgNameFromCmdLine(FullCommand, StringDecoder.DecodeStringAt3396Len4(), StringDecoder.DecodeStringAt3318Len6())
+                sPkgID = sPkgID.Replace(StringDecoder.DecodeStringAt3396Len4(), "").Replace(StringDecoder.DecodeStringAt3318Len6(), "").Replace(StringDecoder.DecodeStringAt3214Len2(), "").Replace(StringDecoder.DecodeStringAt796Len2(), "").Replace(StringDecoder.DecodeStringAt586Len2(), "").Trim()
                 If String.IsNullOrEmpty(sPkgPath) Then
-                    sPkgPath = GetDTSPkgNameFromCmdLine(FullCommand, CStr(StringDecoder.DecodeStringAt3184Len4()), CStr(StringDecoder.DecodeStringAt3088Len6()))
-                    sPkgPath = sPkgPath.Replace(CStr(StringDecoder.DecodeStringAt3184Len4()), "").Replace(CStr(StringDecoder.DecodeStringAt3088Len6()), "").Replace(CStr(StringDecoder.DecodeStringAt3214Len2()), "").Replace(CStr(StringDecoder.DecodeStringAt796Len2()), "").Replace(CStr(StringDecoder.DecodeStringAt586Len2()), "").Trim()
+                    sPkgPath = GetDTSPkgNameFromCmdLine(FullCommand, StringDecoder.DecodeStringAt3184Len4(), StringDecoder.DecodeStringAt3088Len6())
+                    sPkgPath = sPkgPath.Replace(StringDecoder.DecodeStringAt3184Len4(), "").Replace(StringDecoder.DecodeStringAt3088Len6(), "").Replace(StringDecoder.DecodeStringAt3214Len2(), "").Replace(StringDecoder.DecodeStringAt796Len2(), "").Replace(StringDecoder.DecodeStringAt586Len2(), "").Trim()
                     ' Keeps only the part after the last directory separator. For example,
                     ' "C:\pkgs\Load.dts" becomes "Load.dts".
                     sPkgPath = Path.GetFileName(sPkgPath)
                 End If
             Else
-                sPkgPath = sPkgPath.Replace(CStr(StringDecoder.DecodeStringAt3674Len4()), "").Replace(CStr(StringDecoder.DecodeStringAt3620Len6()), "").Replace(CStr(StringDecoder.DecodeStringAt2958Len4()), "").Replace(CStr(StringDecoder.DecodeStringAt2852Len6()), "").Replace(CStr(StringDecoder.DecodeStringAt3214Len2()), "").Trim()
+                sPkgPath = sPkgPath.Replace(StringDecoder.DecodeStringAt3674Len4(), "").Replace(StringDecoder.DecodeStringAt3620Len6(), "").Replace(StringDecoder.DecodeStringAt2958Len4(), "").Replace(StringDecoder.DecodeStringAt2852Len6(), "").Replace(StringDecoder.DecodeStringAt3214Len2(), "").Trim()
             End If
 
 
@@ -109,16 +109,16 @@ Public Module DTSToolsHelper
         ' Positions found in the upper-cased copy are used to cut the original string. This relies
         ' on ToUpper keeping the length unchanged. A marker can only match if it is itself upper
         ' case.
-        Dim iStart As Integer = sCommand.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt2442Len14()))
+        Dim iStart As Integer = sCommand.ToUpper.IndexOf(StringDecoder.DecodeStringAt2442Len14())
         Dim iEnd As Integer
 
         If iStart < 0 Then
-            iEnd = sCommand.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt2332Len22()))
+            iEnd = sCommand.ToUpper.IndexOf(StringDecoder.DecodeStringAt2332Len22())
             iStart = iEnd
             If iStart < 0 Then
-                iEnd = sCommand.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt3620Len6()))
+                iEnd = sCommand.ToUpper.IndexOf(StringDecoder.DecodeStringAt3620Len6())
                 If iEnd < 0 Then
-                    iEnd = sCommand.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt3674Len4()))
+                    iEnd = sCommand.ToUpper.IndexOf(StringDecoder.DecodeStringAt3674Len4())
                     If iEnd >= 0 Then
                         Return sCommand.Substring(iEnd)
                     End If
@@ -129,12 +129,12 @@ Public Module DTSToolsHelper
         End If
 
         sCommand = sCommand.Substring(iStart)
-        sCommand = Replace(sCommand, CStr(StringDecoder.DecodeStringAt2018Len14()), "", 1, -1, CompareMethod.Text)
-        sCommand = Replace(sCommand, CStr(StringDecoder.DecodeStringAt1920Len22()), "", 1, -1, CompareMethod.Text)
+        sCommand = Replace(sCommand, StringDecoder.DecodeStringAt2018Len14(), "", 1, -1, CompareMethod.Text)
+        sCommand = Replace(sCommand, StringDecoder.DecodeStringAt1920Len22(), "", 1, -1, CompareMethod.Text)
 
-        iStart = sCommand.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt388Len6()))
+        iStart = sCommand.ToUpper.IndexOf(StringDecoder.DecodeStringAt388Len6())
         If iStart < 0 Then
-            iStart = sCommand.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt48Len6()))
+            iStart = sCommand.ToUpper.IndexOf(StringDecoder.DecodeStringAt48Len6())
         End If
 
         If iStart < 0 Then
@@ -142,11 +142,11 @@ Public Module DTSToolsHelper
         Else
             sCommand = sCommand.Substring(iStart)
             ' The tag now starts the string; the delimiters are looked for after its first character.
-            iEnd = sCommand.IndexOf(CStr(StringDecoder.DecodeStringAt12Len2()), 1)
+            iEnd = sCommand.IndexOf(StringDecoder.DecodeStringAt12Len2(), 1)
             If iEnd < 0 Then
-                iEnd = sCommand.IndexOf(CStr(StringDecoder.DecodeStringAt3214Len2()), 1)
+                iEnd = sCommand.IndexOf(StringDecoder.DecodeStringAt3214Len2(), 1)
                 If iEnd < 0 Then
-                    iEnd = sCommand.IndexOf(CStr(StringDecoder.DecodeStringAt284Len2()), 1)
+                    iEnd = sCommand.IndexOf(StringDecoder.DecodeStringAt284Len2(), 1)
                     If iEnd > 0 Then
                         sCommand = Left(sCommand, iEnd)
                     End If
@@ -180,11 +180,11 @@ Public Module DTSToolsHelper
             ' Searching from iStart + 1 means a delimiter at the tag's own first character cannot
             ' end the segment at length zero. The three delimiters are tried in order, and the
             ' first one found wins.
-            iEnd = cmdLine.IndexOf(CStr(StringDecoder.DecodeStringAt0Len2()), iStart + 1)
+            iEnd = cmdLine.IndexOf(StringDecoder.DecodeStringAt0Len2(), iStart + 1)
             If iEnd < 0 Then
-                iEnd = cmdLine.IndexOf(CStr(StringDecoder.DecodeStringAt3214Len2()), iStart + 1)
+                iEnd = cmdLine.IndexOf(StringDecoder.DecodeStringAt3214Len2(), iStart + 1)
                 If iEnd < 0 Then
-                    iEnd = cmdLine.IndexOf(CStr(StringDecoder.DecodeStringAt284Len2()), iStart + 1)
+                    iEnd = cmdLine.IndexOf(StringDecoder.DecodeStringAt284Len2(), iStart + 1)
                 End If
             End If
 
@@ -223,7 +223,7 @@ Public Module DTSToolsHelper
 
     End Function
     Public Sub PopulateTreeForDTSSQL(ByVal tv As TreeView, ByVal sServer As String, ByVal sUserName As String, ByVal sPassword As String, ByVal bWinAuth As Boolean)
-        PopulatePackageList(tv, True, New ConnectionInfo(sServer, sUserName, sPassword, bWinAuth, CStr(StringDecoder.DecodeStringAt14Len8())), False, Nothing)
+        PopulatePackageList(tv, True, New ConnectionInfo(sServer, sUserName, sPassword, bWinAuth, StringDecoder.DecodeStringAt14Len8()), False, Nothing)
     End Sub
     ''' <summary>
     ''' One node per package stored on the server (latest version only unless bAllVersions), under
@@ -246,14 +246,14 @@ Public Module DTSToolsHelper
         ' The input is upper-cased but the constants are compared exactly, so they only match if
         ' they are stored in upper case. Unmatched text falls back to SkipExistItems. A Nothing
         ' argument throws.
-        If sOption.ToUpper = CStr(StringDecoder.DecodeStringAt810Len32()) Then
+        If sOption.ToUpper = StringDecoder.DecodeStringAt810Len32() Then
             Return WrapperGlobalDef.enumOverwriteOption.SkipExistItems
         End If
 
-        If sOption.ToUpper = CStr(StringDecoder.DecodeStringAt54Len30()) Then
+        If sOption.ToUpper = StringDecoder.DecodeStringAt54Len30() Then
             Return WrapperGlobalDef.enumOverwriteOption.OverwriteItems
         End If
-        If sOption.ToUpper = CStr(StringDecoder.DecodeStringAt3738Len26()) Then
+        If sOption.ToUpper = StringDecoder.DecodeStringAt3738Len26() Then
             Return WrapperGlobalDef.enumOverwriteOption.ReplaceWhenNewer
         End If
         Return WrapperGlobalDef.enumOverwriteOption.SkipExistItems
@@ -263,41 +263,41 @@ Public Module DTSToolsHelper
         ' Empty or Nothing input is replaced by a default ID before matching. Checks run in order
         ' and the first match wins. If nothing matches, the result is AutioMatch.
         If String.IsNullOrEmpty(sTransID) Then
-            sTransID = CStr(StringDecoder.DecodeStringAt3400Len14())
+            sTransID = StringDecoder.DecodeStringAt3400Len14()
         End If
 
 
-        If sTransID.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt3188Len26())) > 0 Then
+        If sTransID.ToUpper.IndexOf(StringDecoder.DecodeStringAt3188Len26()) > 0 Then
             Return WrapperGlobalDef.enumDataPumpTransformation.BinToHexString
         End If
-        If sTransID.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt2456Len46())) > 0 Then
+        If sTransID.ToUpper.IndexOf(StringDecoder.DecodeStringAt2456Len46()) > 0 Then
             Return WrapperGlobalDef.enumDataPumpTransformation.BinToStringFilename
         End If
 
-        If sTransID.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt1978Len40())) > 0 Then
+        If sTransID.ToUpper.IndexOf(StringDecoder.DecodeStringAt1978Len40()) > 0 Then
             Return WrapperGlobalDef.enumDataPumpTransformation.HexStringToBin
         End If
-        If sTransID.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt1080Len36())) > 0 Then
+        If sTransID.ToUpper.IndexOf(StringDecoder.DecodeStringAt1080Len36()) > 0 Then
             Return WrapperGlobalDef.enumDataPumpTransformation.StringFilenameToBin
         End If
 
-        If sTransID.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt158Len34())) > 0 Then
+        If sTransID.ToUpper.IndexOf(StringDecoder.DecodeStringAt158Len34()) > 0 Then
             Return WrapperGlobalDef.enumDataPumpTransformation.StringToDateTime
         End If
 
-        If sTransID.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt3824Len30())) > 0 Then
+        If sTransID.ToUpper.IndexOf(StringDecoder.DecodeStringAt3824Len30()) > 0 Then
             Return WrapperGlobalDef.enumDataPumpTransformation.StringToNumber
         End If
 
-        If sTransID.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt3678Len38())) > 0 Then
+        If sTransID.ToUpper.IndexOf(StringDecoder.DecodeStringAt3678Len38()) > 0 Then
             Return WrapperGlobalDef.enumDataPumpTransformation.TrimString
         End If
 
-        If sTransID.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt2812Len40())) > 0 Then
+        If sTransID.ToUpper.IndexOf(StringDecoder.DecodeStringAt2812Len40()) > 0 Then
             Return WrapperGlobalDef.enumDataPumpTransformation.ConvertToString
         End If
 
-        If sTransID.ToUpper.IndexOf(CStr(StringDecoder.DecodeStringAt2032Len36())) > 0 Then
+        If sTransID.ToUpper.IndexOf(StringDecoder.DecodeStringAt2032Len36()) > 0 Then
             Return WrapperGlobalDef.enumDataPumpTransformation.UpperCaseAllStrings
         End If
 
@@ -314,17 +314,17 @@ Public Module DTSToolsHelper
 
         Try
 
-            sSQLCommand = sSQLCommand & CStr(StringDecoder.DecodeStringAt1446Len272())
-            sSQLCommand = sSQLCommand & CStr(StringDecoder.DecodeStringAt588Len208())
-            sSQLCommand = sSQLCommand & CStr(StringDecoder.DecodeStringAt1116Len276())
-            sSQLCommand = sSQLCommand & CStr(StringDecoder.DecodeStringAt192Len196())
-            sSQLCommand = sSQLCommand & CStr(StringDecoder.DecodeStringAt1392Len54())
-            sSQLCommand = sSQLCommand & CStr(StringDecoder.DecodeStringAt4Len44())
-            sSQLCommand = sSQLCommand & CStr(StringDecoder.DecodeStringAt3626Len48())
-            sSQLCommand = sSQLCommand & CStr(StringDecoder.DecodeStringAt2554Len258())
-            sSQLCommand = sSQLCommand & CStr(StringDecoder.DecodeStringAt2226Len106())
-            sSQLCommand = sSQLCommand & CStr(StringDecoder.DecodeStringAt3026Len62())
-            sSQLCommand = sSQLCommand & CStr(StringDecoder.DecodeStringAt3414Len206())
+            sSQLCommand = sSQLCommand & StringDecoder.DecodeStringAt1446Len272()
+            sSQLCommand = sSQLCommand & StringDecoder.DecodeStringAt588Len208()
+            sSQLCommand = sSQLCommand & StringDecoder.DecodeStringAt1116Len276()
+            sSQLCommand = sSQLCommand & StringDecoder.DecodeStringAt192Len196()
+            sSQLCommand = sSQLCommand & StringDecoder.DecodeStringAt1392Len54()
+            sSQLCommand = sSQLCommand & StringDecoder.DecodeStringAt4Len44()
+            sSQLCommand = sSQLCommand & StringDecoder.DecodeStringAt3626Len48()
+            sSQLCommand = sSQLCommand & StringDecoder.DecodeStringAt2554Len258()
+            sSQLCommand = sSQLCommand & StringDecoder.DecodeStringAt2226Len106()
+            sSQLCommand = sSQLCommand & StringDecoder.DecodeStringAt3026Len62()
+            sSQLCommand = sSQLCommand & StringDecoder.DecodeStringAt3414Len206()
 
             connObj = GetDBConnection(oConnInfo.SqlConnectionString(False))
             cmdObj = GetDBCommand(connObj, sSQLCommand, CommandType.Text)
@@ -337,10 +337,10 @@ Public Module DTSToolsHelper
                     ' row's ID.
                     strTmpPkgID = ""
 
-                    objRow.Item(CStr(StringDecoder.DecodeStringAt1516Len22())) = _
-                        GetDTSPkgNameFromCmdLine(GetString(objRow.Item(CStr(StringDecoder.DecodeStringAt1306Len14()))).Trim(), strTmpPkgID)
+                    objRow.Item(StringDecoder.DecodeStringAt1516Len22()) = _
+                        GetDTSPkgNameFromCmdLine(GetString(objRow.Item(StringDecoder.DecodeStringAt1306Len14())).Trim(), strTmpPkgID)
 
-                    objRow.Item(CStr(StringDecoder.DecodeStringAt554Len4())) = strTmpPkgID
+                    objRow.Item(StringDecoder.DecodeStringAt554Len4()) = strTmpPkgID
 
                 Catch ex As Exception
                 End Try
@@ -364,7 +364,7 @@ Public Module DTSToolsHelper
         End If
 
         Select Case sTaskID.ToUpper
-            Case CStr(StringDecoder.DecodeStringAt2502Len52()), CStr(StringDecoder.DecodeStringAt1942Len36()), CStr(StringDecoder.DecodeStringAt1042Len38())
+            Case StringDecoder.DecodeStringAt2502Len52(), StringDecoder.DecodeStringAt1942Len36(), StringDecoder.DecodeStringAt1042Len38()
                 Return WrapperGlobalDef.enumMigrateOption.ManualMigrate
             Case Else
                 Return WrapperGlobalDef.enumMigrateOption.NoSupport
@@ -377,25 +377,25 @@ Public Module DTSToolsHelper
         ' A Nothing task ID throws here. Unknown IDs return False.
         Select Case sTaskID.ToUpper
 
-            Case CStr(StringDecoder.DecodeStringAt88Len34()), CStr(StringDecoder.DecodeStringAt88Len34()), CStr(StringDecoder.DecodeStringAt3136Len48())
+            Case StringDecoder.DecodeStringAt88Len34(), StringDecoder.DecodeStringAt88Len34(), StringDecoder.DecodeStringAt3136Len48()
                 Return True
 
-            Case CStr(StringDecoder.DecodeStringAt3094Len42()), CStr(StringDecoder.DecodeStringAt2186Len40()), CStr(StringDecoder.DecodeStringAt1770Len34())
+            Case StringDecoder.DecodeStringAt3094Len42(), StringDecoder.DecodeStringAt2186Len40(), StringDecoder.DecodeStringAt1770Len34()
                 Return True
 
-            Case CStr(StringDecoder.DecodeStringAt842Len20()), CStr(StringDecoder.DecodeStringAt394Len30()), CStr(StringDecoder.DecodeStringAt3938Len44())
+            Case StringDecoder.DecodeStringAt842Len20(), StringDecoder.DecodeStringAt394Len30(), StringDecoder.DecodeStringAt3938Len44()
                 Return True
 
-            Case CStr(StringDecoder.DecodeStringAt3324Len64()), CStr(StringDecoder.DecodeStringAt2068Len70()), CStr(StringDecoder.DecodeStringAt3854Len64())
+            Case StringDecoder.DecodeStringAt3324Len64(), StringDecoder.DecodeStringAt2068Len70(), StringDecoder.DecodeStringAt3854Len64()
                 Return True
 
-            Case CStr(StringDecoder.DecodeStringAt3764Len60()), CStr(StringDecoder.DecodeStringAt2962Len64()), CStr(StringDecoder.DecodeStringAt864Len38())
+            Case StringDecoder.DecodeStringAt3764Len60(), StringDecoder.DecodeStringAt2962Len64(), StringDecoder.DecodeStringAt864Len38()
                 Return True
 
-            Case CStr(StringDecoder.DecodeStringAt864Len56()), CStr(StringDecoder.DecodeStringAt3982Len50()), CStr(StringDecoder.DecodeStringAt3260Len58())
+            Case StringDecoder.DecodeStringAt864Len56(), StringDecoder.DecodeStringAt3982Len50(), StringDecoder.DecodeStringAt3260Len58()
                 Return True
 
-            Case CStr(StringDecoder.DecodeStringAt2138Len48()), CStr(StringDecoder.DecodeStringAt1718Len52()), CStr(StringDecoder.DecodeStringAt122Len36())
+            Case StringDecoder.DecodeStringAt2138Len48(), StringDecoder.DecodeStringAt1718Len52(), StringDecoder.DecodeStringAt122Len36()
                 Return True
 
             Case Else
@@ -412,10 +412,10 @@ Public Module DTSToolsHelper
         ' AppendLine ends each line with Environment.NewLine, and scripts are joined with no extra
         ' separator. An empty list returns "".
         For Each oScript As String In oAxScripts
-            Dim lines As String() = Split(oScript, CStr(StringDecoder.DecodeStringAt44Len4()))
+            Dim lines As String() = Split(oScript, StringDecoder.DecodeStringAt44Len4())
             For Each currentLine As String In lines
 
-                sb.AppendLine(Replace(currentLine, CStr(StringDecoder.DecodeStringAt3716Len22()), CStr(StringDecoder.DecodeStringAt3388Len8())))
+                sb.AppendLine(Replace(currentLine, StringDecoder.DecodeStringAt3716Len22(), StringDecoder.DecodeStringAt3388Len8()))
 
 
             Next
