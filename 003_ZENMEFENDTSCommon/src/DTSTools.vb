@@ -16,22 +16,22 @@ Public Class DTSTools
         Dim iPackagesCopied As Integer
         StopTransfer = False
         Dim arrPkgNames As New ArrayList
-        Dim bExists As Boolean
+        Dim bWritePackage As Boolean
         Dim sPkgInfo As String
-        Dim sCopyText As String = ""
+        Dim sPkgPassword As String = ""
         Dim iTotalTransfered As Integer = 0
-        Dim target As TreeNode
+        Dim oSourceNode As TreeNode
         'NOTE -- when copying a package to a file, we want to use the filename *minus *the extension 
         StopTransfer = False
         Try
             ' Selections are processed from last to first, while iTotalTransfered still counts up
             ' from 1 for the progress text.
             For i As Integer = ArrSelectedPackages.Count - 1 To 0 Step -1
-                sCopyText = ""
-                target = DirectCast(ArrSelectedPackages(i), TreeNode)
-                Dim sPkgName As String = target.Text
-                Dim bIsFolder As Boolean = ZENMEFEN.Common.ControlsHelper.IsFolderOrDriveNode(target)
-                Dim sPkgPath As String = CStr(target.Tag)
+                sPkgPassword = ""
+                oSourceNode = DirectCast(ArrSelectedPackages(i), TreeNode)
+                Dim sPkgName As String = oSourceNode.Text
+                Dim bIsFolder As Boolean = ZENMEFEN.Common.ControlsHelper.IsFolderOrDriveNode(oSourceNode)
+                Dim sPkgPath As String = CStr(oSourceNode.Tag)
 
                 ' StopTransfer is only checked here, before each package starts. Answering No
                 ' continues the loop, and because the flag stays True the question is asked again
@@ -41,7 +41,7 @@ Public Class DTSTools
                         Exit For
                     End If
                 End If
-                bExists = True
+                bWritePackage = True
                 ' Folder nodes are counted too, so with 5 selected nodes the third one reports "3
                 ' of 5" even when earlier nodes were folders.
                 iTotalTransfered += 1
@@ -65,14 +65,14 @@ Public Class DTSTools
                         sSourcePath = sPkgPath
                         oPkg = LoadDTSPackage(SourceConnInfo.IsFileConnection, sPkgPath, SourceConnInfo.DataSource, _
                             SourceConnInfo.UserName, SourceConnInfo.Password, SourceConnInfo.UseWindowsAuthentication, _
-                            sPkgName, "", sCopyText)
+                            sPkgName, "", sPkgPassword)
                     Else
                         ' Server packages are loaded by name. sPkgPath is cleared so the file
                         ' branches never use it as a path.
                         sPkgPath = ""
                         oPkg = LoadDTSPackage(SourceConnInfo.IsFileConnection, sPkgPath, SourceConnInfo.DataSource, _
                             SourceConnInfo.UserName, SourceConnInfo.Password, SourceConnInfo.UseWindowsAuthentication, _
-                            sPkgName, "", sCopyText)
+                            sPkgName, "", sPkgPassword)
                         ' For a server source, sSourcePath holds the package name. It is later
                         ' compared with sNewPkgName to decide whether the source node is removed.
                         sSourcePath = oPkg.Name
@@ -116,27 +116,27 @@ Public Class DTSTools
                         sNewPkgName = sPkgName
                         sNewTargetPkgPath = sPkgName
                     End If
-                    ' From here bExists means "write the package". It is True when the target is
+                    ' From here bWritePackage means "write the package". It is True when the target is
                     ' absent, or present and allowed by the prompt or OW_YES. Any other option
                     ' skips the write.
                     If bPkgExists = True Then
                         'determine overwrite options.
                         If iOverwrite = WrapperGlobalDef.enumOverwriteOption.OW_PROMPT Then
                             If MsgBox(sPkgName & WrapperGlobalDef.OVERWRITE_PACKAGE_EXISTS_LINE2, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                                bExists = True
+                                bWritePackage = True
                             Else
-                                bExists = False
+                                bWritePackage = False
                             End If
                         ElseIf iOverwrite = WrapperGlobalDef.enumOverwriteOption.OW_YES Then
-                            bExists = True
+                            bWritePackage = True
                         Else
-                            bExists = False
+                            bWritePackage = False
                         End If
                     Else
-                        bExists = True
+                        bWritePackage = True
                     End If
                     Try
-                        If bExists = True Then
+                        If bWritePackage = True Then
                             RaiseEvent Information(Me, _
                                 sPkgInfo & WrapperGlobalDef.EVENT_PERFORMING_COPY & Path.GetFileName(sPkgName) & WrapperGlobalDef.EVENT_PRE_PATH)
                             'perform copy, transfer
@@ -146,7 +146,7 @@ Public Class DTSTools
                                 Else
                                     ' File to server: the package is saved under its internal
                                     ' name, not the file name.
-                                    SaveDTSPackage(oPkg, TargetConnInfo.IsFileConnection, oPkg.Name, TargetConnInfo.DataSource, TargetConnInfo.UserName, TargetConnInfo.Password, TargetConnInfo.UseWindowsAuthentication, sCopyText)
+                                    SaveDTSPackage(oPkg, TargetConnInfo.IsFileConnection, oPkg.Name, TargetConnInfo.DataSource, TargetConnInfo.UserName, TargetConnInfo.Password, TargetConnInfo.UseWindowsAuthentication, sPkgPassword)
                                 End If
                             Else
                                 Dim sPkgNameForTargetPath As String = sPkgName & StringDecoder.DecodeStringAt798Len8()
@@ -154,12 +154,12 @@ Public Class DTSTools
                                     SaveDTSPackage(oPkg, TargetConnInfo.IsFileConnection, _
                                        Path.Combine(TargetConnInfo.DataSource, sPkgNameForTargetPath), _
                                     TargetConnInfo.DataSource, TargetConnInfo.UserName, TargetConnInfo.Password, _
-                                    TargetConnInfo.UseWindowsAuthentication, sCopyText)
+                                    TargetConnInfo.UseWindowsAuthentication, sPkgPassword)
                                 Else
                                     SaveDTSPackage(oPkg, TargetConnInfo.IsFileConnection, _
                                          oPkg.Name, _
                                         TargetConnInfo.DataSource, TargetConnInfo.UserName, TargetConnInfo.Password, _
-                                        TargetConnInfo.UseWindowsAuthentication, sCopyText)
+                                        TargetConnInfo.UseWindowsAuthentication, sPkgPassword)
                                 End If
                             End If
                         End If
@@ -173,14 +173,14 @@ Public Class DTSTools
                             End If
                         End If
                         ' removing package after successful copy
-                        Select Case bExists AndAlso iClipboardAction = ZENMEFEN.Common.enumClipBoardAction.CA_Cut
+                        Select Case bWritePackage AndAlso iClipboardAction = ZENMEFEN.Common.enumClipBoardAction.CA_Cut
                             Case True
                                 If SourceConnInfo.IsFileConnection = True Then
                                     File.Delete(sPkgPath)
                                     ' The tree node is removed only when the target path differs
                                     ' from the source path.
                                     If sPkgPath <> sNewTargetPkgPath Then
-                                        target.Remove()
+                                        oSourceNode.Remove()
                                     End If
                                 Else
                                     ' The package and its node are removed when the name changed
@@ -192,13 +192,13 @@ Public Class DTSTools
                                         DeleteDTSPackage(oPkg, SourceConnInfo.DataSource, SourceConnInfo.UserName, SourceConnInfo.Password, SourceConnInfo.UseWindowsAuthentication)
                                         'itis unzero if  this was a file
                                         'or the pakage was deleted from a different server
-                                        target.Remove()
+                                        oSourceNode.Remove()
                                     End If
                                 End If
 
                         End Select
                         ' Only packages actually written are counted.
-                        If bExists Then iPackagesCopied += 1
+                        If bWritePackage Then iPackagesCopied += 1
                     Catch ex As Exception
                         'this must be from file
                         RaiseEvent Information(Me, WrapperGlobalDef.ERROR_COULD_NOT_PUT_PACKAGE_TEXT & sPkgName & WrapperGlobalDef.ERROR_COULD_NOT_PUT_PACKAGE_LINE2 & ex.Message)
@@ -219,7 +219,7 @@ Public Class DTSTools
     End Function
 
     ''' <summary>
-    ''' Tag holds the path, which TransferDTSPackages reads back with CStr(target.Tag). The same
+    ''' Tag holds the path, which TransferDTSPackages reads back with CStr(oSourceNode.Tag). The same
     ''' image key is used for the normal and the selected state.
     ''' </summary>
     Public Function AddPackageNode(ByVal oNodes As TreeNodeCollection, ByVal sPkgName As String, ByVal sPath As String, Optional ByVal sImageKey As String = "dts") As TreeNode
@@ -264,7 +264,7 @@ Public Class DTSTools
 
     ''' <summary>
     ''' sDTSPackagePassword is ByRef, so a password the user types comes back to the caller.
-    ''' TransferDTSPackages passes sCopyText and later saves the copy with that same package
+    ''' TransferDTSPackages passes sPkgPassword and later saves the copy with that same package
     ''' password.
     ''' </summary>
     Public Shared Function LoadDTSPackage(ByVal bFromFileSystem As Boolean, ByVal sDTSFilePath As String, ByVal sDTSServer As String, ByVal sDTSUserName As String, ByVal sDTSPassword As String, ByVal bUseWindowsAuthentication As Boolean, ByVal sDTSPackageName As String, ByVal sDTSPackageVersion As String, ByRef sDTSPackagePassword As String) As DTS.Package2
