@@ -75,12 +75,12 @@ Public Module DTSToolsHelper
             ' Lookup order matters. The first tag pair gives the name directly. Only when it is
             ' empty are the ID tags read into sPkgID and then the second tag pair used. So sPkgID
             ' stays untouched whenever the first lookup succeeds.
-            sPkgPath = GetDTSPkgNameFromCmdLine(FullCommand, StringDecoder.DecodeStringAt3674Len4(), StringDecoder.DecodeStringAt3620Len6())
+            sPkgPath = GetTaggedSegment(FullCommand, StringDecoder.DecodeStringAt3674Len4(), StringDecoder.DecodeStringAt3620Len6())
             If String.IsNullOrEmpty(sPkgPath) Then
-                sPkgID = GetDTSPkgNameFromCmdLine(FullCommand, StringDecoder.DecodeStringAt3396Len4(), StringDecoder.DecodeStringAt3318Len6())
+                sPkgID = GetTaggedSegment(FullCommand, StringDecoder.DecodeStringAt3396Len4(), StringDecoder.DecodeStringAt3318Len6())
                 sPkgID = sPkgID.Replace(StringDecoder.DecodeStringAt3396Len4(), "").Replace(StringDecoder.DecodeStringAt3318Len6(), "").Replace(StringDecoder.DecodeStringAt3214Len2(), "").Replace(StringDecoder.DecodeStringAt796Len2(), "").Replace(StringDecoder.DecodeStringAt586Len2(), "").Trim()
                 If String.IsNullOrEmpty(sPkgPath) Then
-                    sPkgPath = GetDTSPkgNameFromCmdLine(FullCommand, StringDecoder.DecodeStringAt3184Len4(), StringDecoder.DecodeStringAt3088Len6())
+                    sPkgPath = GetTaggedSegment(FullCommand, StringDecoder.DecodeStringAt3184Len4(), StringDecoder.DecodeStringAt3088Len6())
                     sPkgPath = sPkgPath.Replace(StringDecoder.DecodeStringAt3184Len4(), "").Replace(StringDecoder.DecodeStringAt3088Len6(), "").Replace(StringDecoder.DecodeStringAt3214Len2(), "").Replace(StringDecoder.DecodeStringAt796Len2(), "").Replace(StringDecoder.DecodeStringAt586Len2(), "").Trim()
                     ' Keeps only the part after the last directory separator. For example,
                     ' "C:\pkgs\Load.dts" becomes "Load.dts".
@@ -163,7 +163,7 @@ Public Module DTSToolsHelper
     ''' with Replace. For example, a tag at index 10 with a delimiter at 25 yields 15 characters
     ''' starting at index 10.
     ''' </summary>
-    Private Function GetDTSPkgNameFromCmdLine(ByVal cmdLine As String,
+    Private Function GetTaggedSegment(ByVal cmdLine As String,
                                               ByVal StartTag As String, ByVal AlternateTag As String) As String
 
         Dim iStart, iEnd As Integer
