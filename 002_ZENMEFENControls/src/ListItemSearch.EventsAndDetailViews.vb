@@ -30,13 +30,13 @@ Partial Public Class ListItemSearch
         ' Pass False for ShowHideCheckBox to switch the view without changing chkJobDetail.
         If ShowHideCheckBox Then Me.chkJobDetail.Checked = bVisible
         If bVisible = False Then
-            Me.ArrangeDetailControls()
+            Me.RemoveJobColumns()
         Else
-            Me.ResizeJobColumns()
+            Me.AddJobColumns()
         End If
     End Sub
 
-    Private Sub UpdateDetailScroll(ByVal bShow As Boolean)
+    Private Sub ShowLocationColumn(ByVal bShow As Boolean)
         If bShow = False Then
             ' Removes the column only when it is present, so a call with False on a view without
             ' it does nothing.
@@ -44,7 +44,7 @@ Partial Public Class ListItemSearch
                 Me.lvItemsSelected.Columns.Remove(Me.lvColLocation)
             End If
         Else
-            ' Returns early when the progress column is already in the list, so repeated calls
+            ' Returns early when the location column is already in the list, so repeated calls
             ' with True never add it twice.
             If Me.lvItemsSelected.Columns.IndexOf(Me.lvColLocation) >= 0 Then Exit Sub
             Dim index As Integer = Me.lvItemsSelected.Columns.Add(Me.lvColLocation)
@@ -65,13 +65,13 @@ Partial Public Class ListItemSearch
     Public Sub ShowHideMigrationDetail(ByVal bVisible As Boolean, Optional ByVal ShowHideCheckBox As Boolean = True)
         If ShowHideCheckBox Then Me.chkShowLastMigation.Checked = bVisible
         If bVisible = False Then
-            Me.PositionJobDetail()
+            Me.RemoveMigrationColumns()
         Else
-            Me.ResizeMigrationColumns()
+            Me.AddMigrationColumns()
         End If
     End Sub
 
-    Private Sub ArrangeDetailControls()
+    Private Sub RemoveJobColumns()
         ' The four columns are removed together, and only the first one's presence is checked for
         ' all of them. After one removal, later calls do nothing.
         If Not (Me.lvItemsSelected.Columns.IndexOf(Me.lvColLastExecDate) < 0) Then

@@ -7,7 +7,7 @@ Partial Public Class ListItemSearch
     ''' Adds the four job columns only once; their order (date, name, time, type) must match the
     ''' order in which RefreshListItems appends job sub-items to each row.
     ''' </summary>
-    Private Sub ResizeJobColumns()
+    Private Sub AddJobColumns()
         If Me.lvItemsSelected.Columns.IndexOf(Me.lvColLastExecDate) < 0 Then
             Dim iIndex As Integer = Me.lvItemsSelected.Columns.Add(Me.lvColLastExecDate)
             Me.lvItemsSelected.Columns(iIndex).Width = 100
@@ -24,7 +24,7 @@ Partial Public Class ListItemSearch
     ''' Removes both migration columns together; the presence of lvColLastMigrated stands for the
     ''' pair.
     ''' </summary>
-    Private Sub PositionJobDetail()
+    Private Sub RemoveMigrationColumns()
         If Me.lvItemsSelected.Columns.IndexOf(Me.lvColLastMigrated) >= 0 Then
             Me.lvItemsSelected.Columns.Remove(Me.lvColLastMigrated)
             Me.lvItemsSelected.Columns.Remove(Me.lvColLastMigrationStatus)
@@ -34,7 +34,7 @@ Partial Public Class ListItemSearch
     ''' <summary>
     ''' Adds the migration columns only once, guarded by lvColLastMigrated being absent.
     ''' </summary>
-    Private Sub ResizeMigrationColumns()
+    Private Sub AddMigrationColumns()
         If Me.lvItemsSelected.Columns.IndexOf(Me.lvColLastMigrated) < 0 Then
             Dim iIndex As Integer = Me.lvItemsSelected.Columns.Add(Me.lvColLastMigrated)
             Me.lvItemsSelected.Columns(iIndex).Width = 100
@@ -62,7 +62,7 @@ Partial Public Class ListItemSearch
         Set(ByVal oValue As System.Windows.Forms.Control)
             Me._hostControl = oValue
             ' Assigning a host also ensures the job columns exist.
-            Me.ResizeJobColumns()
+            Me.AddJobColumns()
         End Set
     End Property
 
@@ -89,7 +89,7 @@ Partial Public Class ListItemSearch
                 Me.ShowHideMigrationDetail(False, False)
             End If
 
-            Me.UpdateDetailScroll(Me.SupportMultiLocation)
+            Me.ShowLocationColumn(Me.SupportMultiLocation)
 
             ' CheckItemsByPackage resets _isLoading in its own Finally, so when bLoadCheckedItems
             ' is True the flag is already False before this refresh ends.
