@@ -154,19 +154,19 @@ Partial Public Class ListItemSearch
 
     Public Property SelectedColor() As Color
         Get
-            Return Me._highlightColor
+            Return Me._selectedColor
         End Get
         Set(ByVal Value As Color)
-            Me._highlightColor = Value
+            Me._selectedColor = Value
         End Set
     End Property
 
     Public Property UnSelectedColor() As Color
         Get
-            Return Me._backColor
+            Return Me._unSelectedColor
         End Get
         Set(ByVal Value As Color)
-            Me._backColor = Value
+            Me._unSelectedColor = Value
         End Set
     End Property
 
@@ -263,10 +263,10 @@ Partial Public Class ListItemSearch
 
     Public Sub ResetSorting()
 
-        ' Only the header image and the sorter are reset; _selectedIndex keeps its value, so the
+        ' Only the header image and the sorter are reset; _sortColumnIndex keeps its value, so the
         ' next click on that column toggles direction.
-        If Me._selectedIndex >= 0 Then
-            DirectCast(Me.lvItemsSelected.Columns.Item(Me._selectedIndex), ColumnHeader).ImageKey = LImportServices.GetMessageById(2)
+        If Me._sortColumnIndex >= 0 Then
+            DirectCast(Me.lvItemsSelected.Columns.Item(Me._sortColumnIndex), ColumnHeader).ImageKey = LImportServices.GetMessageById(2)
             Me.lvItemsSelected.ListViewItemSorter = Nothing
         End If
 
@@ -280,14 +280,14 @@ Partial Public Class ListItemSearch
             ' Keeps OnItemChecked from reacting to any check events raised while the rows are
             ' reordered.
             Me._isLoading = True
-            If Me._selectedIndex >= 0 Then DirectCast(lv.Columns.Item(Me._selectedIndex), ColumnHeader).ImageKey = LImportServices.GetMessageById(2)
+            If Me._sortColumnIndex >= 0 Then DirectCast(lv.Columns.Item(Me._sortColumnIndex), ColumnHeader).ImageKey = LImportServices.GetMessageById(2)
 
             lv.SuspendLayout()
 
             ' A click on a new column always starts ascending; a repeated click on the same column
             ' toggles between ascending and descending.
-            If e.Column <> Me._selectedIndex Then
-                Me._selectedIndex = e.Column
+            If e.Column <> Me._sortColumnIndex Then
+                Me._sortColumnIndex = e.Column
                 lv.Sorting = SortOrder.Ascending
                 DirectCast(lv.Columns.Item(e.Column), ColumnHeader).ImageKey = LImportServices.GetMessageById(0)
             Else
@@ -303,7 +303,7 @@ Partial Public Class ListItemSearch
 
             ' Assigning ListViewItemSorter re-sorts the list with the new comparer. Column 0 is
             ' the only one that passes True.
-            If Me._selectedIndex = 0 Then
+            If Me._sortColumnIndex = 0 Then
                 lv.ListViewItemSorter = New ListViewItemComparer(e.Column, lv.Sorting, True)
             Else
                 lv.ListViewItemSorter = New ListViewItemComparer(e.Column, lv.Sorting, False)

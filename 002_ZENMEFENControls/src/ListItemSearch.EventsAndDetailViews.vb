@@ -13,10 +13,10 @@ Partial Public Class ListItemSearch
 
     Public Property SupportMultiLocation As Boolean
         Get
-            Return _isFiltering
+            Return _supportMultiLocation
         End Get
         Set(ByVal value As Boolean)
-            _isFiltering = value
+            _supportMultiLocation = value
         End Set
     End Property
 #End Region

@@ -62,14 +62,14 @@ Imports System.ComponentModel
     Private _items As New ZENMEFEN.Common.ListItemCollection
     Private _checkedItems As New ZENMEFEN.Common.ListItemCollection
     Private _filteredItems As New ZENMEFEN.Common.ListItemCollection
-    Private _isFiltering As Boolean
+    Private _supportMultiLocation As Boolean
     Private _isLoading As Boolean
-    Private _highlightColor As Color = Color.LightGreen
-    Private _backColor As Color = Color.White
+    Private _selectedColor As Color = Color.LightGreen
+    Private _unSelectedColor As Color = Color.White
     ''' <summary>
-    ''' Starts at -1, meaning no item is selected yet.
+    ''' Starts at -1, meaning no column is sorted yet.
     ''' </summary>
-    Private _selectedIndex As Integer = -1
+    Private _sortColumnIndex As Integer = -1
     Private _jobTable As DataTable
     Private _migrationTable As DataTable
     Private _pendingItems As ArrayList
