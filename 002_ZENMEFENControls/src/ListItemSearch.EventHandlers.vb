@@ -117,7 +117,7 @@ Partial Public Class ListItemSearch
 
     End Sub
 
-    Private Sub RebuildListItems(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSelectAll.Click
+    Private Sub CheckAllItems(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSelectAll.Click
 
         Try
             ' Both lists are cleared first, so every row is added exactly once, with no duplicate
@@ -324,7 +324,7 @@ Partial Public Class ListItemSearch
 
 #Region "ListView Filter Controls"
 
-    Private Sub ApplyFilter2(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdFilter.Click
+    Private Sub OnFilterClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdFilter.Click
 
         Try
             Me.ApplyFilter()

@@ -235,7 +235,7 @@ Imports System.ComponentModel
     ''' </summary>
     Public WriteOnly Property AllItemsChecked() As Boolean
         Set(ByVal value As Boolean)
-            If value Then Me.RebuildListItems(Me, EventArgs.Empty) Else Me.UncheckAllItems(Me, EventArgs.Empty)
+            If value Then Me.CheckAllItems(Me, EventArgs.Empty) Else Me.UncheckAllItems(Me, EventArgs.Empty)
         End Set
     End Property
 
