@@ -69,12 +69,12 @@ Partial Public Class ListItemSearch
     Public Sub RefreshListItems(Optional ByVal bClearCheckedItemList As Boolean = False, Optional ByVal oDTScheduledPkgList As DataTable = Nothing, Optional ByVal oPkgGUIDList As ArrayList = Nothing, Optional ByVal oMigratedPkgList As DataTable = Nothing, Optional ByVal bLoadCheckedItems As Boolean = False)
 
         Dim oListViewItem As ListViewItem = Nothing
-        Dim oSubItem As ListViewItem.ListViewSubItem = Nothing
-        Dim oSubItem1 As ListViewItem.ListViewSubItem = Nothing
-        Dim oSubItem2 As ListViewItem.ListViewSubItem = Nothing
-        Dim oSubItem3 As ListViewItem.ListViewSubItem = Nothing
-        Dim oSubItem4 As ListViewItem.ListViewSubItem = Nothing
-        Dim oSubItem5 As ListViewItem.ListViewSubItem = Nothing
+        Dim oNameSubItem As ListViewItem.ListViewSubItem = Nothing
+        Dim oLocationSubItem As ListViewItem.ListViewSubItem = Nothing
+        Dim oNextRunDateSubItem As ListViewItem.ListViewSubItem = Nothing
+        Dim oJobNameSubItem As ListViewItem.ListViewSubItem = Nothing
+        Dim oNextRunTimeSubItem As ListViewItem.ListViewSubItem = Nothing
+        Dim oJobTypeSubItem As ListViewItem.ListViewSubItem = Nothing
 
         Try
             If Me.IsJobDetailVisible Then
@@ -152,17 +152,17 @@ Partial Public Class ListItemSearch
                     ' SubItems(0) holds the item's own text, so the display name is always
                     ' SubItems(1). Later matching in this method and in CheckItemsByPackage relies
                     ' on that.
-                    oSubItem = oListViewItem.SubItems.Add(oInfo.DisplayName)
+                    oNameSubItem = oListViewItem.SubItems.Add(oInfo.DisplayName)
                     If Me.SupportMultiLocation Then
-                        oSubItem1 = oListViewItem.SubItems.Add(oInfo.ConnectionInfo.DataSource)
+                        oLocationSubItem = oListViewItem.SubItems.Add(oInfo.ConnectionInfo.DataSource)
                     End If
                     oListViewItem.Tag = oInfo.ConnectionInfo
                     bInFilteredPackages = True
                 ElseIf String.IsNullOrEmpty(Me.SearchColumnValue) Then
                     oListViewItem = New ListViewItem
-                    oSubItem = oListViewItem.SubItems.Add(oInfo.DisplayName)
+                    oNameSubItem = oListViewItem.SubItems.Add(oInfo.DisplayName)
                     If Me.SupportMultiLocation Then
-                        oSubItem1 = oListViewItem.SubItems.Add(oInfo.ConnectionInfo.DataSource)
+                        oLocationSubItem = oListViewItem.SubItems.Add(oInfo.ConnectionInfo.DataSource)
                     End If
                     oListViewItem.Tag = oInfo.ConnectionInfo
                     bInFilteredPackages = True
@@ -173,10 +173,10 @@ Partial Public Class ListItemSearch
                 ' row exists in the list while its job text is still empty.
                 If Me.chkJobDetail.Checked AndAlso oListViewItem IsNot Nothing Then
                     bInScheduledPackages = True
-                    oSubItem2 = oListViewItem.SubItems.Add("")
-                    oSubItem3 = oListViewItem.SubItems.Add("")
-                    oSubItem4 = oListViewItem.SubItems.Add("")
-                    oSubItem5 = oListViewItem.SubItems.Add("")
+                    oNextRunDateSubItem = oListViewItem.SubItems.Add("")
+                    oJobNameSubItem = oListViewItem.SubItems.Add("")
+                    oNextRunTimeSubItem = oListViewItem.SubItems.Add("")
+                    oJobTypeSubItem = oListViewItem.SubItems.Add("")
                 End If
 
                 If bInFilteredPackages = True Then
@@ -221,10 +221,10 @@ Partial Public Class ListItemSearch
                         ' Dates, times and types have only a trailing separator, so TrimEnd is
                         ' enough. Job names also have the leading one, hence Trim. Each remaining
                         ' separator is then padded on both sides.
-                        oSubItem2.Text = sNextRunDates.TrimEnd(sSeparator.ToCharArray()).Replace(sSeparator, CStr(ResourceLookup.StringTable.ReadEntry66()) & sSeparator & CStr(ResourceLookup.StringTable.ReadEntry66()))
-                        oSubItem3.Text = sJobNames.Trim(sSeparator.ToCharArray()).Replace(sSeparator, CStr(ResourceLookup.StringTable.ReadEntry66()) & sSeparator & CStr(ResourceLookup.StringTable.ReadEntry66()))
-                        oSubItem4.Text = sNextRunTimes.TrimEnd(sSeparator.ToCharArray()).Replace(sSeparator, CStr(ResourceLookup.StringTable.ReadEntry66()) & sSeparator & CStr(ResourceLookup.StringTable.ReadEntry66()))
-                        oSubItem5.Text = sNextRunTypes.TrimEnd(sSeparator.ToCharArray()).Replace(sSeparator, CStr(ResourceLookup.StringTable.ReadEntry66()) & sSeparator & CStr(ResourceLookup.StringTable.ReadEntry66()))
+                        oNextRunDateSubItem.Text = sNextRunDates.TrimEnd(sSeparator.ToCharArray()).Replace(sSeparator, CStr(ResourceLookup.StringTable.ReadEntry66()) & sSeparator & CStr(ResourceLookup.StringTable.ReadEntry66()))
+                        oJobNameSubItem.Text = sJobNames.Trim(sSeparator.ToCharArray()).Replace(sSeparator, CStr(ResourceLookup.StringTable.ReadEntry66()) & sSeparator & CStr(ResourceLookup.StringTable.ReadEntry66()))
+                        oNextRunTimeSubItem.Text = sNextRunTimes.TrimEnd(sSeparator.ToCharArray()).Replace(sSeparator, CStr(ResourceLookup.StringTable.ReadEntry66()) & sSeparator & CStr(ResourceLookup.StringTable.ReadEntry66()))
+                        oJobTypeSubItem.Text = sNextRunTypes.TrimEnd(sSeparator.ToCharArray()).Replace(sSeparator, CStr(ResourceLookup.StringTable.ReadEntry66()) & sSeparator & CStr(ResourceLookup.StringTable.ReadEntry66()))
                     End If
                 End If
 
