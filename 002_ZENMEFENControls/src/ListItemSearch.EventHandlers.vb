@@ -29,7 +29,7 @@ Partial Public Class ListItemSearch
 
                 'look for an existing entry (can occur after copy/remove of selected items)
                 For iRowIndex = Me._checkedItems.Count - 1 To 0 Step -1
-                    oListItem = CType(Me._checkedItems.Item(iRowIndex), ListItem)
+                    oListItem = Me._checkedItems.Item(iRowIndex)
                     If oListItem.Text.ToUpper() = e.Item.SubItems.Item(1).Text.ToUpper() Then
                         bCheckAllSelected = True
                         ' A case-insensitive match by text means the item is already tracked. The
@@ -52,7 +52,7 @@ Partial Public Class ListItemSearch
 
                 'remove any checked entries
                 For iRowIndex = Me._checkedItems.Count - 1 To 0 Step -1
-                    oListItem = CType(Me._checkedItems.Item(iRowIndex), ListItem)
+                    oListItem = Me._checkedItems.Item(iRowIndex)
                     If oListItem.Text.ToUpper() = e.Item.SubItems.Item(1).Text.ToUpper() Then
                         bCheckAllSelected = True
                         Me._checkedItems.RemoveAt(iRowIndex)
@@ -266,7 +266,7 @@ Partial Public Class ListItemSearch
         ' Only the header image and the sorter are reset; _sortColumnIndex keeps its value, so the
         ' next click on that column toggles direction.
         If Me._sortColumnIndex >= 0 Then
-            DirectCast(Me.lvItemsSelected.Columns.Item(Me._sortColumnIndex), ColumnHeader).ImageKey = LImportServices.GetMessageById(2)
+            Me.lvItemsSelected.Columns.Item(Me._sortColumnIndex).ImageKey = LImportServices.GetMessageById(2)
             Me.lvItemsSelected.ListViewItemSorter = Nothing
         End If
 
@@ -280,7 +280,7 @@ Partial Public Class ListItemSearch
             ' Keeps OnItemChecked from reacting to any check events raised while the rows are
             ' reordered.
             Me._isLoading = True
-            If Me._sortColumnIndex >= 0 Then DirectCast(lv.Columns.Item(Me._sortColumnIndex), ColumnHeader).ImageKey = LImportServices.GetMessageById(2)
+            If Me._sortColumnIndex >= 0 Then lv.Columns.Item(Me._sortColumnIndex).ImageKey = LImportServices.GetMessageById(2)
 
             lv.SuspendLayout()
 
@@ -289,14 +289,14 @@ Partial Public Class ListItemSearch
             If e.Column <> Me._sortColumnIndex Then
                 Me._sortColumnIndex = e.Column
                 lv.Sorting = SortOrder.Ascending
-                DirectCast(lv.Columns.Item(e.Column), ColumnHeader).ImageKey = LImportServices.GetMessageById(0)
+                lv.Columns.Item(e.Column).ImageKey = LImportServices.GetMessageById(0)
             Else
                 If lv.Sorting = SortOrder.Ascending Then
                     lv.Sorting = SortOrder.Descending
-                    DirectCast(lv.Columns.Item(e.Column), ColumnHeader).ImageKey = LImportServices.GetMessageById(1)
+                    lv.Columns.Item(e.Column).ImageKey = LImportServices.GetMessageById(1)
                 Else
                     lv.Sorting = SortOrder.Ascending
-                    DirectCast(lv.Columns.Item(e.Column), ColumnHeader).ImageKey = LImportServices.GetMessageById(0)
+                    lv.Columns.Item(e.Column).ImageKey = LImportServices.GetMessageById(0)
                 End If
             End If
             lv.Sort()
