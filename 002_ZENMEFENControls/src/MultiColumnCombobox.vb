@@ -11,11 +11,11 @@ Partial Public Class MultiColumnComboBox
 #Region " Variabili "
 
     Private _isTyping As Boolean = False
-    Private _columnWidthLeft As String
-    Private _columnWidthMid As String
-    Private _columnWidthRight As String
-    Private _columnWidthFourth As String
-    Private _columnWidthFifth As String
+    Private _columnWidthsRest As String
+    Private _columnWidth1 As String
+    Private _columnWidth2 As String
+    Private _columnWidth3 As String
+    Private _columnWidth4 As String
     Private _borderColor As Color
     ''' <summary>
     ''' Declared WithEvents and also wired by AddHandler in the constructor.
@@ -342,64 +342,63 @@ RefreshProperties(RefreshProperties.All)> _
 
             countColumns = Me.ColumnNum
 
-            ' Column widths are stored shifted: column 1 goes in _columnWidthMid, 2 in
-            ' _columnWidthRight, 3 in _columnWidthFourth and 4 in _columnWidthFifth.
-            ' _columnWidthLeft only holds the text still to be split.
+            ' Column N's width goes in _columnWidthN.
+            ' _columnWidthsRest only holds the text still to be split.
             Select Case countColumns
 
                 'Solo una colonna
                 Case 1
 
-                    Me._columnWidthMid = Me._columnWidthsText
+                    Me._columnWidth1 = Me._columnWidthsText
 
                     ' A single column uses the whole text as its width, so the text must contain
                     ' no ';'.
-                    If Me.DropDownWidth < (CInt(Me._columnWidthMid) + 20) Then Me.DropDownWidth = CInt(Me._columnWidthMid) + 20
+                    If Me.DropDownWidth < (CInt(Me._columnWidth1) + 20) Then Me.DropDownWidth = CInt(Me._columnWidth1) + 20
 
                     '2 colonne
                 Case 2
 
-                    Me._columnWidthLeft = Me._columnWidthsText
+                    Me._columnWidthsRest = Me._columnWidthsText
                     ' InStr is 1-based, so subtracting 1 keeps the text before the first ';'. The
                     ' Right call then drops that part and the separator.
-                    Me._columnWidthMid = Strings.Left(Me._columnWidthLeft, InStr(Me._columnWidthLeft, ";") - 1)
-                    Me._columnWidthRight = Strings.Right(Me._columnWidthLeft, Len(Me._columnWidthLeft) - Len(Me._columnWidthMid) - 1)
+                    Me._columnWidth1 = Strings.Left(Me._columnWidthsRest, InStr(Me._columnWidthsRest, ";") - 1)
+                    Me._columnWidth2 = Strings.Right(Me._columnWidthsRest, Len(Me._columnWidthsRest) - Len(Me._columnWidth1) - 1)
 
                     ' Two columns: the sum of both widths plus 20 pixels. For example, "120;60"
                     ' needs at least 200.
-                    If Me.DropDownWidth < (CInt(Me._columnWidthMid) + CInt(Me._columnWidthRight) + 20) Then Me.DropDownWidth = CInt(Me._columnWidthMid) + CInt(Me._columnWidthRight) + 20
+                    If Me.DropDownWidth < (CInt(Me._columnWidth1) + CInt(Me._columnWidth2) + 20) Then Me.DropDownWidth = CInt(Me._columnWidth1) + CInt(Me._columnWidth2) + 20
 
                     '3 Colonne
                 Case 3
 
-                    Me._columnWidthLeft = Me._columnWidthsText
-                    Me._columnWidthMid = Strings.Left(Me._columnWidthLeft, InStr(Me._columnWidthLeft, ";") - 1)
-                    Me._columnWidthLeft = Strings.Right(Me._columnWidthLeft, Len(Me._columnWidthLeft) - Len(Me._columnWidthMid) - 1)
-                    Me._columnWidthRight = Strings.Left(Me._columnWidthLeft, InStr(Me._columnWidthLeft, ";") - 1)
-                    Me._columnWidthFourth = Strings.Right(Me._columnWidthLeft, Len(Me._columnWidthLeft) - Len(Me._columnWidthRight) - 1)
+                    Me._columnWidthsRest = Me._columnWidthsText
+                    Me._columnWidth1 = Strings.Left(Me._columnWidthsRest, InStr(Me._columnWidthsRest, ";") - 1)
+                    Me._columnWidthsRest = Strings.Right(Me._columnWidthsRest, Len(Me._columnWidthsRest) - Len(Me._columnWidth1) - 1)
+                    Me._columnWidth2 = Strings.Left(Me._columnWidthsRest, InStr(Me._columnWidthsRest, ";") - 1)
+                    Me._columnWidth3 = Strings.Right(Me._columnWidthsRest, Len(Me._columnWidthsRest) - Len(Me._columnWidth2) - 1)
 
                     ' DropDownWidth only grows, to the sum of the widths plus 20 pixels, and is
                     ' never reduced here. For example, "100;50;80" with three columns gives 250 if
                     ' the current width is smaller.
-                    If Me.DropDownWidth < (CInt(Me._columnWidthMid) + CInt(Me._columnWidthRight) + CInt(Me._columnWidthFourth) + 20) Then Me.DropDownWidth = CInt(Me._columnWidthMid) + CInt(Me._columnWidthRight) + CInt(Me._columnWidthFourth) + 20
+                    If Me.DropDownWidth < (CInt(Me._columnWidth1) + CInt(Me._columnWidth2) + CInt(Me._columnWidth3) + 20) Then Me.DropDownWidth = CInt(Me._columnWidth1) + CInt(Me._columnWidth2) + CInt(Me._columnWidth3) + 20
 
                     '4 Colonne
                 Case 4
 
-                    Me._columnWidthLeft = Me._columnWidthsText
-                    Me._columnWidthMid = Strings.Left(Me._columnWidthLeft, InStr(Me._columnWidthLeft, ";") - 1)
-                    Me._columnWidthLeft = Strings.Right(Me._columnWidthLeft, Len(Me._columnWidthLeft) - Len(Me._columnWidthMid) - 1)
-                    Me._columnWidthRight = Strings.Left(Me._columnWidthLeft, InStr(Me._columnWidthLeft, ";") - 1)
-                    Me._columnWidthLeft = Strings.Right(Me._columnWidthLeft, Len(Me._columnWidthLeft) - Len(Me._columnWidthRight) - 1)
-                    Me._columnWidthFourth = Strings.Left(Me._columnWidthLeft, InStr(Me._columnWidthLeft, ";") - 1)
-                    Me._columnWidthFifth = Strings.Right(Me._columnWidthLeft, Len(Me._columnWidthLeft) - Len(Me._columnWidthFourth) - 1)
+                    Me._columnWidthsRest = Me._columnWidthsText
+                    Me._columnWidth1 = Strings.Left(Me._columnWidthsRest, InStr(Me._columnWidthsRest, ";") - 1)
+                    Me._columnWidthsRest = Strings.Right(Me._columnWidthsRest, Len(Me._columnWidthsRest) - Len(Me._columnWidth1) - 1)
+                    Me._columnWidth2 = Strings.Left(Me._columnWidthsRest, InStr(Me._columnWidthsRest, ";") - 1)
+                    Me._columnWidthsRest = Strings.Right(Me._columnWidthsRest, Len(Me._columnWidthsRest) - Len(Me._columnWidth2) - 1)
+                    Me._columnWidth3 = Strings.Left(Me._columnWidthsRest, InStr(Me._columnWidthsRest, ";") - 1)
+                    Me._columnWidth4 = Strings.Right(Me._columnWidthsRest, Len(Me._columnWidthsRest) - Len(Me._columnWidth3) - 1)
 
                     ' Four columns: the sum of all four widths plus 20 pixels. For example,
                     ' "50;50;50;50" needs at least 220.
-                    If Me.DropDownWidth < (CInt(Me._columnWidthMid) + CInt(Me._columnWidthRight) + CInt(Me._columnWidthFourth) _
-                        + CInt(Me._columnWidthFifth) + 20) _
-                        Then Me.DropDownWidth = CInt(Me._columnWidthMid) + CInt(Me._columnWidthRight) + CInt(Me._columnWidthFourth) _
-                        + CInt(Me._columnWidthFifth) + 20
+                    If Me.DropDownWidth < (CInt(Me._columnWidth1) + CInt(Me._columnWidth2) + CInt(Me._columnWidth3) _
+                        + CInt(Me._columnWidth4) + 20) _
+                        Then Me.DropDownWidth = CInt(Me._columnWidth1) + CInt(Me._columnWidth2) + CInt(Me._columnWidth3) _
+                        + CInt(Me._columnWidth4) + 20
 
             End Select
 
