@@ -124,9 +124,9 @@ Partial Public Class MultiColumnComboBox
   Public Function ItemSelect(ByVal colNumber As Integer, ByVal value As String, Optional ByVal CaseSensitive As Boolean = False, Optional ByVal RaiseSelectedIndexChanged As Boolean = False) As Boolean
     If colNumber = 0 Then
       ' Con la colonna 0 annulla la selezione della riga
-      _allowEditing = RaiseSelectedIndexChanged
+      _raiseSelectedIndexChanged = RaiseSelectedIndexChanged
       Me.SelectedIndex = -1
-      _allowEditing = True
+      _raiseSelectedIndexChanged = True
       Return True
     ElseIf colNumber <= _columnCount Then
       Dim i As Integer
@@ -155,9 +155,9 @@ Partial Public Class MultiColumnComboBox
         'Controlla se la riga è quella cercata
         If sItemValue = value Then
           ' Seleziona la riga; l'evento SelectedIndexChanged è generato solo se richiesto
-          _allowEditing = RaiseSelectedIndexChanged
+          _raiseSelectedIndexChanged = RaiseSelectedIndexChanged
           Me.SelectedIndex = i
-          _allowEditing = True
+          _raiseSelectedIndexChanged = True
           Return True
         End If
       Next
@@ -403,8 +403,8 @@ Partial Public Class MultiColumnComboBox
       _currentItem = Nothing
     End If
     ' _currentItem follows every index change, but SelectedIndexChanged handlers only hear of it
-    ' while _allowEditing is True.
-    If _allowEditing Then MyBase.OnSelectedIndexChanged(e)
+    ' while _raiseSelectedIndexChanged is True.
+    If _raiseSelectedIndexChanged Then MyBase.OnSelectedIndexChanged(e)
   End Sub
   Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
     MyBase.OnMouseLeave(e)

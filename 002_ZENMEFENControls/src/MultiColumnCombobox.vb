@@ -37,7 +37,7 @@ Partial Public Class MultiColumnComboBox
     ''' </summary>
     Private _columnIndexes(4) As Integer
     Private _isMouseInside As Boolean = False
-    Private _allowEditing As Boolean = True
+    Private _raiseSelectedIndexChanged As Boolean = True
     ''' <summary>
     ''' Bits ORed into the window style in CreateParams when CharacterCasing is Upper or Lower. The
     ''' style is read only when the handle is created.
