@@ -15,7 +15,7 @@ Partial Public Class MultiColumnComboBox
 
 
         Public Overrides Function GetStandardValues(ByVal context As System.ComponentModel.ITypeDescriptorContext) As System.ComponentModel.TypeConverter.StandardValuesCollection
-            Return New TypeConverter.StandardValuesCollection(_columnNames)
+            Return New TypeConverter.StandardValuesCollection(_controlNames)
         End Function
 
 
@@ -77,8 +77,8 @@ Partial Public Class MultiColumnComboBox
                     Else
                         ' The array grows by one slot per name. Preserve keeps the names already
                         ' collected.
-                        ReDim Preserve _columnNames(_childCounter)
-                        _columnNames(_childCounter) = ctrl.Controls.Item(i).Name
+                        ReDim Preserve _controlNames(_childCounter)
+                        _controlNames(_childCounter) = ctrl.Controls.Item(i).Name
                         _childCounter += 1
                     End If
                 Next
@@ -93,9 +93,9 @@ Partial Public Class MultiColumnComboBox
                 ' makes the walk overwrite the array from index 0.
                 _childCounter = 0
                 CollectChildren(_ownerForm)
-                If _columnNames IsNot Nothing Then
+                If _controlNames IsNot Nothing Then
                     ' Sorting here is what gives the drop-down its alphabetical order.
-                    Array.Sort(_columnNames)
+                    Array.Sort(_controlNames)
                 End If
                 Return _controlName
             End Get

@@ -168,7 +168,7 @@ Partial Public Class MultiColumnComboBox
 
    ''' <summary>raccoglie i nomi dei controlli figli, scendendo nei contenitori</summary>
    ''' <param name="controllo">controllo da cui partire</param>
-   Private Sub CollectColumnNames(ByVal controllo As Control)
+   Private Sub CollectControlNames(ByVal controllo As Control)
 
       If Not controllo Is Nothing Then
 
@@ -177,14 +177,14 @@ Partial Public Class MultiColumnComboBox
 
             If IsContainerControl(controllo.Controls.Item(indice)) Then
                'elemento annidato di tipo contenitore
-               CollectColumnNames(controllo.Controls.Item(indice))
+               CollectControlNames(controllo.Controls.Item(indice))
             Else
                ' The array grows by one slot per leaf, copying it each time. Names are appended
                ' after whatever was collected before, because the counter is not reset here.
                ' Containers themselves are never added, only their leaves.
-               ReDim Preserve _columnNames(_columnCount2)
-               _columnNames(_columnCount2) = controllo.Controls.Item(indice).Name
-               _columnCount2 = _columnCount2 + 1
+               ReDim Preserve _controlNames(_controlNameCount)
+               _controlNames(_controlNameCount) = controllo.Controls.Item(indice).Name
+               _controlNameCount = _controlNameCount + 1
             End If
 
          Next

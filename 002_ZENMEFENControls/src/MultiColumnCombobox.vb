@@ -86,10 +86,10 @@ Partial Public Class MultiColumnComboBox
     ''' </summary>
     Private _associatedControl As ControlloAssociato = New ControlloAssociato("", "", False)
     Private _pendingText As String
-    Private _columnCount2 As Integer = 0
+    Private _controlNameCount As Integer = 0
 
     Private Shared _ownerForm As Form
-    Private Shared _columnNames As String()
+    Private Shared _controlNames As String()
 
     Public Declare Function SendMessage Lib "user32.dll" Alias _
         "SendMessageA" (ByVal hWnd As Integer, ByVal Msg As Integer, _
