@@ -177,13 +177,13 @@ Partial Public Class MultiColumnComboBox
     Return value
   End Function
   Private Sub DrawFlatBorder(ByRef Grf As System.Drawing.Graphics _
-      , ByVal potoA As Boolean)
+      , ByVal bRemoveHighlight As Boolean)
     Dim l, t, w, H As Integer
 
     If BorderStyle = TipiBordi.FlatXP Then
       GetControlBorders(l, t, w, H)
 
-      If Not potoA Then
+      If Not bRemoveHighlight Then
         ' The simple highlight draws on its own Graphics and returns before _drawBorder is set.
         If SimpleHighlight Then
           Dim XGraph As Graphics = Me.CreateGraphics()
