@@ -203,9 +203,9 @@ Partial Public Class MultiColumnComboBox
       Get
          ' Reading the property changes the shared form reference as a side effect. FindForm
          ' gives Nothing when the control is not on a form yet.
-         MultiColumnComboBox._ownerForm = DirectCast(Me.FindForm, Form)
+         MultiColumnComboBox._ownerForm = Me.FindForm
 
-         Return DirectCast(Me._associatedControl, ControlloAssociato)
+         Return Me._associatedControl
       End Get
    End Property
 

@@ -338,13 +338,9 @@ RefreshProperties(RefreshProperties.All)> _
             ' Left/Right and CInt calls throw.
             _columnWidthsText = Value
             'Setto correttamente la dimensione delle colonne, a seconda che siano impostate o meno
-            Dim countColumns As Integer
-
-            countColumns = Me.ColumnNum
-
             ' Column N's width goes in _columnWidthN.
             ' _columnWidthsRest only holds the text still to be split.
-            Select Case countColumns
+            Select Case Me.ColumnNum
 
                 'Solo una colonna
                 Case 1
