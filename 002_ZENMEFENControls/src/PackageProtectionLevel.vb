@@ -94,18 +94,18 @@ Public Class PackageProtectionLevel
             'Empty the list
             Me.ProtectionLevelCombo.Items.Clear()
             'Insert what is passed
-            Dim lngIndex As Integer = Me.ProtectionLevelCombo.Items.Add(New ZENMEFEN.Common.ListItem(Me.mstrDefaultDescription, CType(WrapperGlobalDef.enumProtectionLevel.Invalid, WrapperGlobalDef.enumProtectionLevel), My.Resources.frmPackageProtectionLevel_Invalid))
+            Dim lngIndex As Integer = Me.ProtectionLevelCombo.Items.Add(New ZENMEFEN.Common.ListItem(Me.mstrDefaultDescription, WrapperGlobalDef.enumProtectionLevel.Invalid, My.Resources.frmPackageProtectionLevel_Invalid))
             ' The third argument becomes the item's Tag, which SetDefaultProtectionLevel shows
             ' with Tag.ToString(), so every item needs a non-null description.
-            lngIndex = Me.ProtectionLevelCombo.Items.Add(New ZENMEFEN.Common.ListItem(My.Resources.PackageProtectionLevel_ProtectionLow, CType(WrapperGlobalDef.enumProtectionLevel.Low, WrapperGlobalDef.enumProtectionLevel), My.Resources.frmPackageProtectionLevel_Low))
-            lngIndex = Me.ProtectionLevelCombo.Items.Add(New ZENMEFEN.Common.ListItem(My.Resources.PackageProtectionLevel_ProtectionMediumWithThreatlistExcept, CType(WrapperGlobalDef.enumProtectionLevel.MediumWithThreatlistExceptions, WrapperGlobalDef.enumProtectionLevel), My.Resources.frmPackageProtectionLevel_MediumWithExcept))
-            lngIndex = Me.ProtectionLevelCombo.Items.Add(New ZENMEFEN.Common.ListItem(My.Resources.PackageProtectionLevel_ProtectionHighWithThreatListException, CType(WrapperGlobalDef.enumProtectionLevel.HighWithThreatlistExceptions, WrapperGlobalDef.enumProtectionLevel), My.Resources.frmPackageProtectionLevel_HighWithExcept))
-            lngIndex = Me.ProtectionLevelCombo.Items.Add(New ZENMEFEN.Common.ListItem(My.Resources.PackageProtectionLevel_ProtectionMaximumPassive, CType(WrapperGlobalDef.enumProtectionLevel.MaximumPassive, WrapperGlobalDef.enumProtectionLevel), My.Resources.frmPackageProtectionLevel_MaximumPassive))
-            lngIndex = Me.ProtectionLevelCombo.Items.Add(New ZENMEFEN.Common.ListItem(My.Resources.PackageProtectionLevel_ProtectionMaximumActive, CType(WrapperGlobalDef.enumProtectionLevel.MaximumActive, WrapperGlobalDef.enumProtectionLevel), My.Resources.frmPackageProtectionLevel_MaximumActive))
+            lngIndex = Me.ProtectionLevelCombo.Items.Add(New ZENMEFEN.Common.ListItem(My.Resources.PackageProtectionLevel_ProtectionLow, WrapperGlobalDef.enumProtectionLevel.Low, My.Resources.frmPackageProtectionLevel_Low))
+            lngIndex = Me.ProtectionLevelCombo.Items.Add(New ZENMEFEN.Common.ListItem(My.Resources.PackageProtectionLevel_ProtectionMediumWithThreatlistExcept, WrapperGlobalDef.enumProtectionLevel.MediumWithThreatlistExceptions, My.Resources.frmPackageProtectionLevel_MediumWithExcept))
+            lngIndex = Me.ProtectionLevelCombo.Items.Add(New ZENMEFEN.Common.ListItem(My.Resources.PackageProtectionLevel_ProtectionHighWithThreatListException, WrapperGlobalDef.enumProtectionLevel.HighWithThreatlistExceptions, My.Resources.frmPackageProtectionLevel_HighWithExcept))
+            lngIndex = Me.ProtectionLevelCombo.Items.Add(New ZENMEFEN.Common.ListItem(My.Resources.PackageProtectionLevel_ProtectionMaximumPassive, WrapperGlobalDef.enumProtectionLevel.MaximumPassive, My.Resources.frmPackageProtectionLevel_MaximumPassive))
+            lngIndex = Me.ProtectionLevelCombo.Items.Add(New ZENMEFEN.Common.ListItem(My.Resources.PackageProtectionLevel_ProtectionMaximumActive, WrapperGlobalDef.enumProtectionLevel.MaximumActive, My.Resources.frmPackageProtectionLevel_MaximumActive))
             ' WorstAntivirusScan is added only for LocalMachine. For any other location it is left
             ' out, and if it was the selected item the user is shown a message.
             If Me.PackageLocation = WrapperGlobalDef.enumConnectionLocationType.LocalMachine Then
-                lngIndex = Me.ProtectionLevelCombo.Items.Add(New ZENMEFEN.Common.ListItem(My.Resources.PackageProtectionLevel_ProtectionWorstAntivirusScan, CType(WrapperGlobalDef.enumProtectionLevel.WorstAntivirusScan, WrapperGlobalDef.enumProtectionLevel), My.Resources.frmPackageProtectionLevel_WorstAntivirus))
+                lngIndex = Me.ProtectionLevelCombo.Items.Add(New ZENMEFEN.Common.ListItem(My.Resources.PackageProtectionLevel_ProtectionWorstAntivirusScan, WrapperGlobalDef.enumProtectionLevel.WorstAntivirusScan, My.Resources.frmPackageProtectionLevel_WorstAntivirus))
             Else
                 'Remote
                 If strProtectionLevel = My.Resources.PackageProtectionLevel_ProtectionWorstAntivirusScan Then
