@@ -46,10 +46,10 @@ Public Class WizardPanel
         Get
             Return _topImage
         End Get
-        Set(ByVal value1 As Image)
+        Set(ByVal value As Image)
             ' No refresh is requested here, so the new image shows only when the wizard next reads
             ' it.
-            _topImage = value1
+            _topImage = value
         End Set
     End Property
 
