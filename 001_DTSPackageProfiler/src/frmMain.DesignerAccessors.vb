@@ -28,9 +28,9 @@ Partial Public Class frmMain
 
     Private Sub OnAboutLinkClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles linkAbout.LinkClicked
         Try
-            ' CStr turns the decoded value into a String before it is passed on. If starting the
-            ' process throws, the exception is discarded and the click has no visible result.
-            DesignerAccessors.StartProcessForUrl(CStr(StringTable.DecodeText035()))
+            ' If starting the process throws, the exception is discarded and the click has no
+            ' visible result.
+            DesignerAccessors.StartProcessForUrl(StringTable.DecodeText035())
         Catch ex As Exception
         End Try
     End Sub
@@ -75,7 +75,7 @@ Partial Public Class frmMain
         Try
             ' The currency symbol comes first and the decoded text follows it. If either lookup
             ' throws, the label keeps its previous text.
-            DesignerAccessors.SetLabelText3(DesignerAccessors.GetLblVariableCount(Me), DesignerAccessors.ConcatTwoForLabel(DesignerAccessors.GetCurrencySymbol(Me), CStr(StringTable.DecodeText032())))
+            DesignerAccessors.SetLabelText3(DesignerAccessors.GetLblVariableCount(Me), DesignerAccessors.ConcatTwoForLabel(DesignerAccessors.GetCurrencySymbol(Me), StringTable.DecodeText032()))
         Catch ex As Exception
         End Try
     End Sub

@@ -35,7 +35,7 @@ Partial Public Class frmMain
             _taskEstimateTable = ReloadTaskData(sEstimateFile, False, sError, dParam1, dParam2, dParam3, dParam4, dParam5, dParam6)
             ' The second call passes True with zero factors. Its rows fill the package checklist,
             ' while the first table is bound to the grid.
-            dtSummary = ReloadTaskData(sEstimateFile, True, sError, 0, 0, 0, 0, 0, 0, CStr(StringTable.DecodeText065()), CStr(StringTable.DecodeText066()))
+            dtSummary = ReloadTaskData(sEstimateFile, True, sError, 0, 0, 0, 0, 0, 0, StringTable.DecodeText065(), StringTable.DecodeText066())
 
             txtMaxRows.Text = CStr(Math.Round(dParam1, 2))
             txtInputFolder.Text = CStr(Math.Round(dParam2, 2))

@@ -66,7 +66,7 @@ Partial Public Class frmMain
         ' For file packages the stored name has a text token replaced by STR_SLASH. The file path
         ' is built from the unreplaced name.
         If ciConnectionInfo.IsFileConnection Then
-          psiPackage.PackageName = strPackageName.Replace(CStr(StringTable.DecodeText104()), STR_SLASH)
+          psiPackage.PackageName = strPackageName.Replace(StringTable.DecodeText104(), STR_SLASH)
           psiPackage.PackageFilePath = GetFilePathWithTrailingBackSlash(ciConnectionInfo.DataSource, strPackageName)
           psiPackage.PackageLocationType = enumConnectionLocationType.FILEPACK
         Else
@@ -132,10 +132,10 @@ Partial Public Class frmMain
       dsPackagesInfo = New ReportDataSource
       dsPackages = New ReportDataSource
 
-      dsPackagesInfo.Name = CStr(StringTable.DecodeText105())
+      dsPackagesInfo.Name = StringTable.DecodeText105()
       dsPackagesInfo.Value = _bindingSourceListItemDurationDetail
 
-      dsPackages.Name = CStr(StringTable.DecodeText106())
+      dsPackages.Name = StringTable.DecodeText106()
       dsPackages.Value = bsPackages
 
       ' Only one viewer is shown per run. Its data sources are cleared before the two sources are
@@ -149,7 +149,7 @@ Partial Public Class frmMain
         reportViewerExecutionHistory.Visible = False
 
         reportViewerInstances.LocalReport.ReportEmbeddedResource = Nothing
-        reportViewerInstances.LocalReport.ReportEmbeddedResource = CStr(StringTable.DecodeText107())
+        reportViewerInstances.LocalReport.ReportEmbeddedResource = StringTable.DecodeText107()
         reportViewerInstances.LocalReport.DataSources.Add(dsPackagesInfo)
         reportViewerInstances.LocalReport.DataSources.Add(dsPackages)
 
@@ -162,7 +162,7 @@ Partial Public Class frmMain
         reportViewerExecutionHistory.Visible = False
 
         reportViewerOperationHistory.LocalReport.ReportEmbeddedResource = Nothing
-        reportViewerOperationHistory.LocalReport.ReportEmbeddedResource = CStr(StringTable.DecodeText108())
+        reportViewerOperationHistory.LocalReport.ReportEmbeddedResource = StringTable.DecodeText108()
         reportViewerOperationHistory.LocalReport.DataSources.Add(dsPackagesInfo)
         reportViewerOperationHistory.LocalReport.DataSources.Add(dsPackages)
 
@@ -175,7 +175,7 @@ Partial Public Class frmMain
         reportViewerExecutionHistory.Visible = True
 
         reportViewerExecutionHistory.LocalReport.ReportEmbeddedResource = Nothing
-        reportViewerExecutionHistory.LocalReport.ReportEmbeddedResource = CStr(StringTable.DecodeText109())
+        reportViewerExecutionHistory.LocalReport.ReportEmbeddedResource = StringTable.DecodeText109()
         reportViewerExecutionHistory.LocalReport.DataSources.Add(dsPackagesInfo)
         reportViewerExecutionHistory.LocalReport.DataSources.Add(dsPackages)
 
@@ -219,13 +219,13 @@ Partial Public Class frmMain
     Try
       repPrms(0) = New ReportParameter
       With repPrms(0)
-        .Name = CStr(StringTable.DecodeText102())
+        .Name = StringTable.DecodeText102()
         .Values.Add(CStr(cbIncludeDTSFilesInSubdirectories.Checked))
       End With
 
       repPrms(1) = New ReportParameter
       With repPrms(1)
-        .Name = CStr(StringTable.DecodeText103())
+        .Name = StringTable.DecodeText103()
         .Values.Add(CurrancySymbol)
       End With
 
@@ -265,7 +265,7 @@ Partial Public Class frmMain
       repPrms(8) = New ReportParameter
 
       With repPrms(0)
-        .Name = CStr(StringTable.DecodeText086())
+        .Name = StringTable.DecodeText086()
       End With
 
       strListItem = ""
@@ -273,7 +273,7 @@ Partial Public Class frmMain
       ' search combo used.
       If Me.lv.Items.Count > 0 Then
         For Each lviItem As ListViewItem In Me.lv.Items
-          strListItem += lviItem.Text + CStr(StringTable.DecodeText087())
+          strListItem += lviItem.Text + StringTable.DecodeText087()
         Next
       Else
         If Me.rbOutputFile.Checked Then
@@ -285,22 +285,22 @@ Partial Public Class frmMain
       repPrms(0).Values.Add(strListItem)
 
       With repPrms(1)
-        .Name = CStr(StringTable.DecodeText088())
+        .Name = StringTable.DecodeText088()
         .Values.Add(CurrancySymbol & txtMaxRows.Text)
       End With
 
       With repPrms(2)
-        .Name = CStr(StringTable.DecodeText089())
+        .Name = StringTable.DecodeText089()
         .Values.Add(cmbServer.Text)
       End With
 
       With repPrms(3)
-        .Name = CStr(StringTable.DecodeText090())
+        .Name = StringTable.DecodeText090()
         .Values.Add(cmbFTPServer.Text)
       End With
 
       With repPrms(4)
-        .Name = CStr(StringTable.DecodeText091())
+        .Name = StringTable.DecodeText091()
 
         strTaskHours = ""
         ' Each row becomes column 4, column 1 and column 2, joined by separators and ending with
@@ -313,16 +313,16 @@ Partial Public Class frmMain
       End With
 
       With repPrms(5)
-        .Name = CStr(StringTable.DecodeText094())
+        .Name = StringTable.DecodeText094()
 
         strListItem = ""
         For iIndex = 0 To chklstDetailLevel.Items.Count - 1
           If chklstDetailLevel.GetItemChecked(iIndex) Then
             ' The group-by choice only changes the prefix written before each checked folder.
             If rbAuditOutput.Checked Then
-              strListItem = strListItem & CStr(StringTable.DecodeText095()) & DirectCast(chklstDetailLevel.Items(iIndex), ListItem).Text & CStr(StringTable.DecodeText087())
+              strListItem = strListItem & StringTable.DecodeText095() & DirectCast(chklstDetailLevel.Items(iIndex), ListItem).Text & StringTable.DecodeText087()
             Else
-              strListItem = strListItem & CStr(StringTable.DecodeText096()) & DirectCast(chklstDetailLevel.Items(iIndex), ListItem).Text & CStr(StringTable.DecodeText087())
+              strListItem = strListItem & StringTable.DecodeText096() & DirectCast(chklstDetailLevel.Items(iIndex), ListItem).Text & StringTable.DecodeText087()
             End If
           End If
         Next
@@ -331,25 +331,25 @@ Partial Public Class frmMain
       End With
 
       With repPrms(6)
-        .Name = CStr(StringTable.DecodeText097())
+        .Name = StringTable.DecodeText097()
 
         strTaskFilter = ""
         ' Only checked filters add text, so with none checked the value is empty.
-        If chbTaskNameFilter.Checked Then strTaskFilter = strTaskFilter & CStr(StringTable.DecodeText098()) & txtTaskNameFilter.Text & CStr(StringTable.DecodeText099())
-        If chbTaskDescriptionFilter.Checked Then strTaskFilter = strTaskFilter & CStr(StringTable.DecodeText100()) & txtTaskDescriptionFilter.Text & CStr(StringTable.DecodeText099())
-        If chbTaskTypeFilter.Checked Then strTaskFilter = strTaskFilter & CStr(StringTable.DecodeText101()) & txtTaskTypeFilter.Text & CStr(StringTable.DecodeText099())
+        If chbTaskNameFilter.Checked Then strTaskFilter = strTaskFilter & StringTable.DecodeText098() & txtTaskNameFilter.Text & StringTable.DecodeText099()
+        If chbTaskDescriptionFilter.Checked Then strTaskFilter = strTaskFilter & StringTable.DecodeText100() & txtTaskDescriptionFilter.Text & StringTable.DecodeText099()
+        If chbTaskTypeFilter.Checked Then strTaskFilter = strTaskFilter & StringTable.DecodeText101() & txtTaskTypeFilter.Text & StringTable.DecodeText099()
 
         .Values.Add(strTaskFilter)
       End With
 
       With repPrms(7)
-        .Name = CStr(StringTable.DecodeText102())
+        .Name = StringTable.DecodeText102()
         .Values.Add(CStr(cbIncludeDTSFilesInSubdirectories.Checked))
       End With
 
       repPrms(8) = New ReportParameter
       With repPrms(8)
-        .Name = CStr(StringTable.DecodeText103())
+        .Name = StringTable.DecodeText103()
         .Values.Add(CurrancySymbol)
       End With
 
@@ -386,7 +386,7 @@ Partial Public Class frmMain
   Private Sub ImportFileClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintReport.Click
     Try
       dlgOpenSnapshot.InitialDirectory = Application.StartupPath
-      dlgOpenSnapshot.FileName = CStr(StringTable.DecodeText082())
+      dlgOpenSnapshot.FileName = StringTable.DecodeText082()
       If dlgOpenSnapshot.ShowDialog() = Windows.Forms.DialogResult.OK Then LoadSettings(dlgOpenSnapshot.FileName)
 
     Catch ex As Exception
@@ -397,18 +397,18 @@ Partial Public Class frmMain
   Private Sub SaveSettingsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveReport.Click
     Try
       SaveFileDialogOutput.InitialDirectory = Application.StartupPath
-      SaveFileDialogOutput.FileName = CStr(StringTable.DecodeText082())
+      SaveFileDialogOutput.FileName = StringTable.DecodeText082()
       If SaveFileDialogOutput.ShowDialog() = Windows.Forms.DialogResult.OK Then
         ' An existing file is overwritten only after the user answers Yes. No leaves it untouched
         ' and shows nothing.
         If File.Exists(SaveFileDialogOutput.FileName) Then
           If MsgBox(StringTable.DecodeText083(), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             RecalculateEstimates(SaveFileDialogOutput.FileName)
-            MsgBox(CStr(StringTable.DecodeText084()) & SaveFileDialogOutput.FileName & CStr(StringTable.DecodeText085()), MsgBoxStyle.Information)
+            MsgBox(StringTable.DecodeText084() & SaveFileDialogOutput.FileName & StringTable.DecodeText085(), MsgBoxStyle.Information)
           End If
         Else
           RecalculateEstimates(SaveFileDialogOutput.FileName)
-          MsgBox(CStr(StringTable.DecodeText084()) & SaveFileDialogOutput.FileName & CStr(StringTable.DecodeText085()), MsgBoxStyle.Information)
+          MsgBox(StringTable.DecodeText084() & SaveFileDialogOutput.FileName & StringTable.DecodeText085(), MsgBoxStyle.Information)
         End If
       End If
 

@@ -47,12 +47,12 @@ Partial Public Class frmMain
     Public Property CurrancySymbol() As String
         Get
             Dim sText As String = Me.cboAuditFilter.Text
-            If sText.IndexOf(CStr(StringTable.DecodeText141())) > 0 Then
-                Dim sSymbol As String = sText.Substring(0, sText.IndexOf(CStr(StringTable.DecodeText141())))
+            If sText.IndexOf(StringTable.DecodeText141()) > 0 Then
+                Dim sSymbol As String = sText.Substring(0, sText.IndexOf(StringTable.DecodeText141()))
                 Return sSymbol.Trim(New Char() {"("c}).Trim()
             Else
                 If String.IsNullOrEmpty(sText) Then
-                    Return CStr(StringTable.DecodeText142())
+                    Return StringTable.DecodeText142()
                 Else
                     Return sText.Trim()
                 End If
@@ -60,8 +60,8 @@ Partial Public Class frmMain
         End Get
         Set(ByVal value As String)
             Dim sValue As String = value
-            If sValue.IndexOf(CStr(StringTable.DecodeText141())) > 0 Then
-                Dim sSymbol As String = sValue.Substring(0, sValue.IndexOf(CStr(StringTable.DecodeText141())))
+            If sValue.IndexOf(StringTable.DecodeText141()) > 0 Then
+                Dim sSymbol As String = sValue.Substring(0, sValue.IndexOf(StringTable.DecodeText141()))
                 sValue = sSymbol.Trim(New Char() {"("c}).Trim()
             Else
                 sValue = value.Trim()
@@ -99,8 +99,8 @@ Partial Public Class frmMain
         Dim sEntry As String
 
         Try
-            sSeparator = CStr(StringTable.DecodeText140())
-            asEntries = Me.DecryptText(My.Settings.SelectedLocations, Me.sEncryptionKey).Split(CStr(StringTable.DecodeText087()).ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
+            sSeparator = StringTable.DecodeText140()
+            asEntries = Me.DecryptText(My.Settings.SelectedLocations, Me.sEncryptionKey).Split(StringTable.DecodeText087().ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
 
             For Each sEntry In asEntries
                 Try
@@ -123,10 +123,10 @@ Partial Public Class frmMain
         Dim sEntries As String = ""
 
         Try
-            sSeparator = CStr(StringTable.DecodeText140())
+            sSeparator = StringTable.DecodeText140()
             For Each oItem As ListViewItem In Me.lv.Items
                 oConnection = CType(oItem.Tag, ConnectionInfo)
-                sEntries &= String.Join(sSeparator, New String() {CStr(oConnection.IsFileConnection), oConnection.DataSource, oConnection.UserName, oConnection.Password, CStr(oConnection.UseWindowsAuthentication)}) & CStr(StringTable.DecodeText087())
+                sEntries &= String.Join(sSeparator, New String() {CStr(oConnection.IsFileConnection), oConnection.DataSource, oConnection.UserName, oConnection.Password, CStr(oConnection.UseWindowsAuthentication)}) & StringTable.DecodeText087()
             Next
 
             My.Settings.SelectedLocations = Me.EncryptText(sEntries, Me.sEncryptionKey)
@@ -144,7 +144,7 @@ Partial Public Class frmMain
         Dim sArgs() As String = Environment.GetCommandLineArgs()
         Try
             For Each sTmp As String In sArgs
-                If sTmp.ToUpper() = CStr(StringTable.DecodeText147()) Then
+                If sTmp.ToUpper() = StringTable.DecodeText147() Then
                     Me._isCurrencyListed = True
                     Exit For
                 Else
@@ -184,11 +184,11 @@ Partial Public Class frmMain
 
     Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.LogEvent(CStr(StringTable.DecodeText144()), False, True)
+            Me.LogEvent(StringTable.DecodeText144(), False, True)
 
             Try
-                My.Application.ChangeCulture(CStr(StringTable.DecodeText145()))
-                My.Application.ChangeUICulture(CStr(StringTable.DecodeText145()))
+                My.Application.ChangeCulture(StringTable.DecodeText145())
+                My.Application.ChangeUICulture(StringTable.DecodeText145())
             Catch ex As Exception
             End Try
 
@@ -202,7 +202,7 @@ Partial Public Class frmMain
             Me._isCancelled = True
             Me._isLoading = True
 
-            Me.LogEvent(CStr(StringTable.DecodeText146()), False, True)
+            Me.LogEvent(StringTable.DecodeText146(), False, True)
 
             Me.CheckForUpdates(False)
             If Me.oUpdater.InstallingUpdates Then
@@ -221,7 +221,7 @@ Partial Public Class frmMain
     Private Sub InitializeSession()
         Try
 
-            Me.Text = CStr(StringTable.DecodeText143()) & Me.GetVersionString(True)
+            Me.Text = StringTable.DecodeText143() & Me.GetVersionString(True)
 
             Me.panelWizard.WizardPanels.Add(Me.panelHistory)
             Me.panelWizard.WizardPanels.Add(Me.panelSelectTask)
@@ -391,7 +391,7 @@ Partial Public Class frmMain
         Try
 
             'Load any existing data
-            asText = Split(sList, CStr(StringTable.DecodeText139()), -1, CompareMethod.Binary)
+            asText = Split(sList, StringTable.DecodeText139(), -1, CompareMethod.Binary)
 
             For Each sTmp As String In asText
                 If sTmp.ToUpper() = sEntry.ToUpper() Then
@@ -405,7 +405,7 @@ Partial Public Class frmMain
 
             'Add existing data, upto a maximum
             For Each sTmp As String In asText
-                sText = sText & CStr(StringTable.DecodeText139()) & sTmp
+                sText = sText & StringTable.DecodeText139() & sTmp
                 oAutoCompleteList.Add(sTmp)
 
                 iCounter = iCounter + 1
@@ -424,7 +424,7 @@ Partial Public Class frmMain
         Dim asText() As String
 
         Try
-            asText = Split(sList, CStr(StringTable.DecodeText139()), -1, CompareMethod.Binary)
+            asText = Split(sList, StringTable.DecodeText139(), -1, CompareMethod.Binary)
             oAutoCompleteList.Clear()
             For Each sTmp As String In asText
                 oAutoCompleteList.Add(sTmp)
@@ -469,7 +469,7 @@ Partial Public Class frmMain
         '               False (SQL server not found)
 
         Dim bSqlServerFound As Boolean = False
-        Dim sErrMessageTmp As String = CStr(StringTable.DecodeText134())
+        Dim sErrMessageTmp As String = StringTable.DecodeText134()
 
         If eVersionRequired = WrapperGlobalDef.enumSqlVersion.SQLServer2008 Then
             If Not Me._isSql2008Found Then
@@ -499,9 +499,9 @@ Partial Public Class frmMain
         If Not bSqlServerFound Then 'If none of the SQL server are not found..then display a message box and exit
             Dim sTmpErrorMessage As String
             If eVersionRequired = WrapperGlobalDef.enumSqlVersion.SQLServer2000 Then
-                sTmpErrorMessage = CStr(StringTable.DecodeText135()) & sErrMessageTmp & CStr(StringTable.DecodeText136())
+                sTmpErrorMessage = StringTable.DecodeText135() & sErrMessageTmp & StringTable.DecodeText136()
             Else
-                sTmpErrorMessage = CStr(StringTable.DecodeText137()) & sErrMessageTmp & CStr(StringTable.DecodeText136())
+                sTmpErrorMessage = StringTable.DecodeText137() & sErrMessageTmp & StringTable.DecodeText136()
             End If
 
             If MsgBox(sTmpErrorMessage, MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, StringTable.DecodeText138()) = MsgBoxResult.Yes Then
@@ -524,20 +524,20 @@ Partial Public Class frmMain
             Dim sTempVersionString(4) As String
 
             sTempVersionString(0) = CStr(My.Application.Info.Version.Major)
-            sTempVersionString(1) = CStr(StringTable.DecodeText044())
+            sTempVersionString(1) = StringTable.DecodeText044()
             sTempVersionString(2) = CStr(My.Application.Info.Version.Minor)
-            sTempVersionString(3) = CStr(StringTable.DecodeText044())
+            sTempVersionString(3) = StringTable.DecodeText044()
             sTempVersionString(4) = CStr(My.Application.Info.Version.Build)
 
             Return String.Concat(sTempVersionString)
         Else
             Dim sTempVersionString(6) As String
             sTempVersionString(0) = CStr(My.Application.Info.Version.Major)
-            sTempVersionString(1) = CStr(StringTable.DecodeText044())
+            sTempVersionString(1) = StringTable.DecodeText044()
             sTempVersionString(2) = CStr(My.Application.Info.Version.Minor)
-            sTempVersionString(3) = CStr(StringTable.DecodeText044())
+            sTempVersionString(3) = StringTable.DecodeText044()
             sTempVersionString(4) = CStr(My.Application.Info.Version.Build)
-            sTempVersionString(5) = CStr(StringTable.DecodeText044())
+            sTempVersionString(5) = StringTable.DecodeText044()
             sTempVersionString(6) = CStr(My.Application.Info.Version.Revision)
             Return String.Concat(sTempVersionString)
         End If

@@ -168,13 +168,13 @@ Partial Public Class frmMain
 			If Not (Me.lv.Items.Count > 0) Then
 
 				If Not IO.Directory.Exists(Me.txtAuditCommand.Text) Then
-					MsgBox(CStr(StringTable.DecodeText125()) & Me.txtAuditCommand.Text & CStr(StringTable.DecodeText126()), MsgBoxStyle.Critical)
+					MsgBox(StringTable.DecodeText125() & Me.txtAuditCommand.Text & StringTable.DecodeText126(), MsgBoxStyle.Critical)
 					Return False
 				End If
 
 				If Me.rbFileSource.Checked Then
 					'file connection
-					Me.panelWizard.ShowProcessPanel(False, 0, CStr(StringTable.DecodeText127()) & Me.txtAuditCommand.Text & CStr(StringTable.DecodeText128()))
+					Me.panelWizard.ShowProcessPanel(False, 0, StringTable.DecodeText127() & Me.txtAuditCommand.Text & StringTable.DecodeText128())
 
 					custom_connection.IsFileConnection = True
 					custom_connection.DataSource = Me.txtAuditCommand.Text
@@ -186,7 +186,7 @@ Partial Public Class frmMain
 						Return False
 					End If
 
-					Me.panelWizard.ShowProcessPanel(False, 0, CStr(StringTable.DecodeText127()) & Me.txtProfilerCommand.Text & CStr(StringTable.DecodeText128()))
+					Me.panelWizard.ShowProcessPanel(False, 0, StringTable.DecodeText127() & Me.txtProfilerCommand.Text & StringTable.DecodeText128())
 
 					custom_connection.IsFileConnection = False
 					custom_connection.DataSource = Me.txtProfilerCommand.Text
@@ -234,14 +234,14 @@ Partial Public Class frmMain
 			For Each custom_connection In custom_connections
 
 				ix += 1
-				Me.panelWizard.ShowProcessPanel(False, 0, CStr(StringTable.DecodeText127()) & custom_connection.DataSource & CStr(StringTable.DecodeText128()))
+				Me.panelWizard.ShowProcessPanel(False, 0, StringTable.DecodeText127() & custom_connection.DataSource & StringTable.DecodeText128())
 
 				If custom_connection.IsFileConnection Then
 
 					' Only the first connection (ix = 1) passes True for this flag; every later
 					' one passes False.
-					Me.lstItems.SearchItems.AddFromFile(custom_connection.DataSource, CStr(StringTable.DecodeText130()), False, _
-						CBool(IIf(ix > 1, False, True)), True, CStr(StringTable.DecodeText131()), True, Nothing, False, custom_connection)
+					Me.lstItems.SearchItems.AddFromFile(custom_connection.DataSource, StringTable.DecodeText130(), False, _
+						CBool(IIf(ix > 1, False, True)), True, StringTable.DecodeText131(), True, Nothing, False, custom_connection)
 
 				Else
 
@@ -283,7 +283,7 @@ Partial Public Class frmMain
 
 		Catch ex As System.Exception
 
-			Me.ShowErrorMessage(CStr(StringTable.DecodeText132()) & custom_connection.DataSource & CStr(StringTable.DecodeText133()) & ex.Message, True, "")
+			Me.ShowErrorMessage(StringTable.DecodeText132() & custom_connection.DataSource & StringTable.DecodeText133() & ex.Message, True, "")
 			Return False
 
 		Finally
@@ -450,43 +450,43 @@ Partial Public Class frmMain
 			'get current panel:  sender
 			Select Case sender.Name
 
-				Case CStr(StringTable.DecodeText112())
+				Case StringTable.DecodeText112()
 
-				Case CStr(StringTable.DecodeText113())
+				Case StringTable.DecodeText113()
 
-				Case CStr(StringTable.DecodeText114())
+				Case StringTable.DecodeText114()
 
-				Case CStr(StringTable.DecodeText114())
+				Case StringTable.DecodeText114()
 
-				Case CStr(StringTable.DecodeText115())
+				Case StringTable.DecodeText115()
 
-				Case CStr(StringTable.DecodeText116())
+				Case StringTable.DecodeText116()
 
-				Case CStr(StringTable.DecodeText117())
+				Case StringTable.DecodeText117()
 
-				Case CStr(StringTable.DecodeText119())
+				Case StringTable.DecodeText119()
 
-				Case CStr(StringTable.DecodeText120())
+				Case StringTable.DecodeText120()
 
-				Case CStr(StringTable.DecodeText123())
+				Case StringTable.DecodeText123()
 
-				Case CStr(StringTable.DecodeText118())
+				Case StringTable.DecodeText118()
 
-				Case CStr(StringTable.DecodeText124())
+				Case StringTable.DecodeText124()
 
 			End Select
 
 			Select Case oNextPanel.Name
 
-				Case CStr(StringTable.DecodeText119())
+				Case StringTable.DecodeText119()
 
-				Case CStr(StringTable.DecodeText118())
+				Case StringTable.DecodeText118()
 
-				Case CStr(StringTable.DecodeText120())
+				Case StringTable.DecodeText120()
 
-				Case CStr(StringTable.DecodeText123())
+				Case StringTable.DecodeText123()
 
-				Case CStr(StringTable.DecodeText124())
+				Case StringTable.DecodeText124()
 
 			End Select
 
@@ -509,40 +509,40 @@ Partial Public Class frmMain
 			'get current panel:  sender
 			Select Case sender.Name
 
-				Case CStr(StringTable.DecodeText112())
+				Case StringTable.DecodeText112()
 
-				Case CStr(StringTable.DecodeText113())
+				Case StringTable.DecodeText113()
 
-				Case CStr(StringTable.DecodeText114())
+				Case StringTable.DecodeText114()
 					Me.HideProcessPanel()
 
-				Case CStr(StringTable.DecodeText115())
+				Case StringTable.DecodeText115()
 					' Leaving this panel is cancelled when connections cannot be retrieved, so the
 					' user stays to correct the input.
 					If Not Me.CollectConnections() Then Cancel = True
 
-				Case CStr(StringTable.DecodeText116())
+				Case StringTable.DecodeText116()
 
-				Case CStr(StringTable.DecodeText117())
+				Case StringTable.DecodeText117()
 
-				Case CStr(StringTable.DecodeText118())
+				Case StringTable.DecodeText118()
 
-				Case CStr(StringTable.DecodeText119())
+				Case StringTable.DecodeText119()
 
-				Case CStr(StringTable.DecodeText120())
+				Case StringTable.DecodeText120()
 					' The limit of 10 applies only when mblnLimitSelection is set. For example, 11
 					' checked items cancel the move, and Exit Select also skips
 					' UpdateConnectionSelection.
 					If Me.mblnLimitSelection Then
 						If Me.lstItems.CheckedItems.Count > 10 Then
-							MsgBox(CStr(StringTable.DecodeText121()) & 10 & CStr(StringTable.DecodeText122()), MsgBoxStyle.Critical)
+							MsgBox(StringTable.DecodeText121() & 10 & StringTable.DecodeText122(), MsgBoxStyle.Critical)
 							Cancel = True
 							Exit Select
 						End If
 					End If
 					Me.UpdateConnectionSelection()
 
-				Case CStr(StringTable.DecodeText123())
+				Case StringTable.DecodeText123()
 					' Profiling starts only if the version check passes; otherwise the move is
 					' cancelled.
 					If Me.CheckSqlVersion(enumSqlVersion.SQL_VERSION_2000) Then
@@ -551,18 +551,18 @@ Partial Public Class frmMain
 						Cancel = True
 					End If
 
-				Case CStr(StringTable.DecodeText124())
+				Case StringTable.DecodeText124()
 
 			End Select
 
 			Select Case oNextPanel.Name
 
-				Case CStr(StringTable.DecodeText115())
+				Case StringTable.DecodeText115()
 					' Entering this panel stores the current checked items before the lists are
 					' refilled.
 					Me.SaveCheckedPackages()
 
-				Case CStr(StringTable.DecodeText116())
+				Case StringTable.DecodeText116()
 
 			End Select
 
@@ -581,9 +581,9 @@ Partial Public Class frmMain
 			If Me.rbFileSource.Checked Then
 				' The key written here depends on rbFileSource, while the reading side picks its key
 				' from SqlSelected. Both sides must use the same delimiter string.
-				My.Settings.LastPackageSelectionFromFile = Me.lstItems.GetDelimitedListFromCheckedItems(CStr(StringTable.DecodeText111()), True)
+				My.Settings.LastPackageSelectionFromFile = Me.lstItems.GetDelimitedListFromCheckedItems(StringTable.DecodeText111(), True)
 			Else
-				My.Settings.LastPackageSelectionFromSql = Me.lstItems.GetDelimitedListFromCheckedItems(CStr(StringTable.DecodeText111()), True)
+				My.Settings.LastPackageSelectionFromSql = Me.lstItems.GetDelimitedListFromCheckedItems(StringTable.DecodeText111(), True)
 			End If
 
 			' Errors while storing the selection are ignored without any message.
@@ -602,9 +602,9 @@ Partial Public Class frmMain
 			' The stored list is matched against the items currently in lstItems, so this
 			' only has an effect after they are loaded.
 			If My.Settings.SqlSelected Then
-				Me.lstItems.SetListItemCheckedFromDelimitedList(My.Settings.LastPackageSelectionFromSql, True, CStr(StringTable.DecodeText111()))
+				Me.lstItems.SetListItemCheckedFromDelimitedList(My.Settings.LastPackageSelectionFromSql, True, StringTable.DecodeText111())
 			Else
-				Me.lstItems.SetListItemCheckedFromDelimitedList(My.Settings.LastPackageSelectionFromFile, True, CStr(StringTable.DecodeText111()))
+				Me.lstItems.SetListItemCheckedFromDelimitedList(My.Settings.LastPackageSelectionFromFile, True, StringTable.DecodeText111())
 			End If
 
 		Catch ex As System.Exception
@@ -708,7 +708,7 @@ Partial Public Class frmMain
 
 		Try
 
-			Process.Start(CStr(StringTable.DecodeText022()))
+			Process.Start(StringTable.DecodeText022())
 
 		Catch ex As System.Exception
 
