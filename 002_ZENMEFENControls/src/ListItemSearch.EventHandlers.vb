@@ -404,8 +404,8 @@ Partial Public Class ListItemSearch
         Try
             If Me.saveFileDialog1.ShowDialog() = DialogResult.OK Then
                 sFileName = Me.saveFileDialog1.FileName
-                If Me.ExportListView(sFileName, Me.lvItemsSelected, CStr(ResourceLookup.StringTable.ReadEntry75())) Then
-                    MsgBox(CStr(ResourceLookup.StringTable.ReadEntry296()) & sFileName & CStr(ResourceLookup.StringTable.ReadEntry297()), MsgBoxStyle.Information, ResourceLookup.StringTable.ReadEntry295())
+                If Me.ExportListView(sFileName, Me.lvItemsSelected, ResourceLookup.StringTable.ReadEntry75()) Then
+                    MsgBox(ResourceLookup.StringTable.ReadEntry296() & sFileName & ResourceLookup.StringTable.ReadEntry297(), MsgBoxStyle.Information, ResourceLookup.StringTable.ReadEntry295())
                 End If
             End If
         Catch ex As Exception
@@ -417,7 +417,7 @@ Partial Public Class ListItemSearch
     Private Sub OnCopyClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCopyToClipBoard.Click
 
         Try
-            Dim sText As String = Common.SystemUtilities.GetDelimitedDataFromListView(Me.lvItemsSelected, CStr(ResourceLookup.StringTable.ReadEntry75()))
+            Dim sText As String = Common.SystemUtilities.GetDelimitedDataFromListView(Me.lvItemsSelected, ResourceLookup.StringTable.ReadEntry75())
             My.Computer.Clipboard.SetText(sText)
             MsgBox(ResourceLookup.StringTable.ReadEntry294(), MsgBoxStyle.Information, ResourceLookup.StringTable.ReadEntry295())
         Catch ex As Exception

@@ -140,7 +140,7 @@ Partial Public Class ListItemSearch
                         sPkgGUID = CStr(Me._pendingItems(i))
                     End If
                 Catch oEx As Exception
-                    Debug.Print(CStr(ResourceLookup.StringTable.ReadEntry301()) & iItemCount & CStr(ResourceLookup.StringTable.ReadEntry302()) & oEx.Message)
+                    Debug.Print(ResourceLookup.StringTable.ReadEntry301() & iItemCount & ResourceLookup.StringTable.ReadEntry302() & oEx.Message)
                 End Try
 
                 Dim bInFilteredPackages As Boolean = False
@@ -184,7 +184,7 @@ Partial Public Class ListItemSearch
                 End If
 
                 If bInScheduledPackages = True Then
-                    Dim sSeparator As String = CStr(ResourceLookup.StringTable.ReadEntry303())
+                    Dim sSeparator As String = ResourceLookup.StringTable.ReadEntry303()
                     If oDTScheduledPkgList IsNot Nothing Then
                         ' Starting with a separator wraps every collected name as S name S, so the
                         ' IndexOf test below matches whole job names only, not substrings.
@@ -195,11 +195,11 @@ Partial Public Class ListItemSearch
                         For Each oDataRow As DataRow In oDTScheduledPkgList.Rows
                             Try
                                 Dim sItemText As String = oListViewItem.SubItems(1).Text.ToUpper()
-                                Dim sRowPackageName As String = oDataRow.Item(CStr(ResourceLookup.StringTable.ReadEntry304())).ToString().ToUpper()
+                                Dim sRowPackageName As String = oDataRow.Item(ResourceLookup.StringTable.ReadEntry304()).ToString().ToUpper()
                                 ' The same characters are removed from both GUIDs so that
                                 ' differently formatted GUIDs compare equal.
-                                Dim sItemGUID As String = sPkgGUID.ToUpper().Replace(CStr(ResourceLookup.StringTable.ReadEntry68()), "").Replace(CStr(ResourceLookup.StringTable.ReadEntry305()), "").Replace(CStr(ResourceLookup.StringTable.ReadEntry306()), "")
-                                Dim sRowPackageGUID As String = oDataRow.Item(CStr(ResourceLookup.StringTable.ReadEntry307())).ToString().ToUpper().Replace(CStr(ResourceLookup.StringTable.ReadEntry68()), "").Replace(CStr(ResourceLookup.StringTable.ReadEntry305()), "").Replace(CStr(ResourceLookup.StringTable.ReadEntry306()), "")
+                                Dim sItemGUID As String = sPkgGUID.ToUpper().Replace(ResourceLookup.StringTable.ReadEntry68(), "").Replace(ResourceLookup.StringTable.ReadEntry305(), "").Replace(ResourceLookup.StringTable.ReadEntry306(), "")
+                                Dim sRowPackageGUID As String = oDataRow.Item(ResourceLookup.StringTable.ReadEntry307()).ToString().ToUpper().Replace(ResourceLookup.StringTable.ReadEntry68(), "").Replace(ResourceLookup.StringTable.ReadEntry305(), "").Replace(ResourceLookup.StringTable.ReadEntry306(), "")
 
                                 ' A job row matches by display name or by GUID, ignoring case and
                                 ' surrounding spaces. The GUID test applies only when the row's
@@ -207,30 +207,30 @@ Partial Public Class ListItemSearch
                                 If oListViewItem IsNot Nothing AndAlso (sItemText.ToUpper().Trim() = sRowPackageName.ToUpper().Trim() Or (sRowPackageGUID <> "" AndAlso sItemGUID.ToUpper().Trim() = sRowPackageGUID.ToUpper().Trim())) Then
                                     ' A repeated job name skips the whole row, which keeps the
                                     ' four lists aligned entry for entry.
-                                    If sJobNames.IndexOf(sSeparator & Convert.ToString(oDataRow.Item(CStr(ResourceLookup.StringTable.ReadEntry308()))) & sSeparator) < 0 Then
-                                        sNextRunDates = sNextRunDates & Me.FormatDisplayDate(Convert.ToString(oDataRow.Item(CStr(ResourceLookup.StringTable.ReadEntry309()))), "") & sSeparator
-                                        sJobNames = sJobNames & Convert.ToString(oDataRow.Item(CStr(ResourceLookup.StringTable.ReadEntry308()))) & sSeparator
-                                        sNextRunTimes = sNextRunTimes & Convert.ToString(oDataRow.Item(CStr(ResourceLookup.StringTable.ReadEntry310()))) & sSeparator
-                                        sNextRunTypes = sNextRunTypes & Convert.ToString(oDataRow.Item(CStr(ResourceLookup.StringTable.ReadEntry311()))) & sSeparator
+                                    If sJobNames.IndexOf(sSeparator & Convert.ToString(oDataRow.Item(ResourceLookup.StringTable.ReadEntry308())) & sSeparator) < 0 Then
+                                        sNextRunDates = sNextRunDates & Me.FormatDisplayDate(Convert.ToString(oDataRow.Item(ResourceLookup.StringTable.ReadEntry309())), "") & sSeparator
+                                        sJobNames = sJobNames & Convert.ToString(oDataRow.Item(ResourceLookup.StringTable.ReadEntry308())) & sSeparator
+                                        sNextRunTimes = sNextRunTimes & Convert.ToString(oDataRow.Item(ResourceLookup.StringTable.ReadEntry310())) & sSeparator
+                                        sNextRunTypes = sNextRunTypes & Convert.ToString(oDataRow.Item(ResourceLookup.StringTable.ReadEntry311())) & sSeparator
                                     End If
                                 End If
                             Catch oEx As Exception
-                                Debug.Print(CStr(ResourceLookup.StringTable.ReadEntry312()) & iItemCount & CStr(ResourceLookup.StringTable.ReadEntry302()) & oEx.Message)
+                                Debug.Print(ResourceLookup.StringTable.ReadEntry312() & iItemCount & ResourceLookup.StringTable.ReadEntry302() & oEx.Message)
                             End Try
                         Next
                         ' Dates, times and types have only a trailing separator, so TrimEnd is
                         ' enough. Job names also have the leading one, hence Trim. Each remaining
                         ' separator is then padded on both sides.
-                        oNextRunDateSubItem.Text = sNextRunDates.TrimEnd(sSeparator.ToCharArray()).Replace(sSeparator, CStr(ResourceLookup.StringTable.ReadEntry66()) & sSeparator & CStr(ResourceLookup.StringTable.ReadEntry66()))
-                        oJobNameSubItem.Text = sJobNames.Trim(sSeparator.ToCharArray()).Replace(sSeparator, CStr(ResourceLookup.StringTable.ReadEntry66()) & sSeparator & CStr(ResourceLookup.StringTable.ReadEntry66()))
-                        oNextRunTimeSubItem.Text = sNextRunTimes.TrimEnd(sSeparator.ToCharArray()).Replace(sSeparator, CStr(ResourceLookup.StringTable.ReadEntry66()) & sSeparator & CStr(ResourceLookup.StringTable.ReadEntry66()))
-                        oJobTypeSubItem.Text = sNextRunTypes.TrimEnd(sSeparator.ToCharArray()).Replace(sSeparator, CStr(ResourceLookup.StringTable.ReadEntry66()) & sSeparator & CStr(ResourceLookup.StringTable.ReadEntry66()))
+                        oNextRunDateSubItem.Text = sNextRunDates.TrimEnd(sSeparator.ToCharArray()).Replace(sSeparator, ResourceLookup.StringTable.ReadEntry66() & sSeparator & ResourceLookup.StringTable.ReadEntry66())
+                        oJobNameSubItem.Text = sJobNames.Trim(sSeparator.ToCharArray()).Replace(sSeparator, ResourceLookup.StringTable.ReadEntry66() & sSeparator & ResourceLookup.StringTable.ReadEntry66())
+                        oNextRunTimeSubItem.Text = sNextRunTimes.TrimEnd(sSeparator.ToCharArray()).Replace(sSeparator, ResourceLookup.StringTable.ReadEntry66() & sSeparator & ResourceLookup.StringTable.ReadEntry66())
+                        oJobTypeSubItem.Text = sNextRunTypes.TrimEnd(sSeparator.ToCharArray()).Replace(sSeparator, ResourceLookup.StringTable.ReadEntry66() & sSeparator & ResourceLookup.StringTable.ReadEntry66())
                     End If
                 End If
 
                 ' Progress is reported by index, not by rows added: at 0, 50, 100 and so on.
                 If i Mod 50 = 0 Then
-                    RaiseEvent Information(CStr(ResourceLookup.StringTable.ReadEntry313()) & i & CStr(ResourceLookup.StringTable.ReadEntry314()) & iItemCount & CStr(ResourceLookup.StringTable.ReadEntry315()))
+                    RaiseEvent Information(ResourceLookup.StringTable.ReadEntry313() & i & ResourceLookup.StringTable.ReadEntry314() & iItemCount & ResourceLookup.StringTable.ReadEntry315())
                 End If
             Next
 
@@ -256,7 +256,7 @@ Partial Public Class ListItemSearch
     ''' </summary>
     Private Function FormatDisplayDate(ByVal sDateValue As String, ByVal sTimeValue As String) As String
 
-        If Not String.IsNullOrEmpty(sDateValue) AndAlso sDateValue <> CStr(ResourceLookup.StringTable.ReadEntry274()) Then
+        If Not String.IsNullOrEmpty(sDateValue) AndAlso sDateValue <> ResourceLookup.StringTable.ReadEntry274() Then
             Dim sYear As String = sDateValue.Substring(0, 4)
             Dim sMonth As String = sDateValue.Substring(4, 2)
             Dim sDay As String = sDateValue.Substring(6, 2)
@@ -265,15 +265,15 @@ Partial Public Class ListItemSearch
             Dim sHour As String
             Dim sMinute As String
             Dim sSecond As String
-            If sTimeValue = "" Or sTimeValue = CStr(ResourceLookup.StringTable.ReadEntry274()) Then
-                sTime = CStr(ResourceLookup.StringTable.ReadEntry299())
+            If sTimeValue = "" Or sTimeValue = ResourceLookup.StringTable.ReadEntry274() Then
+                sTime = ResourceLookup.StringTable.ReadEntry299()
             Else
                 sHour = sTimeValue.Substring(0, 2)
                 sMinute = sTimeValue.Substring(2, 2)
                 sSecond = sTimeValue.Substring(4, 2)
             End If
 
-            Return sMonth & CStr(ResourceLookup.StringTable.ReadEntry300()) & sDay & CStr(ResourceLookup.StringTable.ReadEntry300()) & sYear
+            Return sMonth & ResourceLookup.StringTable.ReadEntry300() & sDay & ResourceLookup.StringTable.ReadEntry300() & sYear
         Else
             Return ""
         End If
@@ -331,7 +331,7 @@ Partial Public Class ListItemSearch
     Private Sub UpdateItemCount()
         Dim iCount As Integer
         ' Shows visible rows against all items, regardless of filter.
-        Me.lblTotal.Text = Me.lvItemsSelected.Items.Count & CStr(ResourceLookup.StringTable.ReadEntry298()) & Me._items.Count
+        Me.lblTotal.Text = Me.lvItemsSelected.Items.Count & ResourceLookup.StringTable.ReadEntry298() & Me._items.Count
         Me.OnFilterChanged()
 
         ' Only the search text, not the range, switches to counting checked rows that are visible.
@@ -343,7 +343,7 @@ Partial Public Class ListItemSearch
         Else
             iCount = Me._checkedItems.Count
         End If
-        Me.lblSelected.Text = iCount & CStr(ResourceLookup.StringTable.ReadEntry298()) & Me._checkedItems.Count
+        Me.lblSelected.Text = iCount & ResourceLookup.StringTable.ReadEntry298() & Me._checkedItems.Count
     End Sub
 
     Private Sub HandleSearchKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtSearchFilter.KeyDown

@@ -249,7 +249,7 @@ Partial Public Class MultiColumnComboBox
          Dim pd As PropertyDescriptor = System.ComponentModel _
                                 .TypeDescriptor _
                                 .GetProperties(Me.Control) _
-                                .Item(CStr(ResourceLookup.StringTable.ReadEntry241()))
+                                .Item(ResourceLookup.StringTable.ReadEntry241())
 
          ' Setting the value through the PropertyDescriptor, not directly, lets the designer
          ' see the change, so it can be undone and serialized.
@@ -272,7 +272,7 @@ Partial Public Class MultiColumnComboBox
          Dim pd As PropertyDescriptor = System.ComponentModel _
                                       .TypeDescriptor _
                                       .GetProperties(Me.Control) _
-                                      .Item(CStr(ResourceLookup.StringTable.ReadEntry241()))
+                                      .Item(ResourceLookup.StringTable.ReadEntry241())
 
          pd.SetValue(Me.Control, TipiBordi.Fixed3D)
 
@@ -295,18 +295,18 @@ Partial Public Class MultiColumnComboBox
                Me._verbCollection = New DesignerVerbCollection
 
                Me._verbCollection.Add(New DesignerVerb _
-                                 (CStr(ResourceLookup.StringTable.ReadEntry247()), _
+                                 (ResourceLookup.StringTable.ReadEntry247(), _
                                   AddressOf SetFlatXPBorder))
 
                Me._verbCollection.Add(New DesignerVerb _
-                                  (CStr(ResourceLookup.StringTable.ReadEntry248()), _
+                                  (ResourceLookup.StringTable.ReadEntry248(), _
                                    AddressOf SetFixed3DBorder))
 
                'setta il comando iniziale in base allo stato della proprietà
                Dim pd As PropertyDescriptor = System.ComponentModel _
                                             .TypeDescriptor _
                                             .GetProperties(Me.Component) _
-                                            .Item(CStr(ResourceLookup.StringTable.ReadEntry241()))
+                                            .Item(ResourceLookup.StringTable.ReadEntry241())
 
                Dim bordo As TipiBordi = pd.GetValue(Me.Component)
 
