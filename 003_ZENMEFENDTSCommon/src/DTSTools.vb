@@ -76,7 +76,7 @@ Public Class DTSTools
                         ' For a server source, sSourcePath holds the package name. It is later
                         ' compared with sNewPkgName to decide whether the source node is removed.
                         sSourcePath = oPkg.Name
-                        ' A file target is named after the stored name, as the save below names it.
+                        ' A file target is named after the stored name; the save below writes to this path.
                         sNewTargetPkgPath = Path.Combine(TargetConnInfo.DataSource, oPkg.Name & StringDecoder.DecodeStringAt798Len8())
                     End If
                     ' From here on, sPkgName is the name stored in the package, not the node text.
@@ -149,10 +149,9 @@ Public Class DTSTools
                                     SaveDTSPackage(oPkg, TargetConnInfo.IsFileConnection, oPkg.Name, TargetConnInfo.DataSource, TargetConnInfo.UserName, TargetConnInfo.Password, TargetConnInfo.UseWindowsAuthentication, sPkgPassword)
                                 End If
                             Else
-                                Dim sPkgNameForTargetPath As String = sPkgName & StringDecoder.DecodeStringAt798Len8()
                                 If TargetConnInfo.IsFileConnection = True Then
                                     SaveDTSPackage(oPkg, TargetConnInfo.IsFileConnection, _
-                                       Path.Combine(TargetConnInfo.DataSource, sPkgNameForTargetPath), _
+                                       sNewTargetPkgPath, _
                                     TargetConnInfo.DataSource, TargetConnInfo.UserName, TargetConnInfo.Password, _
                                     TargetConnInfo.UseWindowsAuthentication, sPkgPassword)
                                 Else
